@@ -1,0 +1,3 @@
+<Obsolete()> Public Class CoreConstants
+
+End Class

@@ -1,0 +1,50 @@
+Public Class SqlStringBuilder
+
+
+    Public Shared LikeOperatorCharacter As String = "%"
+    Public Shared StringFormatCharacter As String = "'"
+
+    Public Shared Function FormatDate(ByVal inputDate As Date) As Object
+        ' Uses 120 as the CONVERT style.
+        Return FormatDate(inputDate, 120)
+    End Function
+
+    Public Shared Function FormatDate(ByVal inputDate As Date, ByVal sqldateformat As Integer) As Object
+        ' Returns SQL text, not a value. The date is written in the current culture's short date
+        ' format, so the text varies by machine locale.
+        Return String.Format("CONVERT(VARCHAR(10),{0},{1})", inputDate.ToShortDateString, sqldateformat)
+    End Function
+
+    ''' <summary>
+    ''' Marked as an error, so any call fails to compile. Its mapping matches
+    ''' SqlComparisionOperator.GetKeyword, and the two should change together.
+    ''' </summary>
+    <Obsolete("This method is obsolete now. Please use SqlComparisionOperator.GetKeyword() instead", True)> _
+    Public Shared Function GetCriteriaKeyword(ByVal filterOperator As FilterOperator) As String
+        Select Case filterOperator
+            Case filterOperator.IsEqualsTo
+                Return "="
+            Case filterOperator.GreaterThan
+                Return ">"
+            Case filterOperator.GreaterThanOrEqualsTo
+                Return ">="
+            Case filterOperator.LessThan
+                Return "<"
+            Case filterOperator.LessThanOrEqualsTo
+                Return "<="
+            Case filterOperator.IsNotEqualsTo
+                Return "<>"
+            Case filterOperator.IsNotLike
+                Return "NOT LIKE"
+            Case filterOperator.Between
+                Return "BETWEEN"
+            Case filterOperator.IsLike, filterOperator.Contains, filterOperator.DoesNotContain, _
+            filterOperator.StartWith, filterOperator.EndsWith
+                Return "LIKE"
+
+            Case Else
+                Throw New ApplicationException(String.Format("Filter operator {0} is not supported", filterOperator.ToString))
+
+        End Select
+    End Function
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' This form has no code of its own. Its layout is in the designer file.
+''' </summary>
+Public Class EventViewerFilterForm
+
+End Class

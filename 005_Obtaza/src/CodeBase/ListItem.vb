@@ -1,0 +1,17 @@
+Namespace CodeBase
+    Public Class ListItem : Inherits CollectionItemBase
+        Public Sub New(ByVal text As String, ByVal value As String)
+            MyBase.New(text, value)
+        End Sub
+
+        ''' <summary>
+        ''' Builds a new item with the same text and key. Later edits to either item do not affect
+        ''' the other.
+        ''' </summary>
+        Public Overrides Function Copy() As CollectionItemBase
+            Dim newItem As New ListItem(Me.ItemText, Me.ItemKey)
+            Return newItem
+
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,9 @@
+Namespace Data.Core
+    ''' <summary>
+    ''' And takes 0, so an unset operator reads as And.
+    ''' </summary>
+    Public Enum LogicalOperator
+        [And] = 0
+        [Or] = 1
+    End Enum
+End Namespace

@@ -1,0 +1,58 @@
+Imports System
+Imports System.Drawing
+Imports System.IO
+Imports System.Windows.Forms
+
+Public Class MyDrawing
+
+    ''' <summary>
+    ''' Save current screen to target file
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Shared Function GetCurrentScreenAsFile() As String
+        Dim graphicObject As Graphics = Nothing
+        Try
+            Dim bitMapImage As Bitmap
+            ' Only the primary screen is captured, sized to its bounds. Other monitors are left
+            ' out.
+            bitMapImage = New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
+            graphicObject = Graphics.FromImage(bitMapImage)
+            graphicObject.CopyFromScreen(0, 0, 0, 0, bitMapImage.Size)
+            ' GetTempFileName creates an empty .tmp file. The JPEG is written into it and the file
+            ' is left for the caller.
+            Dim fName As String = Path.GetTempFileName()
+            bitMapImage.Save(fName, Imaging.ImageFormat.Jpeg)
+            Return fName
+        Finally
+            graphicObject.Dispose()
+        End Try
+
+    End Function
+
+    Public Shared Function GetCurrentScreenAsByte() As Byte()
+        Dim graphicObject As Graphics = Nothing
+        Try
+            Dim bitMapImage As Bitmap
+            bitMapImage = New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
+            graphicObject = Graphics.FromImage(bitMapImage)
+            graphicObject.CopyFromScreen(0, 0, 0, 0, bitMapImage.Size)
+            Dim fName As String = Path.GetTempFileName()
+            bitMapImage.Save(fName, Drawing.Imaging.ImageFormat.Jpeg)
+            ' This makes a second capture into another temp file, and the bytes are read from that
+            ' one.
+            Dim thisFileInfo As New FileInfo(GetCurrentScreenAsFile)
+            Dim fileStream As FileStream = thisFileInfo.OpenRead()
+            Dim fileLength As Long = fileStream.Length
+            Dim fileBytes(CInt(fileLength)) As Byte
+            fileStream.Read(fileBytes, 0, CInt(fileLength))
+            fileStream.Close()
+
+            Return fileBytes
+
+        Finally
+            graphicObject.Dispose()
+        End Try
+
+    End Function
+
+End Class
