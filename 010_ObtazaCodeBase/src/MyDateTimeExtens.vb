@@ -129,7 +129,7 @@ Public Class MyDateTime
     ''' <summary>
     ''' Compares to 1 Jan 1901 at midnight, not Date.MinValue. Any time part makes this False.
     ''' </summary>
-    Shared Function IsMinValue(ByVal inputValue As [Date]) As Boolean
+    Shared Function IsMinValue(ByVal inputValue As Date) As Boolean
         If MinValue = inputValue Then
             Return True
         End If
