@@ -158,11 +158,8 @@ Public MustInherit Class BaseDataObject
 #End Region
 
 #Region " Abstract Methods "
-    Public MustOverride Sub [Select]() Implements IPersistentObject.Select
-    Public MustOverride Sub Insert() Implements IPersistentObject.Insert
-    Public MustOverride Sub Update()
-    Public MustOverride Sub Delete() Implements IPersistentObject.Delete
-    Public MustOverride Sub Populate(ByVal reader As System.Data.SqlClient.SqlDataReader) Implements IPersistentObject.Populate
+    Public MustOverride Sub Update() Implements IPersistentObject.Update
+    Protected MustOverride Sub Populate(ByVal reader As System.Data.SqlClient.SqlDataReader) Implements IPersistentObject.Populate
 #End Region
 
 End Class

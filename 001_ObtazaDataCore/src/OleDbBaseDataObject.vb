@@ -28,6 +28,7 @@ Public MustInherit Class OleDbBaseDataObject
     End Property
 
     Public MustOverride Sub Update() Implements IOleDbPersistentObject.Update
+    Protected MustOverride Sub Populate(ByVal reader As OleDb.OleDbDataReader) Implements IOleDbPersistentObject.Populate
 
 #Region " Standard Property(ies)"
     ''' <summary>
@@ -213,7 +214,7 @@ Public ReadOnly Property IsDirty() As Boolean Implements IOleDbPersistentObject.
     End Sub
 #End Region
     <Browsable(False)> _
-    Public Property RowState As DataRowState
+    Public Property RowState As DataRowState Implements IOleDbPersistentObject.RowState
         Get
             Return _dataRowState
         End Get

@@ -1,4 +1,3 @@
-Namespace Data.Core
     ''' <summary>
     ''' Lists the different options for Transaction
     ''' </summary>
@@ -10,4 +9,3 @@ Namespace Data.Core
         RequiresNew
         UseTransaction
     End Enum
-End Namespace

@@ -2,7 +2,6 @@ Imports System.Data.SqlServerCe
 Imports System.ComponentModel
 Imports System.Runtime.CompilerServices
 
-Namespace Data.Core
 
     ''' <summary>
     ''' Base for SQL Server Compact records. It tracks the row state, the broken rules and whether
@@ -179,4 +178,3 @@ Namespace Data.Core
 
     End Class
 
-End Namespace

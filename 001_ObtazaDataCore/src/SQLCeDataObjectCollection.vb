@@ -3,7 +3,6 @@ Imports System.Data.SqlServerCe
 Imports System.Data
 Imports System.ComponentModel
 
-Namespace Data.Core
 ''' <summary>
 ''' <c>SQLCeBaseDataObjectCollection</c> provides base class for any 
 ''' collection of data objects individual instances of which are based
@@ -490,4 +489,3 @@ Public MustInherit Class SQLCeBaseDataObjectCollection(Of T)
         Return ProcessReader(CType(dr, SQLCeDataReader))
     End Function
 End Class
-End Namespace

@@ -1,5 +1,4 @@
 Imports System.Text
-Namespace Data.Core
 #Region " Update Not Supported For View Exception "
     ''' -----------------------------------------------------------------------------
     ''' Class:	AvUpdateNotSupportedForViewException
@@ -330,4 +329,3 @@ Namespace Data.Core
 
 #End Region
 
-End Namespace

@@ -1,4 +1,3 @@
-Namespace Data.Core
     ''' <summary>
     ''' None is 0, the default of an unset field, and differs from All at 1.
     ''' </summary>
@@ -19,4 +18,3 @@ Namespace Data.Core
         EndsWith = 13
         Between = 14
     End Enum
-End Namespace

@@ -3,7 +3,6 @@ Imports System.Data
 Imports System.Data.Common
 Imports System.Data.SqlClient
 
-Namespace Data.Core
 ''' <summary>
 ''' Class to manage server connection
 ''' </summary>
@@ -345,4 +344,3 @@ Public Class SQLCeServerConnection
     End Function
 
 End Class
-End Namespace

@@ -2,7 +2,6 @@
 Imports Obtaza.CodeBase
 #End Region
 
-Namespace Data.Core
 
 #Region " Data Query DataObjects "
 
@@ -113,4 +112,3 @@ Namespace Data.Core
 
 #End Region
 
-End Namespace

@@ -1,6 +1,5 @@
 Imports Obtaza.CodeBase
 
-Namespace Data.Core
     ''' <summary>
     ''' Collection of new DataValueItem;
     ''' </summary>
@@ -49,4 +48,3 @@ Namespace Data.Core
             Return oNewItem
         End Function
     End Class
-End Namespace

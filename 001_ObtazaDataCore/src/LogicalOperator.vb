@@ -1,4 +1,3 @@
-Namespace Data.Core
     ''' <summary>
     ''' And takes 0, so an unset operator reads as And.
     ''' </summary>
@@ -6,4 +5,3 @@ Namespace Data.Core
         [And] = 0
         [Or] = 1
     End Enum
-End Namespace

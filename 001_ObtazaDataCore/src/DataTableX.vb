@@ -1,6 +1,5 @@
 Imports System.Data.OleDb
 
-Namespace Data.Core
     Public Class DataTableX
         Inherits DataTable
 
@@ -211,4 +210,3 @@ Namespace Data.Core
 
 
     End Class
-End Namespace

@@ -1,6 +1,5 @@
 Imports System.Data
 
-Namespace Data.Core
     ''' <summary>
     ''' Same members as IPersistentObject, but declared apart, so implementing one does not
     ''' implement the other.
@@ -8,7 +7,7 @@ Namespace Data.Core
     Public Interface ISQLCePersistentObject
 
         Property RowState() As DataRowState
-
+        Property DBServer() As SQLCeServerConnection
         Sub Update()
+        Sub Populate(ByVal reader As SqlServerCe.SqlCeDataReader)
     End Interface
-End Namespace

@@ -1,4 +1,3 @@
-Namespace Data.Core
 
     Public Class DataField
         Inherits CodeBase.CollectionItemBase
@@ -25,7 +24,7 @@ Namespace Data.Core
             _brokenRules = New BrokenRuleCollection
         End Sub
 
-        Public Sub New(ByVal fieldName As String, ByVal dataType As Type, ByVal fieldIsKey As Boolean)
+        Public Sub New(ByVal fieldName As String, ByVal dataType As Type, Optional ByVal fieldIsKey As Boolean = False)
             MyBase.New(fieldName, fieldName)
             _fieldName = fieldName
             _fieldDataType = dataType
@@ -226,4 +225,3 @@ Namespace Data.Core
 
     End Class
 
-End Namespace
