@@ -95,7 +95,7 @@ Imports System.Data.OleDb
                 If ExportSettings.WriteHeader Then
                     For Each myCol As DataColumn In tbl.Columns
                         If counter + 1 = tbl.Columns.Count Then
-                            myWriter.Write(myCol.ColumnName)
+                            myWriter.WriteLine(myCol.ColumnName)
                         Else
                             myWriter.Write(myCol.ColumnName)
                             counter += 1
@@ -106,10 +106,10 @@ Imports System.Data.OleDb
                     counter = 0
                     For Each myCol As DataColumn In tbl.Columns
                         If counter + 1 = tbl.Columns.Count Then
-                            myWriter.Write(myRow(myCol.ColumnName))
-                        Else
                             myWriter.WriteLine(myRow(myCol.ColumnName))
-                            Exit For
+                        Else
+                            myWriter.Write(myRow(myCol.ColumnName))
+                            counter += 1
                         End If
                     Next
                 Next

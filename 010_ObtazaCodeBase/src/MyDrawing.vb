@@ -43,7 +43,7 @@ Public Class MyDrawing
             Dim thisFileInfo As New FileInfo(GetCurrentScreenAsFile)
             Dim fileStream As FileStream = thisFileInfo.OpenRead()
             Dim fileLength As Long = fileStream.Length
-            Dim fileBytes(CInt(fileLength)) As Byte
+            Dim fileBytes(CInt(fileLength) - 1) As Byte
             fileStream.Read(fileBytes, 0, CInt(fileLength))
             fileStream.Close()
 
