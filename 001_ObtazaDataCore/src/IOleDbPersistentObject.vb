@@ -12,7 +12,7 @@ Imports System.Data
         ReadOnly Property IsDirty() As Boolean
         Property DBServer() As OleDbServerConnection
         Property TransactionOption() As TransactionOption
-        Function Copy() As BaseDataObject
+        Function Copy() As OleDbBaseDataObject
         ''' <summary>
         ''' Updates the Databaseby 
         ''' Comparing the RowState with the Ojectvalues

@@ -188,8 +188,8 @@ Public ReadOnly Property IsDirty() As Boolean Implements IOleDbPersistentObject.
     ''' </summary>
     ''' <returns>Shallow copy of a BO</returns>
     ''' <remarks></remarks>
-    Public Overridable Function Copy() As BaseDataObject Implements IOleDbPersistentObject.Copy
-        Return DirectCast(MemberwiseClone(), BaseDataObject)
+    Public Overridable Function Copy() As OleDbBaseDataObject Implements IOleDbPersistentObject.Copy
+        Return DirectCast(MemberwiseClone(), OleDbBaseDataObject)
     End Function
 #End Region
 #Region " Standard Events "

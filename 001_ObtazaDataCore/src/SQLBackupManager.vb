@@ -111,9 +111,9 @@ Public Class SQLBackupManager
         If _activeConnection Is Nothing Then
             Throw New Exception("Active connection has not be set, please make connection to the server before taking backup.")
         End If
-        ' Fully qualified to avoid this library's own ServerConnection. It wraps the already open
-        ' SqlConnection, so the backup uses the same login as the queries.
-        Dim smoConnection As New Microsoft.SqlServer.Management.Common.ServerConnection(CType(_activeConnection.ActiveConnection, SqlClient.SqlConnection))
+        ' Fully qualified to avoid this library's own ServerConnection. SMO takes a Microsoft.Data
+        ' SqlConnection, made from the same connection string, so the backup uses the same login.
+        Dim smoConnection As New Microsoft.SqlServer.Management.Common.ServerConnection(New Microsoft.Data.SqlClient.SqlConnection(_activeConnection.ConnectionString))
         _currentServer = New Server(smoConnection)
 
         'initiate the backup object
@@ -147,9 +147,7 @@ Public Class SQLBackupManager
 
         End Try
         If _createZipOutPut = True Then
-            ' Built from BackupFileName alone, without BackupFolder, so the zip is saved relative
-            ' to the process's current directory.
-            _zipFileName = System.IO.Path.ChangeExtension(BackupFileName, "zip")
+            _zipFileName = System.IO.Path.ChangeExtension(OutputFileName, "zip")
             CreateZipFile(OutputFileName, ZipFileName)
             If DeleteOriginalFileIfZipped Then
                 ' Reached only after zip.Save returns. A failed zip throws first, and the .bak

@@ -67,7 +67,7 @@ Imports System.Runtime.CompilerServices
             End Get
         End Property
 
-        Protected Property DBServer() As SQLCeServerConnection
+        Protected Property DBServer() As SQLCeServerConnection Implements ISQLCePersistentObject.DBServer
             Get
                 Return _serverConnection
             End Get
@@ -139,8 +139,8 @@ Imports System.Runtime.CompilerServices
         ''' MemberwiseClone is shallow: the copy shares the same Fields collection, broken rules and
         ''' connection as the original.
         ''' </summary>
-        Public Overridable Function Copy() As BaseDataObject
-            Return CType(Me.MemberwiseClone(), BaseDataObject)
+        Public Overridable Function Copy() As SQLCeBaseDataObject
+            Return CType(Me.MemberwiseClone(), SQLCeBaseDataObject)
         End Function
 
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -175,6 +175,7 @@ Imports System.Runtime.CompilerServices
         End Property
 
         Public MustOverride Sub Update() Implements ISQLCePersistentObject.Update
+        Protected MustOverride Sub Populate(ByVal reader As SqlCeDataReader) Implements ISQLCePersistentObject.Populate
 
     End Class
 
