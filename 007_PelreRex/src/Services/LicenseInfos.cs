@@ -2,8 +2,6 @@ using PelreRex.Exceptions;
 using PelreRex.Security;
 using System;
 using System.Collections.Generic;
-using PelreRex.Utils;
-using PelreRex.WindowsManagment;
 
 namespace PelreRex.Services
 {
