@@ -412,7 +412,7 @@ Public Class EventViewerForm
             frm.CustomInfo2Title = Me.CustomInfo2Title
             frm.CustomInfo3Title = Me.CustomInfo3Title
             frm.CustomInfo4Title = Me.CustomInfo4Title
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Dim dalevents As New SysEventEntries
                 Dim dt As DataTable = dalevents.SearchEvents(frm.SearchClause)
                 ' Search results can span several dates, so the date tree is hidden and the

@@ -10,7 +10,7 @@ Namespace Diagnostics
             _tableName = "[SysEventEntry]"
         End Sub
 
-        Public Function Load() As Boolean
+        Public Overloads Function Load() As Boolean
 
             Dim r As System.Data.SqlClient.SqlDataReader
 
@@ -37,7 +37,7 @@ Namespace Diagnostics
             Return True
         End Function
 
-        Public Function Load(ByVal sysEventID As Integer) As Boolean
+        Public Overloads Function Load(ByVal sysEventID As Integer) As Boolean
 
             Dim cmd As System.Data.SqlClient.SqlCommand = CType(Me.PrepareSpCommand("sysevententry_SelectByDbKey"), SqlClient.SqlCommand)
 

@@ -12,7 +12,7 @@ Partial Public Class PersistentSysCompanyCollection(Of T)
     ''' Returns the ProcessReader result directly, so an empty result never raises the no-data
     ''' exception here.
     ''' </summary>
-    Public Function Load() As Boolean
+    Public Overloads Function Load() As Boolean
         Dim reader As SqlClient.SqlDataReader
 
         ' With no sort order set, the stored procedure decides the row order.
@@ -46,7 +46,7 @@ Partial Public Class PersistentSysCompanyCollection(Of T)
     ''' <summary>
     ''' Goes through ProcessDataReader, so a missing ID may throw.
     ''' </summary>
-    Public Function Load(ByVal sysCompanyID As Integer) As Boolean
+    Public Overloads Function Load(ByVal sysCompanyID As Integer) As Boolean
         Dim command As SqlClient.SqlCommand
         command = PrepareSpCommand("syscompany_SelectByDbKey")
         command.Parameters.Add("SysCompanyID", SqlDbType.Int)

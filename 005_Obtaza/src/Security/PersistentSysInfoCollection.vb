@@ -13,7 +13,7 @@ Public Class PersistentSysInfoCollection(Of T As {New, PersistentSysInfo})
         MyBase.New(serverConnection)
         Me._tableName = "[SysInfo]"
     End Sub
-    Public Function Load() As Boolean
+    Public Overloads Function Load() As Boolean
         Dim reader As SqlClient.SqlDataReader
         ' With no sort order the stored procedure is used; otherwise the order text follows the
         ' table name verbatim, so it must hold a whole clause such as "Order By SystemId".
@@ -41,7 +41,7 @@ Public Class PersistentSysInfoCollection(Of T As {New, PersistentSysInfo})
     End Function
 
 
-    Public Function Load(ByVal systemId As Integer) As Boolean
+    Public Overloads Function Load(ByVal systemId As Integer) As Boolean
 
         Dim Cmd As SqlClient.SqlCommand = PrepareSpCommand("sysinfo_SelectByDbKey")
         Cmd.Parameters.Add("SystemId", SqlDbType.Int)

@@ -21,7 +21,7 @@ Public Class PersistentSysLoginCollection(Of T)
 
 #End Region
 
-    Public Function Load() As Boolean
+    Public Overloads Function Load() As Boolean
         Dim reader As SqlClient.SqlDataReader
         ' With no default ordering the stored procedure returns every row. Otherwise
         ' _defaultOrderBy is appended after the table name, so it must hold a whole clause: "Order
@@ -49,7 +49,7 @@ Public Class PersistentSysLoginCollection(Of T)
         End If
         Return True
     End Function
-    Public Function Load(ByVal sysUserID As Int64) As Boolean
+    Public Overloads Function Load(ByVal sysUserID As Int64) As Boolean
         ' // Populate a collection of objects by returning multiple rows 
         Dim cmd As SqlClient.SqlCommand = PrepareSpCommand("syslogin_SelectByDbKey")
         cmd.Parameters.Add("SysUserID", SqlDbType.BigInt)

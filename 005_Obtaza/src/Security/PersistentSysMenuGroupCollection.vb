@@ -21,7 +21,7 @@ Public Class PersistentSysMenuGroupCollection(Of T)
 
 #End Region
 
-    Public Function Load() As Boolean
+    Public Overloads Function Load() As Boolean
         Dim reader As SqlClient.SqlDataReader
         ' With no default ordering the stored procedure returns every row. Otherwise
         ' _defaultOrderBy is appended after the table name and must be a complete clause.
@@ -48,7 +48,7 @@ Public Class PersistentSysMenuGroupCollection(Of T)
         End If
         Return True
     End Function
-    Public Function Load(ByVal sysMenuGroupNo As Integer) As Boolean
+    Public Overloads Function Load(ByVal sysMenuGroupNo As Integer) As Boolean
         ' // Populate a collection of objects by returning multiple rows 
         Dim cmd As SqlClient.SqlCommand = PrepareSpCommand("sysmenugroup_SelectByDbKey")
         cmd.Parameters.Add("SysMenuGroupNo", SqlDbType.Int)

@@ -36,7 +36,7 @@ Namespace Security
         '* Description: Load data from DR
         '* Logic:  proc sql with no parameters. Returns all records.
 
-        Public Function Load() As Boolean
+        Public Overloads Function Load() As Boolean
             Dim reader As SqlDataReader
 
             ' With no default order, the stored procedure is used. Otherwise a text query is
@@ -81,7 +81,7 @@ Namespace Security
         '* Description: Load data from DR
         '* Logic:  proc sql with one parameter. Expects one DR.
 
-        Public Function Load(ByVal sysRoleID As Integer) As Boolean
+        Public Overloads Function Load(ByVal sysRoleID As Integer) As Boolean
 
             Dim cmd As SqlCommand = PrepareSpCommand("sysrole_SelectByDbKey")
 

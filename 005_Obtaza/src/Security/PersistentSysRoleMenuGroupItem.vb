@@ -296,7 +296,7 @@ Namespace Security
             _tableName = PersistentSysRoleMenuGroupItem.TABLE_NAME
         End Sub
 
-        Public Function Load() As Boolean
+        Public Overloads Function Load() As Boolean
             Dim reader As SqlDataReader
             ' With no default order the stored procedure is used. Otherwise _defaultOrderBy is
             ' placed after the table name, so it must hold a complete ORDER BY clause.
@@ -327,7 +327,7 @@ Namespace Security
             End If
         End Function
 
-        Public Function Load(ByVal sysRoleId As Int32, ByVal sysMenuGroupNo As Int32, ByVal sysMenuGroupItemNo As Int32) As Boolean
+        Public Overloads Function Load(ByVal sysRoleId As Int32, ByVal sysMenuGroupNo As Int32, ByVal sysMenuGroupItemNo As Int32) As Boolean
             Dim cmd As SqlCommand = CType(PrepareSpCommand("sysrolemenugroupitem_SelectByDbKey"), SqlCommand)
 
             cmd.Parameters.Add("SysRoleId", SqlDbType.Int)

@@ -26,14 +26,14 @@ Namespace Security
 
         End Sub
 
-        Public Function Load() As Boolean
+        Public Overloads Function Load() As Boolean
 
             Dim reader As SqlDataReader
             reader = _server.ExecuteProcAndReturnReader("sysrolemenuitem_SelectAll")
             Return ProcessReader(reader)
 
         End Function
-        Public Function Load(ByVal sysRoleId As Int32, ByVal sysMenuGroupNo As Int32, ByVal sysMenuItemNo As Int32) As Boolean
+        Public Overloads Function Load(ByVal sysRoleId As Int32, ByVal sysMenuGroupNo As Int32, ByVal sysMenuItemNo As Int32) As Boolean
 
             Dim reader As SqlDataReader
             Dim cmd As New SqlCommand

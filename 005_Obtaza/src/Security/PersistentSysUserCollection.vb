@@ -14,7 +14,7 @@ Public Class PersistentSysUserCollection(Of T)
     End Sub
 
 
-    Public Function Load() As Boolean
+    Public Overloads Function Load() As Boolean
 
         Dim reader As SqlClient.SqlDataReader
 
@@ -51,7 +51,7 @@ Public Class PersistentSysUserCollection(Of T)
 
     End Function
 
-    Public Function Load(ByVal sysUserId As Integer) As Boolean
+    Public Overloads Function Load(ByVal sysUserId As Integer) As Boolean
 
         Dim cmd As SqlClient.SqlCommand = _
            CType(PrepareSpCommand("sysuser_SelectByDbKey"), SqlClient.SqlCommand)

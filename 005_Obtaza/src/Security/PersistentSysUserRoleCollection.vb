@@ -14,7 +14,7 @@ Public Class PersistentSysUserRoleCollection(Of T)
     End Sub
 
 
-    Public Function Load() As Boolean
+    Public Overloads Function Load() As Boolean
 
         Dim reader As SqlClient.SqlDataReader
 
@@ -50,7 +50,7 @@ Public Class PersistentSysUserRoleCollection(Of T)
 
     End Function
 
-    Public Function Load(ByVal sysUserID As Integer, ByVal sysRoleID As Integer) As Boolean
+    Public Overloads Function Load(ByVal sysUserID As Integer, ByVal sysRoleID As Integer) As Boolean
 
         Dim cmd As SqlClient.SqlCommand = _
            CType(PrepareSpCommand("sysuserrole_SelectByDbKey"), SqlClient.SqlCommand)

@@ -378,7 +378,7 @@ Public Class PersistentSysMenuGroupItemCollection(Of T)
 
     End Sub
 
-    Public Function Load() As Boolean
+    Public Overloads Function Load() As Boolean
 
         Dim reader As SqlDataReader
 
@@ -413,7 +413,7 @@ Public Class PersistentSysMenuGroupItemCollection(Of T)
         Return True
     End Function
 
-    Public Function Load(ByVal sysMenuGroupNo As Integer, ByVal sysMenuGroupItemNo As Integer) As Boolean
+    Public Overloads Function Load(ByVal sysMenuGroupNo As Integer, ByVal sysMenuGroupItemNo As Integer) As Boolean
         Dim cmd As SqlCommand = CType(PrepareSpCommand("sysmenugroupitem_SelectByDbKey"), SqlCommand)
         cmd.Parameters.Add("SysMenuGroupNo", SqlDbType.Int)
         cmd.Parameters("SysMenuGroupNo").Value = sysMenuGroupNo

@@ -264,7 +264,7 @@ Namespace Security
 			_tableName = "[SysRoleMenuGroup]"
 		End Sub
 #Region "Load"
-		Public Function Load() as Boolean
+		Public Overloads Function Load() as Boolean
 			Dim reader as SqlDataReader
 			If _defaultOrderBy = String.Empty Then
 				reader = _server.ExecuteProcAndReturnReader("sysrolemenugroup_SelectAll")
@@ -297,7 +297,7 @@ Namespace Security
 		''' <summary>
 		''' The key is made of both values together; one of them alone does not identify a row.
 		''' </summary>
-		Public Function Load(ByVal sysRoleId As Integer, ByVal sysMenuGroupNo As Integer) As Boolean
+		Public Overloads Function Load(ByVal sysRoleId As Integer, ByVal sysMenuGroupNo As Integer) As Boolean
 			Dim cmd As SqlCommand = CType(PrepareSpCommand("sysrolemenugroup_SelectByDbKey"), SqlCommand)
 			cmd.Parameters.Add("SysRoleId", SqlDbType.Int)
 			cmd.Parameters("SysRoleId").Value = sysRoleId

@@ -119,5 +119,59 @@ Namespace My.Resources
                 Return ResourceManager.GetString("UserRolesNotInitializedMessage", resourceCulture)
             End Get
         End Property
+
+        Friend ReadOnly Property TryNewServerConnectionOnError() As String
+            Get
+                Return ResourceManager.GetString("TryNewServerConnectionOnError", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property DirectoryNotFoundMessage() As String
+            Get
+                Return ResourceManager.GetString("DirectoryNotFoundMessage", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property ProgressGridCancelMessage() As String
+            Get
+                Return ResourceManager.GetString("ProgressGridCancelMessage", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property ReportingMailTemplate() As String
+            Get
+                Return ResourceManager.GetString("ReportingMailTemplate", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Browse_OpenFile() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Browse_OpenFile", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Browse_SaveFile() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Browse_SaveFile", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Browse_Folder_2() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Browse_Folder_2", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Browse_Color() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Browse_Color", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Browse_Font() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("Browse_Font", resourceCulture), System.Drawing.Icon)
+            End Get
+        End Property
     End Module
 End Namespace

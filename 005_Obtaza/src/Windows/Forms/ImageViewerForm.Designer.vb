@@ -39,7 +39,7 @@ Partial Class ImageViewerForm
         Me.toolActualImage = New System.Windows.Forms.ToolStripButton
         Me.toolStretch = New System.Windows.Forms.ToolStripButton
         Me.toolFittoScreen = New System.Windows.Forms.ToolStripButton
-        Me.ButtonPanel1 = New Obtaza.WinForms.ButtonPanel
+        Me.ButtonPanel1 = New Obtaza.Windows.Forms.ButtonPanel
         Me.ImageControl1 = New Obtaza.WinForms.ImageControl
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.toolStrip1.SuspendLayout()
@@ -163,7 +163,7 @@ Partial Class ImageViewerForm
         '
         Me.ButtonPanel1.BackColor = System.Drawing.SystemColors.Control
         Me.ButtonPanel1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.ButtonPanel1.LayoutType = Obtaza.WinForms.ButtonPanelLayoutType.CloseOnly
+        Me.ButtonPanel1.LayoutType = Obtaza.Windows.Forms.ButtonPanelLayoutType.CloseOnly
         Me.ButtonPanel1.Location = New System.Drawing.Point(0, 494)
         Me.ButtonPanel1.Name = "ButtonPanel1"
         Me.ButtonPanel1.Size = New System.Drawing.Size(789, 40)
@@ -220,7 +220,7 @@ Partial Class ImageViewerForm
     Friend WithEvents toolRotateLeft As System.Windows.Forms.ToolStripButton
     Friend WithEvents toolActualImage As System.Windows.Forms.ToolStripButton
     Friend WithEvents toolStretch As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ButtonPanel1 As Obtaza.WinForms.ButtonPanel
+    Friend WithEvents ButtonPanel1 As Obtaza.Windows.Forms.ButtonPanel
     Friend WithEvents ImageControl1 As Obtaza.WinForms.ImageControl
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents toolFittoScreen As System.Windows.Forms.ToolStripButton

@@ -21,15 +21,15 @@ Partial Class ListSelectionForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Panel1 = New Obtaza.WinForms.ButtonPanel
-        Me.listSelectionControl = New Obtaza.WinForms.ListSelectionUserControl
+        Me.Panel1 = New Obtaza.Windows.Forms.ButtonPanel
+        Me.listSelectionControl = New Obtaza.Windows.Forms.ListSelectionUserControl
         Me.SuspendLayout()
         '
         'Panel1
         '
         Me.Panel1.BackColor = System.Drawing.SystemColors.Control
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.Panel1.LayoutType = Obtaza.WinForms.ButtonPanelLayoutType.SaveCancelClose
+        Me.Panel1.LayoutType = Obtaza.Windows.Forms.ButtonPanelLayoutType.SaveCancelClose
         Me.Panel1.Location = New System.Drawing.Point(0, 405)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(722, 41)
@@ -61,7 +61,7 @@ Partial Class ListSelectionForm
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents Panel1 As Obtaza.WinForms.ButtonPanel
-    Friend WithEvents listSelectionControl As Obtaza.WinForms.ListSelectionUserControl
+    Friend WithEvents Panel1 As Obtaza.Windows.Forms.ButtonPanel
+    Friend WithEvents listSelectionControl As Obtaza.Windows.Forms.ListSelectionUserControl
 End Class
 End Namespace

@@ -46,7 +46,7 @@ Public Class ListSelectionForm
     ''' Base initialisation runs before the control is initialised, and the form always ends in Add
     ''' mode whatever lists were assigned.
     ''' </summary>
-    Public Sub InitializeForm()
+    Public Overloads Sub InitializeForm()
         InitializeForm(True)
         listSelectionControl.InitializeControl()
         Me.FormMode = FormDisplayMode.Add

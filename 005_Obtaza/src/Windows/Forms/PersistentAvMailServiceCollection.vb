@@ -13,7 +13,7 @@ Namespace Windows.Forms
         End Sub
         
 
-        Public Function Load() As Boolean
+        Public Overloads Function Load() As Boolean
             Dim reader As SqlClient.SqlDataReader
 
             ' With no default order the stored procedure is used; otherwise _defaultOrderBy is
@@ -36,7 +36,7 @@ Namespace Windows.Forms
                 Return True
             End If
         End Function
-        Public Function Load(mailServiceID As Integer) As Boolean
+        Public Overloads Function Load(mailServiceID As Integer) As Boolean
             Dim dbcommand As SqlClient.SqlCommand
 
             dbcommand = PrepareSpCommand("avmailservice_SelectByDbKey")

@@ -12,7 +12,7 @@ Namespace Windows.Forms
             _tableName = PersistentSysFieldSetting.TABLE_NAME
         End Sub
 
-        Public Function Load() As Boolean
+        Public Overloads Function Load() As Boolean
             Dim reader As SqlClient.SqlDataReader
 
             If _defaultOrderBy = String.Empty Then
@@ -38,7 +38,7 @@ Namespace Windows.Forms
                 Return True
             End If
         End Function
-        Public Function Load(ByVal sysFieldSettingID As Int64) As Boolean
+        Public Overloads Function Load(ByVal sysFieldSettingID As Int64) As Boolean
             Dim dbcommand As SqlClient.SqlCommand
             dbcommand = PrepareSpCommand("sysfieldsetting_SelectByDbKey")
             dbcommand.Parameters.Add("SysFieldSettingID", SqlDbType.BigInt)

@@ -15,7 +15,7 @@ Public Class PersistentSysProgramCollection(Of T)
 #Region " Load/Save "
 
     ' Select With No Where Clause, Used For Selecting All
-    Public Function Load() As Boolean
+    Public Overloads Function Load() As Boolean
         Dim Reader As SqlDataReader
 
         ' An empty _defaultOrderBy selects through the stored procedure. Otherwise the text is
@@ -25,7 +25,7 @@ Public Class PersistentSysProgramCollection(Of T)
             Reader = _server.ExecuteProcAndReturnReader("sysprogram_SelectAll")
         Else
             ' Use Text SQL
-            Dim Command As Obtaza.Data.Core.AvSqlCommand = PrepareTextCommand(String.Format("Select * From {0} {1}", _tableName, _defaultOrderBy))
+            Dim Command As SqlCommand = PrepareTextCommand(String.Format("Select * From {0} {1}", _tableName, _defaultOrderBy))
             Reader = CType(Command, SqlCommand).ExecuteReader
         End If
 
@@ -51,8 +51,8 @@ Public Class PersistentSysProgramCollection(Of T)
     End Function
 
     ' Select With Where Clause, Used For Primary Key With One Value
-    Public Function Load(ByVal sysProgramID As Integer) As Boolean
-        Dim Command As Obtaza.Data.Core.AvSqlCommand
+    Public Overloads Function Load(ByVal sysProgramID As Integer) As Boolean
+        Dim Command As SqlCommand
 
         Command = PrepareSpCommand("sysprogram_SelectByDbKey")
         Command.Parameters.Add("SysProgramID", SqlDbType.Int)
@@ -62,7 +62,7 @@ Public Class PersistentSysProgramCollection(Of T)
 
     ' Delete With Where Clause, Used For Primary Key With One Value
     Public Sub Delete(ByVal sysProgramID As Integer)
-        Dim Command As Obtaza.Data.Core.AvSqlCommand
+        Dim Command As SqlCommand
         Dim Result As Integer
 
         Command = PrepareSpCommand("sysprogram_DeleteByDbKey")

@@ -1,3 +1,4 @@
+Namespace Diagnostics
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class EventViewerFilterForm
     Inherits System.Windows.Forms.Form
@@ -35,3 +36,4 @@ Partial Class EventViewerFilterForm
 
     End Sub
 End Class
+End Namespace

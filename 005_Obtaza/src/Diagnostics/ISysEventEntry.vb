@@ -1,3 +1,4 @@
+Namespace Diagnostics
 '**********************************************************************************************************************
 ' Class: ISysEventEntry
 '
@@ -25,3 +26,4 @@ Public Interface ISysEventEntry
 	Property IsLoggedToTable() As Boolean
 	Function Delete() As Boolean
 End Interface
+End Namespace

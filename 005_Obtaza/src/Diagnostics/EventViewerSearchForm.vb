@@ -1,4 +1,5 @@
 Imports System.Text
+Namespace Diagnostics
 
 Partial Public Class EventViewerSearchForm
 
@@ -201,7 +202,7 @@ Partial Public Class EventViewerSearchForm
 
             ' The clause is stored before DialogResult is set, so a caller that sees OK always
             ' finds the new clause.
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Application.Info.ProductName)
@@ -244,3 +245,4 @@ Partial Public Class EventViewerSearchForm
     End Sub
 
 End Class
+End Namespace

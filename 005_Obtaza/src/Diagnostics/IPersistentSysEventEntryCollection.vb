@@ -8,6 +8,7 @@
 ' * The datalayer class "SysEventEntry" may also implement other methods.
 '**********************************************************************************************************************
 Imports Obtaza.Data.Core
+Namespace Diagnostics
 Public Interface IPersistentSysEventEntryCollection(Of T As {New, IPersistentObject})
 	Function Load() As Boolean
 	''' <summary>
@@ -16,3 +17,4 @@ Public Interface IPersistentSysEventEntryCollection(Of T As {New, IPersistentObj
 	Function Load(ByVal sysEventID As Integer) As Boolean
 	Sub Delete(ByVal sysEventID As Integer)
 End Interface
+End Namespace

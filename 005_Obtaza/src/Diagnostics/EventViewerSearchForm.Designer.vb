@@ -1,3 +1,4 @@
+Namespace Diagnostics
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class EventViewerSearchForm
     Inherits System.Windows.Forms.Form
@@ -306,3 +307,4 @@ Partial Public Class EventViewerSearchForm
     Friend WithEvents txtComputerValue As System.Windows.Forms.TextBox
     Friend WithEvents txtUserValue As System.Windows.Forms.TextBox
 End Class
+End Namespace

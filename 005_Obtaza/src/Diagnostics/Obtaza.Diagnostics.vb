@@ -1,4 +1,5 @@
 Imports System.Reflection.Assembly
+Namespace Diagnostics
 ''' <summary>
 ''' Writes the log to a temporary file and moves it into place on Save. Call order: Initialize, any
 ''' WriteEntry calls, Close, then Save.
@@ -216,3 +217,4 @@ Public Class XmlLogWriter : Implements ILogger
 
 #End Region
 End Class
+End Namespace
