@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Reflection;
 using System.Threading;
 using Xunit;
 
@@ -16,7 +17,7 @@ namespace dbsrv.Tests
             Process.Start("chmod", "+x " + briteZa).WaitForExit();
             var old = Environment.CurrentDirectory;
             Environment.CurrentDirectory = dir;
-            try { Type.GetType("dbsrv.Program, dbsrv").GetMethod("Main", (System.Reflection.BindingFlags)40).Invoke(null, new object[] { args }); }
+            try { Type.GetType("dbsrv.Program, dbsrv").GetMethod("Main", BindingFlags.Static | BindingFlags.NonPublic).Invoke(null, new object[] { args }); }
             finally { Environment.CurrentDirectory = old; }
             var result = Path.Combine(dir, "args.txt");
             for (int i = 0; i < 50 && !File.Exists(result); i++) Thread.Sleep(100);
