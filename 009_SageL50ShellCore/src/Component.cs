@@ -6,12 +6,11 @@ using System.Security.AccessControl;
 using Obtaza.Data.Core;
 using System.Reflection;
 using Obtaza.SageLine50;
-using SageDataObject250;
+using SageDataObject220;
 using System.IO;
 using System.Windows.Forms;
 using Obtaza.CodeBase;
 using Obtaza.Windows.Forms;
-using Obtaza.Data.Core.SQL.Builder;
 
 
 namespace SageL50Shell.Core

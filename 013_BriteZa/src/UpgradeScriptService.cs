@@ -9,6 +9,8 @@ using Obtaza.CodeBase;
 using Obtaza.McConnect;
 using Obtaza.McConnect.UI;
 using Obtaza.McConnect.UI.Forms;
+using Obtaza.Windows.Forms;
+using ComponentManager = Obtaza.McConnect.ComponentManager;
 
 using BriteZa.Properties;
 
