@@ -301,11 +301,19 @@ Public Class MySage
     Public Shared Function GetNominalControlAccount(ByVal type As SDO.ControlAccounts) As String
         Dim oControlData As SDO.ControlData = SageApplication.Line50.CreateObject("ControlData")
         Dim oNominalRecord As SDO.NominalRecord = SageApplication.Line50.CreateObject("NominalRecord")
+        oControlData.Read(1)
         ' The control field chosen by type holds a nominal record number. Move positions on that
         ' record, and field index 1 of it is returned as text.
         oNominalRecord.Move(oControlData.Fields.Item(type).Value)
         Return oNominalRecord.Fields.Item(1).Value.ToString
     End Function
+
+    Public Class Constants
+        Public Class TaxCode
+            ''' <summary>Sage tax code T9: transactions outside the scope of VAT.</summary>
+            Public Const NotApplicable As Short = 9
+        End Class
+    End Class
 
     Public Function GetTaxCode(ByVal code As String) As Object Implements SageLink.IMySage.GetTaxCode
         Return Nothing

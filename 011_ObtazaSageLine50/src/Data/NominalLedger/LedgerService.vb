@@ -120,9 +120,57 @@ Namespace Data.NominalLedger
 
         Public Function PostNominalJournalBatch(ByVal dataSource As Obtaza.SageLink.Collections.DataRecordCollection) As Boolean
 
-            Throw New Exception("This Method is not yet impleented!")
+            Try
+                ' Nothing is posted unless every line passes validation.
+                If Not ValidateDataCollection(dataSource) Then Return False
+
+                For Each _nominalJournal As NominalJournalBatchRecord In dataSource
+                    RaiseBeforeDataProcessingEvent(New BeforeDataProcessingEventArgs(_nominalJournal))
+                    Try
+                        PostNominalJournal(_nominalJournal)
+                    Catch ex As Exception
+                        _nominalJournal.Exceptions.Add(ex)
+                        WriteLog(_nominalJournal, ex.Message, EventLogEntryType.Error)
+                    Finally
+                        RaiseAfterDataProcessingEvent(New AfterDataProcessingEventArgs(_nominalJournal))
+                    End Try
+                Next
+
+                Return Not dataSource.HasErrors()
+
+            Catch ex As Exception
+                WriteLog(String.Format("Critical Error: {0}", ex.Message), EventLogEntryType.Error)
+                Throw ex
+            End Try
 
         End Function
+
+        ''' <summary>
+        ''' Posts one line as a journal debit (type 15, positive value) or credit (type 16, negative value), the two
+        ''' types a bank transfer is posted with, with one split of no tax.
+        ''' </summary>
+        Private Sub PostNominalJournal(ByVal dataRecord As NominalJournalBatchRecord)
+            Dim _transactionPost As SageDataObject220.TransactionPost = MySage.SageApplication.Line50.CreateObject("TransactionPost")
+            Dim _splitData As SageDataObject220.SplitData
+
+            _transactionPost.Header("TYPE").Value = If(dataRecord.GoodsValue > 0, CByte(15), CByte(16))
+            _transactionPost.Header("DATE").Value = Me.BatchDate
+            _transactionPost.Header("POSTED_DATE").Value = DateTime.Today
+            _transactionPost.Header("DETAILS").Value = Me.BatchNarrative
+            _transactionPost.Header("INV_REF").Value = Me.BatchReference
+
+            _splitData = _transactionPost.Items.Add
+            _splitData.Fields("TYPE").Value = _transactionPost.Header("TYPE").Value
+            _splitData.Fields("NOMINAL_CODE").Value = dataRecord.NominalAccount.ToUpper()
+            _splitData.Fields("DEPT_NUMBER").Value = dataRecord.CostCentre.ToUpper()
+            _splitData.Fields("TAX_CODE").Value = Convert.ToInt16(9)
+            _splitData.Fields("NET_AMOUNT").Value = Math.Abs(dataRecord.GoodsValue)
+            _splitData.Fields("TAX_AMOUNT").Value = 0D
+            _splitData.Fields("DATE").Value = Me.BatchDate
+            _splitData.Fields("DETAILS").Value = Me.BatchNarrative
+
+            If Not _transactionPost.Update() Then Throw New Exception(String.Format("Nominal Journal Posting failed for the following reason: {0}", MySage.SageApplication.Line50SDOEngine.LastError.Text))
+        End Sub
 
 
     End Class
@@ -163,9 +211,47 @@ Namespace Data.NominalLedger
 
 #Region " Functional logic "
 
+        ''' <summary>
+        ''' Creates each nominal account that does not exist yet; an existing one is a duplicate warning or error, as for
+        ''' supplier accounts.
+        ''' </summary>
         Public Function ImportAccounts(ByVal dataRecords As DataRecordCollection) As Boolean
 
             Try
+                For Each record As NominalCodeRecord In dataRecords
+                    RaiseBeforeDataProcessingEvent(New BeforeDataProcessingEventArgs(record))
+                    Try
+                        Dim oNominal As SageDataObject220.NominalRecord = Nothing
+                        Try
+                            oNominal = MySage.GetNominalCode(record.Reference)
+                        Catch ex As Exception
+                            'swallow: not found
+                        End Try
+
+                        If oNominal Is Nothing Then
+                            oNominal = MySage.SageApplication.Line50.CreateObject("NominalRecord")
+                            If Not oNominal.AddNew() Then Throw New Exception(String.Format("Nominal Account: {0} failed to be added, method: 'AddNew' returned False!", record.Reference))
+                            oNominal.Fields("ACCOUNT_REF").Value = record.Reference.ToUpper()
+                            oNominal.Fields("NAME").Value = record.Name
+                            If Not oNominal.Update() Then Throw New Exception(String.Format("Nominal Account: {0} failed to be added, method: 'Update' returned False!", record.Reference))
+                        Else
+                            WriteLog(record, New Warnings.DuplicateAccountWarning(record.Reference).Message, EventLogEntryType.Warning)
+                            If IgnoreDuplicateAccount Then
+                                record.Warnings.Add(New Warnings.DuplicateAccountWarning(record.Reference))
+                            Else
+                                record.Exceptions.Add(New Exceptions.AccountAlreadyExistException(record.Reference))
+                            End If
+                        End If
+                    Catch ex As Exception
+                        record.Exceptions.Add(ex)
+                        WriteLog(record, ex.Message, EventLogEntryType.Error)
+                    Finally
+                        RaiseAfterDataProcessingEvent(New AfterDataProcessingEventArgs(record))
+                    End Try
+                Next
+
+                Return Not dataRecords.HasErrors()
+
             Catch ex As Exception
                 WriteLog(String.Format("Critical Error: {0}", ex.Message), EventLogEntryType.Error)
 

@@ -133,7 +133,11 @@ Namespace Data.PurchaseLedger
 
 		End Sub
 
+		''' <summary>
+		''' Notes in the log which supplier account the import is about to overwrite, and the name it had.
+		''' </summary>
 		Private Sub CreateEditMemo(ByVal oSupplier As SDO.PurchaseRecord, ByVal oRecord As SupplierAccountRecord)
+			WriteLog(oRecord, String.Format("Supplier: {0} ({1}) edited by import.", oRecord.SupplierAccountNumber, CStr(oSupplier.Fields("NAME").Value)), EventLogEntryType.Information)
 		End Sub
 
 		''' <summary>

@@ -66,7 +66,71 @@ Namespace Data.SalesLedger
             MyBase.New(log)
         End Sub
 
+        ''' <summary>
+        ''' As for supplier accounts: a missing customer account is created; an existing one is either reported as a
+        ''' duplicate or overwritten, depending on EditAccountIfExists.
+        ''' </summary>
         Public Sub ImportAccounts(ByVal dataRecords As DataRecordCollection)
+            Try
+                For Each record As SageLink.ObjectStore.SalesLedger.CustomerAccountRecord In dataRecords
+                    Try
+                        RaiseBeforeDataProcessingEvent(New SageLink.BeforeDataProcessingEventArgs(record))
+
+                        Dim cCustomer As SageDataObject220.SalesRecord = Nothing
+                        Try
+                            cCustomer = MySage.GetCustomerAccount(record.CustomerAccountNumber)
+                        Catch ex As Exception
+                            'swallow: not found
+                        End Try
+
+                        If cCustomer Is Nothing Then
+                            cCustomer = MySage.SageApplication.Line50.CreateObject("SalesRecord")
+                            If Not cCustomer.AddNew() Then Throw New Exception(String.Format("Customer: {0} failed to be added, method: 'AddNew' returned False!", record.CustomerAccountNumber))
+                            cCustomer.Fields("ACCOUNT_REF").Value = record.CustomerAccountNumber
+                            cCustomer.Fields("COUNTRY_CODE").Value = record.CountryCode
+                            cCustomer.Fields("CURRENCY").Value = record.CurrencyCode
+                        ElseIf Not EditAccountIfExists Then
+                            WriteLog(record, New SageLink.Warnings.DuplicateAccountWarning(record.CustomerAccountNumber).Message, EventLogEntryType.Warning)
+                            If IgnoreDuplicateAccount Then
+                                record.Warnings.Add(New SageLink.Warnings.DuplicateAccountWarning(record.CustomerAccountNumber))
+                            Else
+                                record.Exceptions.Add(New SageLink.Exceptions.AccountAlreadyExistException(record.CustomerAccountNumber))
+                            End If
+                            Continue For
+                        End If
+                        EditAccount(cCustomer, record)
+
+                    Catch exc As Exception
+                        record.Exceptions.Add(exc)
+                        WriteLog(record, exc.Message, EventLogEntryType.Error)
+                    Finally
+                        RaiseAfterDataProcessingEvent(New SageLink.AfterDataProcessingEventArgs(record))
+                    End Try
+                Next
+            Catch exc As Exception
+                WriteLog(String.Format("Critical Error: {0}", exc.Message), EventLogEntryType.Error)
+                Throw exc
+            End Try
+        End Sub
+
+        Private Sub EditAccount(ByVal oCustomer As SageDataObject220.SalesRecord, ByVal record As SageLink.ObjectStore.SalesLedger.CustomerAccountRecord)
+            oCustomer.Fields("NAME").Value = record.CustomerAccountName
+            oCustomer.Fields("ADDRESS_1").Value = record.AddressLine1
+            oCustomer.Fields("ADDRESS_2").Value = record.AddressLine2
+            oCustomer.Fields("ADDRESS_3").Value = record.AddressLine3
+            oCustomer.Fields("ADDRESS_4").Value = record.AddressLine4
+            oCustomer.Fields("ADDRESS_5").Value = record.PostalCode
+            oCustomer.Fields("CONTACT_NAME").Value = record.ContactName
+            oCustomer.Fields("TELEPHONE").Value = record.ContactPhoneNo
+            oCustomer.Fields("FAX").Value = record.ContactFax
+            oCustomer.Fields("TERMS").Value = "30 Days"
+            oCustomer.Fields("VAT_REG_NUMBER").Value = record.VatCode
+            oCustomer.Fields("CREDIT_LIMIT").Value = record.CreditLimit
+            oCustomer.Fields("DEF_NOM_CODE").Value = record.DefaultNominalAccount
+
+            If Not oCustomer.Update() Then
+                Throw New Exception(String.Format("Customer: {0} failed to be added, method: 'Update' returned False!", record.CustomerAccountNumber))
+            End If
         End Sub
 
     End Class
