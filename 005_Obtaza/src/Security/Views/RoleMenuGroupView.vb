@@ -47,11 +47,9 @@ Namespace Security.Views
         End Sub
 
         Public Overloads Function Load(ByVal roleId As Integer, ByVal menuGroupNo As Integer) As Boolean
-            Dim cmd As SqlCommand = PrepareTextCommand("SELECT r.*, i.MenuText, i.MenuName, i.ToolTipText FROM [SysRoleMenuGroupItem] r " & _
-                "INNER JOIN [SysMenuGroupItem] i ON i.SysMenuGroupNo = r.SysMenuGroupNo AND i.SysMenuGroupItemNo = r.SysMenuGroupItemNo " & _
-                "WHERE r.SysRoleId = @RoleId AND r.SysMenuGroupNo = @MenuGroupNo ORDER BY i.OrderNo")
-            cmd.Parameters.Add("@RoleId", SqlDbType.Int).Value = roleId
-            cmd.Parameters.Add("@MenuGroupNo", SqlDbType.Int).Value = menuGroupNo
+            Dim cmd As SqlCommand = PrepareSpCommand("sysrolemenugroupitem_Select")
+            cmd.Parameters.Add("RoleId", SqlDbType.Int).Value = roleId
+            cmd.Parameters.Add("MenuGroupNo", SqlDbType.Int).Value = menuGroupNo
             Return Load(cmd)
         End Function
     End Class
