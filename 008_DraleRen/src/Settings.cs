@@ -1,0 +1,67 @@
+using System;
+using System.IO;
+using System.Reflection;
+using System.Xml.Linq;
+
+namespace DraleRen
+{
+    /// <summary>
+    /// Mail defaults and server settings, kept as Settings.xml in the application folder.
+    /// </summary>
+    public static class Settings
+    {
+        public static string DefaultFromAddress { get; set; } = "";
+        public static string DefaultCCAdress { get; set; } = "";
+        public static string DefaultSubject { get; set; } = "";
+        public static string DefaultBody { get; set; } = "";
+        public static string DefaultSignature { get; set; } = "";
+        public static bool LogAll { get; set; }
+        public static ServerType ServerType { get; set; } = ServerType.SMTP;
+        public static string SMTPServer { get; set; } = "";
+        public static int SMTPPort { get; set; }
+        public static bool SMTPEnableSSL { get; set; }
+        public static string SMTPServerUsername { get; set; } = "";
+        public static string SMTPServerPassword { get; set; } = "";
+        public static string ExchangeServer { get; set; } = "";
+
+        private static string SettingsFileName
+        {
+            get { return string.Format("{0}\\Settings.xml", Component.ApplicationFolderPath); }
+        }
+
+        public static bool HasSettingsFile
+        {
+            get { return File.Exists(SettingsFileName); }
+        }
+
+        private static PropertyInfo[] Values
+        {
+            get { return Array.FindAll(typeof(Settings).GetProperties(BindingFlags.Public | BindingFlags.Static), p => p.CanWrite); }
+        }
+
+        /// <summary>
+        /// Without a settings file the current values stay.
+        /// </summary>
+        public static void LoadSettings()
+        {
+            if (!HasSettingsFile) return;
+            XElement file = XElement.Load(SettingsFileName);
+            foreach (PropertyInfo value in Values)
+            {
+                XElement element = file.Element(value.Name);
+                if (element == null) continue;
+                value.SetValue(null, value.PropertyType.IsEnum ? Enum.Parse(value.PropertyType, element.Value) : Convert.ChangeType(element.Value, value.PropertyType), null);
+            }
+        }
+
+        public static void SaveSettings()
+        {
+            XElement file = new XElement("Settings");
+            foreach (PropertyInfo value in Values)
+            {
+                file.Add(new XElement(value.Name, value.GetValue(null, null)));
+            }
+            file.Save(SettingsFileName);
+        }
+    }
+}
