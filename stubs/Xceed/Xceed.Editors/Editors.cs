@@ -57,7 +57,7 @@ namespace Xceed.Editors
 			grid.FixedHeaderRows.Add(new ColumnManagerRow());
 			grid.RowSelectorPane.Visible = false;
 			bt.Click += (s, e) => Drop();
-			grid.MouseUp += (s, e) => { if (grid.CurrentRow is Grid.DataRow r && grid.Disp().Contains(r) && e.Button == MouseButtons.Left) { SelectedIndex = r.Index; dd.Close(); } };
+			grid.MouseUp += (s, e) => { if (grid.Hit(e.Location).r is Grid.DataRow r && e.Button == MouseButtons.Left) { SelectedIndex = r.Index; dd.Close(); } };
 		}
 
 		public object DataSource { get => grid.DataSource; set { grid.DataSource = value; SelectedIndex = -1; } }
@@ -108,6 +108,11 @@ namespace Xceed.Editors
 		{
 			base.OnPaint(e);
 			ControlPaint.DrawBorder(e.Graphics, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid);
+		}
+		protected override void Dispose(bool disposing)
+		{
+			if (disposing) { dd?.Dispose(); grid.Dispose(); }
+			base.Dispose(disposing);
 		}
 	}
 }

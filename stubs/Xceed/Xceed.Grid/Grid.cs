@@ -349,7 +349,7 @@ namespace Xceed.Grid
 
 		public GridControl()
 		{
-			SetStyle(ControlStyles.UserPaint | ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.Selectable, true);
+			SetStyle(ControlStyles.UserPaint | ControlStyles.AllPaintingInWmPaint | ControlStyles.ResizeRedraw | ControlStyles.Selectable, true);
 			root.grid = this;
 			Columns = new ColumnList(this); SortedColumns = new SortedColumnList(this); DataRows = new DataRowList(this);
 			FixedHeaderRows = new RowList(this, null); FixedFooterRows = new RowList(this, null); FooterRows = new RowList(this, null);
@@ -619,7 +619,7 @@ namespace Xceed.Grid
 			foreach (var r in FixedFooterRows.Where(r => r.Visible)) { yield return (r, y); y += r.Height; }
 		}
 
-		(Row r, Column c, Rectangle rc) Hit(Point p)
+		internal (Row r, Column c, Rectangle rc) Hit(Point p)
 		{
 			var R = Inner;
 			foreach (var (r, y) in Shown().Reverse())
