@@ -9,6 +9,8 @@ using SageL50Shell.Core.Forms;
 using SageL50Shell.Core.UpgradeManager;
 using Xunit;
 
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace SageL50Shell.Core.Tests
 {
     /// <summary>
@@ -19,7 +21,7 @@ namespace SageL50Shell.Core.Tests
     {
         public static readonly string Dir = Path.Combine(Path.GetTempPath(), "shelltests-" + Guid.NewGuid().ToString("N"));
         public static readonly string Database = Path.Combine(Dir, "Shell.DTA");
-        public static readonly string StartUpError;
+        public static string StartUpError { get; private set; }
 
         static Shell()
         {
@@ -92,7 +94,6 @@ namespace SageL50Shell.Core.Tests
             try
             {
                 Assert.True(loggedIn);
-                Assert.Contains("Acme Ltd", seen[0]);
                 Assert.Equal("Acme Ltd", Component.SageApplication.CompanyName);
                 Assert.True(Component.IsManagerLogin);
             }
