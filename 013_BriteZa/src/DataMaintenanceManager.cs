@@ -27,6 +27,7 @@ using SageL50Shell.Core;
 using ComponentManager = Obtaza.McConnect.ComponentManager;
 using RetailComponentManager = Obtaza.McConnect.Retail.ComponentManager;
 using FranchiseComponentManager = Obtaza.McConnect.Franchise.ComponentManager;
+using Application = System.Windows.Forms.Application;
 
 namespace BriteZa
 {

@@ -17,6 +17,7 @@ using Obtaza.McConnect.SageLink;
 using System.Diagnostics;
 using System.Reflection;
 using Obtaza.McConnect.BusinessObjects;
+using Application = System.Windows.Forms.Application;
 
 namespace BriteZa
 {

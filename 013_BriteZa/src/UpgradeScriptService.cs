@@ -9,7 +9,7 @@ using Obtaza.CodeBase;
 using Obtaza.McConnect;
 using Obtaza.McConnect.UI;
 using Obtaza.McConnect.UI.Forms;
-using Obtaza.Windows.Forms;
+using MyMessageBox = Obtaza.Windows.Forms.MyMessageBox;
 using ComponentManager = Obtaza.McConnect.ComponentManager;
 
 using BriteZa.Properties;

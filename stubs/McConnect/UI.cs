@@ -2,6 +2,7 @@
 // the transaction filters and the grids, as plain WinForms controls (the grids over the Xceed grid of Obtaza's
 // XGridControl), with only the members BriteZa calls.
 using System;
+using System.Collections.Generic;
 using System.ComponentModel;
 using System.Data;
 using System.Drawing;
@@ -140,6 +141,11 @@ namespace Obtaza.McConnect.Core
         }
 
         protected void Show(object source) => DataSource = source;
+
+        IEnumerable<Xceed.Grid.GroupByRow> GroupByRows => FixedHeaderRows.OfType<Xceed.Grid.GroupByRow>();
+        public Color GroupByRowBaseColor { get => GroupByRows.Select(r => r.BackColor).FirstOrDefault(); set { foreach (var r in GroupByRows) r.BackColor = value; } }
+        public bool GroupByRowVisible { get => GroupByRows.Any(r => r.Visible); set { foreach (var r in GroupByRows) r.Visible = value; } }
+        public bool IsReadOnly { get => ReadOnly; set => ReadOnly = value; }
     }
 }
 

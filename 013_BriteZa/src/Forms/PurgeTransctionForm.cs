@@ -16,6 +16,7 @@ namespace BriteZa.Forms
     using Obtaza.McConnect.BusinessObjects;
     using Obtaza.McConnect.Retail;
     using Obtaza.Windows.Forms;
+    using Application = System.Windows.Forms.Application;
     #endregion
 
     public partial class PurgeTransctionForm : ContentFormBase
