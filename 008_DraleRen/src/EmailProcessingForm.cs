@@ -37,7 +37,7 @@ namespace DraleRen
             this.toolStrip1.Items.Add("Select All", null, (s, e) => emailGrid1.SelectAll());
             this.toolStrip1.Items.Add("Deselect All", null, (s, e) => emailGrid1.DeselectAll());
             this.toolStrip1.Items.Add("Invert Selection", null, (s, e) => emailGrid1.InvertSelection());
-            this.toolStrip1.Items.Add("Export", null, (s, e) => XLExporter.ExportGrid(emailGrid1, "EMails"));
+            this.toolStrip1.Items.Add("Export", null, this.toolExport_Click);
             this.emailGrid1.Dock = DockStyle.Fill;
             this.progressBar1.Dock = DockStyle.Bottom;
             this.closeButton.Anchor = AnchorStyles.Top | AnchorStyles.Right;
@@ -45,9 +45,9 @@ namespace DraleRen
             this.closeButton.Location = new System.Drawing.Point(604, 5);
             this.closeButton.Size = new System.Drawing.Size(75, 23);
             this.closeButton.Text = "Close";
-            this.panelControl1.Controls.Add(this.closeButton);
             this.panelControl1.Dock = DockStyle.Bottom;
             this.panelControl1.Size = new System.Drawing.Size(684, 33);
+            this.panelControl1.Controls.Add(this.closeButton);
             this.ClientSize = new System.Drawing.Size(684, 420);
             this.Controls.Add(this.emailGrid1);
             this.Controls.Add(this.progressBar1);
@@ -97,6 +97,18 @@ namespace DraleRen
             finally
             {
                 CursorDefault();
+            }
+        }
+
+        private void toolExport_Click(object sender, EventArgs e)
+        {
+            try
+            {
+                XLExporter.ExportGrid(emailGrid1, "EMails");
+            }
+            catch (Exception err)
+            {
+                HandleError(err);
             }
         }
 

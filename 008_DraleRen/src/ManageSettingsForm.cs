@@ -58,10 +58,10 @@ namespace DraleRen
             this.closeButton.Location = new System.Drawing.Point(384, 5);
             this.closeButton.Size = new System.Drawing.Size(75, 23);
             this.closeButton.Text = "Cancel";
-            this.panelControl1.Controls.Add(this.closeButton);
-            this.panelControl1.Controls.Add(this.saveButton);
             this.panelControl1.Dock = DockStyle.Bottom;
             this.panelControl1.Size = new System.Drawing.Size(464, 33);
+            this.panelControl1.Controls.Add(this.closeButton);
+            this.panelControl1.Controls.Add(this.saveButton);
             this.ClientSize = new System.Drawing.Size(464, 470);
             this.Controls.Add(this.table);
             this.Controls.Add(this.panelControl1);

@@ -7,9 +7,13 @@ Public Class XGridBase
     Inherits v2.XGridBase
 
     ''' <summary>
-    ''' Binds the list with all its columns hidden, sorted by sortFieldName (none when empty).
+    ''' Binds the list with all its columns hidden under a column header row, sorted by
+    ''' sortFieldName (none when empty).
     ''' </summary>
     Public Sub InitializeGrid(ByVal dataSource As Object, ByVal sortFieldName As String)
+        If FixedHeaderRows.Count = 0 Then
+            FixedHeaderRows.Add(New Xceed.Grid.ColumnManagerRow())
+        End If
         Me.DataSource = dataSource
         HideAllColumns()
         SortedColumns.Clear()
