@@ -72,13 +72,15 @@ namespace Xceed.Editors
 		public int SelectedIndex
 		{
 			get => sel;
-			set { sel = value >= 0 && value < grid.DataRows.Count ? value : -1; tb.Text = TextOf(SelectedItem); }
+			set { sel = value >= 0 && value < grid.DataRows.Count ? value : -1; tb.Text = TextOf(Src); }
 		}
-		/// <summary>The selected item of the data source (a DataRowView for a table).</summary>
-		public object SelectedItem => sel < 0 ? null : grid.DataRows[sel].SourceObject;
+		object Src => sel < 0 ? null : grid.DataRows[sel].SourceObject;
+		/// <summary>The selected row: its values by column name, SelectedItem.Item("Rate").</summary>
+		public Row SelectedItem => sel < 0 ? null : new Row { o = Src };
+		public class Row { internal object o; public object this[string column] => Get(o, column); }
 		public object SelectedValue
 		{
-			get => Get(SelectedItem, ValueMember);
+			get => Get(Src, ValueMember);
 			set => SelectedIndex = value == null ? -1 : grid.DataRows.ToList().FindIndex(r => Convert.ToString(Get(r.SourceObject, ValueMember)) == Convert.ToString(value));
 		}
 
