@@ -426,8 +426,8 @@ Public Class EventViewerForm
                     .Columns("EventDate").Title = "Date"
                     .Columns("EventDate").FormatSpecifier = ""
                 End With
+                Me._searchModeActive = True
             End If
-            Me._searchModeActive = True
         Catch ex As Exception
             MsgBox(ex.Message, , My.Application.Info.ProductName)
         End Try

@@ -189,11 +189,11 @@ Public Class LogFileWriter
     End Sub
 
     Public Sub Initialize1(ByVal title As String, ByVal assembly As System.Reflection.Assembly) Implements ILogger.Initialize
-
+        Me.Initialize(title, New ApplicationServices.AssemblyInfo(assembly))
     End Sub
 
     Public Sub Initialize1(ByVal assembly As System.Reflection.Assembly) Implements ILogger.Initialize
-
+        Me.Initialize1("", assembly)
     End Sub
 
 

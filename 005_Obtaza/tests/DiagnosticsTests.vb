@@ -1,0 +1,107 @@
+Imports System.IO
+Imports System.Xml.Linq
+Imports Obtaza.Data.Core
+Imports Obtaza.Diagnostics
+Imports Xunit
+
+' D1-D3 against the SQL Server stand-in; the screens run under xvfb-run.
+Public Class DiagnosticsTests
+    Implements IClassFixture(Of SqlServerStandIn)
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+
+    Public Sub New(ByVal standIn As SqlServerStandIn)
+        Diagnostics.Application.DataServer = New ServerConnection With {.ConnectionString = standIn.ConnectionString}
+        Directory.CreateDirectory(_dir)
+    End Sub
+
+    Private Shared Function Today() As SysEventEntries
+        Dim events As New SysEventEntries
+        events.LoadEvents(Date.Today)
+        Return events
+    End Function
+
+    ' D1: an event logged is found again under its date and by a search on its fields.
+    <Fact>
+    Public Sub EventIsFoundByDateAndBySearch()
+        EventManager.CreateErrorEvent("D1", "Posting", "bob", "It failed", "Stack")
+        Dim dates As DataTable = New SysEventEntries().GetEventDates()
+        Assert.Contains(dates.Rows.Cast(Of DataRow), Function(r) CDate(r("EventDates")) = Date.Today)
+        Dim e As SysEventEntry = Today().Single(Function(x) x.Source = "D1")
+        Assert.Equal({"Error", "Posting", "bob", "It failed", "Stack", My.Computer.Name},
+                     {e.EventType, e.ProcessName, e.UserName, e.Description, e.TechnicalInfo, e.ComputerName})
+        Dim found As DataTable = New SysEventEntries().SearchEvents("(Source='D1' AND UserName='bob') AND (EventType ='Error')")
+        Assert.Equal(e.SysEventID, CInt(found.Rows.Cast(Of DataRow).Single()("SysEventID")))
+    End Sub
+
+    ' Search form: quotes are doubled, fields joined with AND, the ticked types with OR; the clause finds only those.
+    <Fact>
+    Public Sub SearchClauseDoublesQuotesAndKeepsTheTickedTypes()
+        EventManager.CreateWarning("O'Brien", "p", "ann", "w", "", "", "", "")
+        EventManager.CreateInfoEvent("O'Brien", "p", "ann", "i", "", "", "", "")
+        EventManager.CreateErrorEvent("O'Brien", "p", "ann", "e")
+        Using f As New EventViewerSearchForm
+            f.Show()
+            Dim c = Function(n As String) f.Controls.Find(n, True)(0)
+            DirectCast(c("chkSource"), CheckBox).Checked = True
+            c("txtSourceValue").Text = "O'Brien"
+            DirectCast(c("chkUser"), CheckBox).Checked = True
+            c("txtUserValue").Text = "ann"
+            DirectCast(c("chkInformation"), CheckBox).Checked = False
+            DirectCast(c("btnOk"), Button).PerformClick()
+            Assert.Equal("(Source='O''Brien'AND UserName='ann' ) AND (EventType ='Error' OR EventType ='Warning' )", f.SearchClause)
+            Dim found As DataTable = New SysEventEntries().SearchEvents(f.SearchClause)
+            Assert.Equal({"Error", "Warning"}, found.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("EventType"))).OrderBy(Function(t) t))
+        End Using
+    End Sub
+
+    ' D2: the viewer lists the dates and shows the first date's events; the detail form steps through them.
+    <Fact>
+    Public Sub ViewerShowsTheDayAndDetailStepsThroughIt()
+        EventManager.CreateInfoEvent("D2", "p", "ann", "one", "", "", "", "")
+        EventManager.CreateInfoEvent("D2", "p", "ann", "two", "", "", "", "")
+        Using f As New EventViewerForm
+            f.Show()
+            Dim tree As TreeView = DirectCast(f.Controls.Find("treeview", True)(0), TreeView)
+            Assert.Equal(Date.Today, CDate(tree.Nodes(0).Nodes(0).Name))
+            Dim grid As Xceed.Grid.GridControl = DirectCast(f.Controls.Find("xgrid", True)(0), Xceed.Grid.GridControl)
+            Assert.Equal(Today().Count, grid.DataRows.Count)
+        End Using
+        Using d As New ViewEventDetailForm
+            Dim events As SysEventEntries = Today()
+            d.InitializeForm(events)
+            d.Show()
+            Dim text As Control = d.Controls.Find("txtDescription", True)(0)
+            DirectCast(d.Controls.Find("btnNext", True)(0), IButtonControl).PerformClick()
+            Assert.Equal(events(1).Description, text.Text)
+            DirectCast(d.Controls.Find("btnPrevious", True)(0), IButtonControl).PerformClick()
+            Assert.Equal(events(0).Description, text.Text)
+        End Using
+    End Sub
+
+    ' D3: a log written as XML, as text and as CSV, read back.
+    <Fact>
+    Public Sub LogsAreWrittenAsXmlTextAndCsv()
+        Dim info As New ApplicationServices.AssemblyInfo(GetType(EventManager).Assembly)
+        Dim xml As New XmlLogWriter
+        xml.Initialize("Import", info)
+        xml.WriteEntry("Row {0} failed", "7", EventLogEntryType.Error)
+        xml.Close("Done")
+        Dim doc As XDocument = XDocument.Load(xml.Save(_dir, "run", True))
+        Dim entry As XElement = doc.Descendants("Entry").Single()
+        Assert.Equal({"Error", "Row 7 failed", "Done", "Import"}, {entry.@type, entry.Value, doc.Descendants("ProcessInfo").Single().@status, doc.Descendants("Title").Single().Value})
+        Assert.True(xml.HasErrorEntry)
+
+        Dim text As ILogger = New LogFileWriter
+        text.Initialize("Import", GetType(EventManager).Assembly)
+        text.WriteEntry("Row {0} failed", "7", EventLogEntryType.Warning)
+        Dim lines As String() = File.ReadAllLines(text.Save(_dir, "run", True))
+        Assert.Contains("Import", lines)
+        Assert.Contains("WARNING   : Row 7 failed", lines)
+
+        Dim csv As New CsvFileWriter
+        csv.WriteValue("a")
+        csv.WriteValue("b", True)
+        csv.Close(Path.Combine(_dir, "run.csv"))
+        Assert.Equal("a,b" & vbCrLf, File.ReadAllText(Path.Combine(_dir, "run.csv")))
+    End Sub
+End Class
