@@ -20,7 +20,7 @@ Public Class DiagnosticsTests
         Return events
     End Function
 
-    ' D1: an event logged is found again under its date and by a search on its fields.
+    ' D1: an event logged is found again under its date and by a search on its fields; a captured screen is kept.
     <Fact>
     Public Sub EventIsFoundByDateAndBySearch()
         EventManager.CreateErrorEvent("D1", "Posting", "bob", "It failed", "Stack")
@@ -31,6 +31,13 @@ Public Class DiagnosticsTests
                      {e.EventType, e.ProcessName, e.UserName, e.Description, e.TechnicalInfo, e.ComputerName})
         Dim found As DataTable = New SysEventEntries().SearchEvents("(Source='D1' AND UserName='bob') AND (EventType ='Error')")
         Assert.Equal(e.SysEventID, CInt(found.Rows.Cast(Of DataRow).Single()("SysEventID")))
+        Dim shot As SysEventEntry = EventManager.NewEvent
+        With shot
+            .EventType = EventEntryType.Warning : .Source = "D1 screen" : .UserName = "bob" : .Description = "Shot"
+            .EventDate = Date.Now : .ScreenState = New Byte() {255, 216, 1}
+        End With
+        EventManager.CreateEvent(shot)
+        Assert.Equal(New Byte() {255, 216, 1}, Today().Single(Function(x) x.Source = "D1 screen").ScreenState)
     End Sub
 
     ' Search form: quotes are doubled, fields joined with AND, the ticked types with OR; the clause finds only those.
