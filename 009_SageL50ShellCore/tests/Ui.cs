@@ -18,7 +18,7 @@ static class Ui
         var timer = new Timer { Interval = 200 };
         timer.Tick += (s, e) =>
         {
-            var top = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible);
+            var top = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible && !f.IsMdiChild);
             if (top == null) return;
             if (next < steps.Length && top.GetType().Name == steps[next].form)
             {

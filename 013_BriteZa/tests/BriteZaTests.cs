@@ -15,13 +15,16 @@ namespace BriteZa.Tests
 {
     public class StartUpTests
     {
+        static void Main(params string[] args) =>
+            typeof(Program).GetMethod("Main", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static).Invoke(null, new object[] { args });
+
         const string EngineKey = @"SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\BriteZaTestAccessEngine";
 
         [Fact]
         public void P7_WithoutTheAccessEngineStartUpOffersItsDownload()
         {
             Registry.LocalMachine.DeleteSubKey(EngineKey, false);
-            var seen = Ui.Run(() => Program.Main(new string[0]),
+            var seen = Ui.Run(() => Main(),
                 ("MessageBoxForm", f => Ui.Answer(f, DialogResult.No)),
                 ("AdvancedErrorMessageForm", f => f.Close()));
             Assert.Contains("Access Database Engine 2007", seen[0]);
@@ -35,7 +38,7 @@ namespace BriteZa.Tests
                 key.SetValue("DisplayName", "Microsoft Access database engine 2010 (English)");
             try
             {
-                var seen = Ui.Run(() => Program.Main(new[] { "compactAndRepair=1|\"\"" }),
+                var seen = Ui.Run(() => Main("compactAndRepair=1|\"\""),
                     ("MessageBoxForm", f => Ui.Answer(f, DialogResult.OK)),
                     ("CustomerCodeForm", f => f.Close()),
                     ("MessageBoxForm", f => Ui.Answer(f, DialogResult.OK)));
