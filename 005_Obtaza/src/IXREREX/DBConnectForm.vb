@@ -65,7 +65,7 @@ Public Class DBConnectForm
             ComponentManager.ConnectToDababase(Me.databasePathButtonEdit.Text, Me.passwordTextEdit.Text)
 
             ' Reached only when both opens succeed; setting DialogResult closes the modal dialog.
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Catch ex As Exception
             Me.HandleError(ex)
         Finally

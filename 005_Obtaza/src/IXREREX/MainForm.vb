@@ -141,7 +141,7 @@ Public Class MainForm
             frmConnect.InitializeForm()
 
             ' A cancelled dialog leaves the tree and the toolbar as they were.
-            If frmConnect.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If frmConnect.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
                 dbObjectTreeView1.RefreshTree()
 
@@ -214,7 +214,7 @@ Public Class MainForm
             Dim openDia As New OpenFileDialog
             openDia.Filter = "SQL Files (*.sql)|*.sql|All Files (*.*)|*.*"
 
-            If openDia.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If openDia.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
                 queryTabControl1.OpenQueryPage(openDia.FileName)
 
@@ -244,8 +244,8 @@ Public Class MainForm
 
             ' Clipboard.SetText throws on an empty string. That failure goes to HandleError like
             ' any other.
-            Windows.Forms.Clipboard.Clear()
-            Windows.Forms.Clipboard.SetText(dbObjectTreeView1.SelectedNode.Text)
+            System.Windows.Forms.Clipboard.Clear()
+            System.Windows.Forms.Clipboard.SetText(dbObjectTreeView1.SelectedNode.Text)
 
 
         Catch ex As Exception

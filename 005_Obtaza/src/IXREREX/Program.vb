@@ -5,7 +5,7 @@ Friend Module Program
     ''' The main entry point for the application.
     ''' </summary>
     <STAThread()> _
-    Private Sub Main()
+    Sub Main()
 
 
         Try

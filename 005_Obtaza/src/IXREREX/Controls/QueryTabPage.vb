@@ -88,11 +88,11 @@ Namespace Global.IXREREX.Controls
 
         ''' <summary>
         ''' The caption is reset from the viewer's path after saving, since saving may set or change
-        ''' that path.
+        ''' that path; a page never saved keeps its "Query (n)" caption.
         ''' </summary>
         Sub SaveFile()
             _queryViewer.SaveFile()
-            Me.Text = IO.Path.GetFileName(_queryViewer.FilePath)
+            If Not String.IsNullOrEmpty(_queryViewer.FilePath) Then Me.Text = IO.Path.GetFileName(_queryViewer.FilePath)
         End Sub
 
 #End Region

@@ -187,8 +187,9 @@ Public Class QueryViewer
             Dim dt As DataTable = ComponentManager.ExecuteQueryAndReturnDataTable(text)
 
             Dim grid As New ResultGrid()
-            grid.InitializeGrid()
+            ' Bound first: InitializeGrid builds the grid's "Group by Field" menu from its columns.
             grid.DataSource = dt
+            grid.InitializeGrid()
 
             Me.resultContainerPanel.Controls.Add(grid)
 
@@ -286,24 +287,12 @@ Public Class QueryViewer
         Dim fullText As String = sb.ToString()
 
         ' A "|" goes before each keyword, matched only in lower, title or upper case, and the
-        ' keyword is lowercased. Every occurrence counts, wherever it appears. Example: "SELECT a
-        ' FROM t" then "DELETE FROM t" gives "", "select a FROM t", "delete FROM t", and the empty
-        ' piece is skipped.
-        fullText = fullText.Replace("select", "|select")
-        fullText = fullText.Replace("Select", "|select")
-        fullText = fullText.Replace("SELECT", "|select")
-
-        fullText = fullText.Replace("insert", "|insert")
-        fullText = fullText.Replace("Insert", "|insert")
-        fullText = fullText.Replace("INSERT", "|insert")
-
-        fullText = fullText.Replace("update", "|update")
-        fullText = fullText.Replace("Update", "|update")
-        fullText = fullText.Replace("UPDATE", "|update")
-
-        fullText = fullText.Replace("delete", "|delete")
-        fullText = fullText.Replace("Delete", "|delete")
-        fullText = fullText.Replace("DELETE", "|delete")
+        ' keyword is lowercased. Every whole-word occurrence counts (not one inside a name such as
+        ' LastUpdate). Example: "SELECT a FROM t" then "DELETE FROM t" gives "", "select a FROM t",
+        ' "delete FROM t", and the empty piece is skipped.
+        For Each word As String In New String() {"select", "insert", "update", "delete"}
+            fullText = RegularExpressions.Regex.Replace(fullText, String.Format("\b({0}|{1}|{2})\b", word, StrConv(word, VbStrConv.ProperCase), word.ToUpper()), "|" & word)
+        Next
 
         Return fullText.Split("|"c)
     End Function
@@ -436,10 +425,13 @@ Public Class QueryViewer
             If saveFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 System.IO.File.WriteAllText(saveFileDialog.FileName, Me.memoEdit1.Text)
                 _filePath = saveFileDialog.FileName
+            Else
+                Return
             End If
         End If
 
-        ' Resetting the baseline makes IsDirty report False after saving.
+        ' Resetting the baseline makes IsDirty report False after saving; a cancelled Save As
+        ' returned above and leaves the script dirty.
         _originalQuery = Me.memoEdit1.Text
     End Sub
 

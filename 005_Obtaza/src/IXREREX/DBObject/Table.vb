@@ -96,18 +96,35 @@ Namespace Global.IXREREX.DBObject
             If Me.Fields.PrimaryKeys.Count = 0 Then
                 Return builder.ToString()
             End If
-            ' Removes the first key's "name," text so the key is left out. For example, (Id, Name)
-            ' becomes ( Name). A key in the last position has no trailing comma and stays.
-            Return builder.ToString().Replace(String.Format("{0},", Me.Fields.PrimaryKeys(0).Name), String.Empty)
+            ' Removes the first key's whole "name," list entry so the key is left out. For example,
+            ' (Id, CustomerId, Name) becomes ( CustomerId, Name). A key in the last position has no
+            ' trailing comma and stays.
+            Return RegularExpressions.Regex.Replace(builder.ToString(), String.Format("(?<=\(|, ){0},", RegularExpressions.Regex.Escape(Me.Fields.PrimaryKeys(0).Name)), String.Empty)
         End Function
 
         Public Function ScriptUpdate() As String
             Return ScriptUpdate(String.Empty)
         End Function
 
+        ''' <summary>
+        ''' Built like ScriptSelect: every field but the primary keys in the set list with its value
+        ''' left blank, and with a field name a where clause ending at "= ".
+        ''' </summary>
         Public Function ScriptUpdate(ByVal fieldName As String) As String
-            Dim script As String = String.Empty
-            Return script
+            Dim builder As New StringBuilder()
+            builder.AppendLine(String.Format("update" & vbTab & "{0}", Me.Name))
+            Dim separator As String = "set" & vbTab
+            For Each field As TableField In Me.Fields
+                If Not field.IsPrimaryKey Then
+                    builder.Append(String.Format("{0}{1} = ", separator, field.Name))
+                    separator = ", "
+                End If
+            Next
+            builder.AppendLine()
+            If Not String.IsNullOrEmpty(fieldName) Then
+                builder.AppendLine(String.Format("where" & vbTab & "{0} = ", fieldName))
+            End If
+            Return builder.ToString()
         End Function
 
 #End Region
