@@ -40,7 +40,7 @@ Partial Class ImageViewerForm
         Me.toolStretch = New System.Windows.Forms.ToolStripButton
         Me.toolFittoScreen = New System.Windows.Forms.ToolStripButton
         Me.ButtonPanel1 = New Obtaza.Windows.Forms.ButtonPanel
-        Me.ImageControl1 = New Obtaza.WinForms.ImageControl
+        Me.ImageControl1 = New Obtaza.Windows.Forms.ImageControl
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.toolStrip1.SuspendLayout()
         Me.SuspendLayout()
@@ -221,7 +221,7 @@ Partial Class ImageViewerForm
     Friend WithEvents toolActualImage As System.Windows.Forms.ToolStripButton
     Friend WithEvents toolStretch As System.Windows.Forms.ToolStripButton
     Friend WithEvents ButtonPanel1 As Obtaza.Windows.Forms.ButtonPanel
-    Friend WithEvents ImageControl1 As Obtaza.WinForms.ImageControl
+    Friend WithEvents ImageControl1 As Obtaza.Windows.Forms.ImageControl
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents toolFittoScreen As System.Windows.Forms.ToolStripButton
 End Class

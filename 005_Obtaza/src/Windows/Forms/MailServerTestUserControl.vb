@@ -34,6 +34,9 @@ Public Class MailServerTestUserControl
             svc.ServerName = txtExchange.EditValue
             svc.PortNumber = txtPortNumber.EditValue
             svc.UseNetworkCredential = chkUseNetworkCredential.Checked
+            svc.UserName = txtUserName.EditValue
+            svc.Password = txtPassword.EditValue
+            svc.DomainName = txtDomain.EditValue
             ' The combo's item order is the mapping: index 0 is "Network", index 1
             ' "SpecifiedPickupDirectory". Reordering the items changes the delivery method sent.
             svc.DeliveryMethod = cboDelivery.SelectedIndex

@@ -65,10 +65,10 @@ Public Class ManagePathForm
     End Property
     Public Property EnableLogPath() As Boolean
         Get
-            Return _enableLogPath
+            Return DefaultPathsUserControl1.EnableLogPath
         End Get
         Set(ByVal Value As Boolean)
-            _enableLogPath = Value
+            DefaultPathsUserControl1.EnableLogPath = Value
         End Set
     End Property
     ''' <summary>
