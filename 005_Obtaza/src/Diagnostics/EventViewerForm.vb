@@ -228,6 +228,8 @@ Public Class EventViewerForm
             Me.Cursor = Cursors.WaitCursor
             Dim dal As New SysEventEntries
             dal.LoadEvents(eventDate)
+            ' Mono's BindingSource keeps a position past the end of a shorter new list and throws, so start at the top.
+            BindingSource1.Position = 0
             ' Each fill binds a new SysEventEntries, replacing whatever the grid showed before,
             ' including search results.
             BindingSource1.DataSource = dal
@@ -417,6 +419,7 @@ Public Class EventViewerForm
                 Dim dt As DataTable = dalevents.SearchEvents(frm.SearchClause)
                 ' Search results can span several dates, so the date tree is hidden and the
                 ' EventDate column is widened to show the full value.
+                Me.BindingSource1.Position = 0
                 Me.BindingSource1.DataSource = dt
                 Me.SplitContainer1.Panel1Collapsed = True
 
