@@ -31,22 +31,36 @@ namespace BriteZa.Tests
             Assert.Contains("The Application cannot start!", seen[1]);
         }
 
+        /// <summary>The licence server stand-in on a free 127.0.0.1 port, PelreRex's setting pointed at it; no licence file.</summary>
         [Fact]
         public void P7_WithoutALicenceStartUpEndsAtTheLicenceCheck()
         {
+            var listener = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            listener.Start();
+            int port = ((System.Net.IPEndPoint)listener.LocalEndpoint).Port;
+            listener.Stop();
+            var server = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LicenseServer.exe"), port.ToString()) { UseShellExecute = false });
+            PelreRex.Config.BaseURLOverwrite = "http://127.0.0.1:" + port;
+            PelreRex.Config.LicenseInfoFilePath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName;
             using (var key = Registry.LocalMachine.CreateSubKey(EngineKey))
                 key.SetValue("DisplayName", "Microsoft Access database engine 2010 (English)");
             try
             {
+                System.Threading.Thread.Sleep(1000);
                 var seen = Ui.Run(() => Main("compactAndRepair=1|\"\""),
                     ("MessageBoxForm", f => Ui.Answer(f, DialogResult.OK)),
-                    ("CustomerCodeForm", f => f.Close()),
+                    ("CustomerCodeForm", f => { f.Controls.OfType<TextBox>().Single().Text = "C1001"; Ui.Answer(f, DialogResult.OK); }),
                     ("MessageBoxForm", f => Ui.Answer(f, DialogResult.OK)));
                 Assert.Contains("compact and repair completed successfully", seen[0]);
+                Assert.Contains("No License information was found on our server", seen[2]);
                 Assert.Equal(3, seen.Count);
                 Assert.False(Component.ComponentIsInitialized);
             }
-            finally { Registry.LocalMachine.DeleteSubKey(EngineKey, false); }
+            finally
+            {
+                Registry.LocalMachine.DeleteSubKey(EngineKey, false);
+                server.Kill();
+            }
         }
 
         [Fact]
