@@ -42,7 +42,7 @@ Public Class MailManager
             client.DeliveryMethod = CType(service.DeliveryMethod, SmtpDeliveryMethod)
             If client.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory Then client.PickupDirectoryLocation = service.PickUpLocation
             If service.UseNetworkCredential Then
-                client.UseDefaultCredentials = True
+                client.Credentials = CredentialCache.DefaultNetworkCredentials
             Else
                 client.Credentials = New NetworkCredential(service.UserName, service.Password, service.DomainName)
             End If

@@ -566,7 +566,7 @@ Namespace Windows.Forms
 			_message.OriginalValue = _message.CurrentValue
 			_message.MaxLength = 255
 
-			_recordTimeStamp.CurrentValue = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")
+			_recordTimeStamp.CurrentValue = DateTime.Now
 			_recordTimeStamp.OriginalValue = _recordTimeStamp.CurrentValue
 			_recordTimeStamp.Nullable = False
 		End Sub
@@ -614,7 +614,7 @@ Namespace Windows.Forms
 			cmd.Parameters(FIELD_MESSAGE).Value = _message.CurrentValue
 
 			cmd.Parameters.Add(FIELD_RECORDTIMESTAMP, SqlDbType.DateTime)
-			cmd.Parameters(FIELD_RECORDTIMESTAMP).Value = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")
+			cmd.Parameters(FIELD_RECORDTIMESTAMP).Value = DateTime.Now
 
 			' The name "ReturnValue" must stay in step with the lookup in Update, which reads the
 			' new key from it.
