@@ -44,6 +44,7 @@ Public Class ActiveUserListControl
                 If sysLogin.LoggedIn Then
                     If Windows.Forms.MyMessageBox.IsConfirmed("Are you sure you want to log out this account?") = True Then
                         sysLogin.ModifiedBy = SecurityManager.LoginName
+                        sysLogin.LogOutUser()
                         Windows.Forms.MyMessageBox.Show("User is now logged out of the application")
                     Else
                         ' Cancelling skips the refresh below; Finally still restores the cursor.

@@ -77,7 +77,7 @@ Public Class LoggedInUsersForm
                 btnLogout.Enabled = False
             Else
                 ' An administrator may not log out the account they are signed in as.
-                If login.LoginName = My.User.Name Then
+                If login.LoginName = SecurityManager.LoginName Then
                     btnLogout.Enabled = False
                 Else
                     btnLogout.Enabled = True

@@ -493,7 +493,7 @@ Namespace Security
       _webUrl.OriginalValue = _webUrl.CurrentValue
       _webUrl.MaxLength = 50
 
-      _recordTimeStamp.CurrentValue = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")
+      _recordTimeStamp.CurrentValue = DateTime.Now
       _recordTimeStamp.OriginalValue = _recordTimeStamp.CurrentValue
       _recordTimeStamp.Nullable = False
 
@@ -549,7 +549,7 @@ Namespace Security
       cmd.Parameters.Item(FIELD_WEBURL).Value = _webUrl.CurrentValue
 
       cmd.Parameters.Add(FIELD_RECORDTIMESTAMP, SqlDbType.DateTime)
-      cmd.Parameters.Item(FIELD_RECORDTIMESTAMP).Value = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")
+      cmd.Parameters.Item(FIELD_RECORDTIMESTAMP).Value = DateTime.Now
 
       cmd.Parameters.Add("ReturnValue", SqlDbType.Int)
       cmd.Parameters.Item("ReturnValue").Direction = ParameterDirection.ReturnValue

@@ -99,8 +99,9 @@ Public Class BaseForm
 
     Private Function ValidateControls(ByVal parent As Control, ByVal provider As ErrorProvider) As Boolean
         Dim isValid As Boolean = True
-        For Each ctl As Control In parent.Controls
-            If provider.GetError(ctl) <> String.Empty Then
+        ' A copy of the list, and no tab pages: Mono's GetError adds the provider's icon control to the parent.
+        For Each ctl As Control In parent.Controls.Cast(Of Control)().ToArray()
+            If TypeOf ctl IsNot TabPage AndAlso provider.GetError(ctl) <> String.Empty Then
                 Dim args As New InvalidControlEventArgs(ctl)
                 ProcessInvalidControl(Me, args)
                 If Not args.Ignore Then isValid = False
