@@ -21,10 +21,10 @@ Public Class DialogTests
         Return CType(CObj(parent.Controls.Find(name, True)(0)), T)
     End Function
 
-    ' Runs body while a timer acts on the windows it opens: a window whose type is the next step's gets that step;
-    ' message boxes (forms under Mono) are answered Yes and their texts kept.
+    ' Runs body while a timer acts on the windows it opens: a window whose type is the next step's gets that step,
+    ' posted, so that a window it opens is the next step's; message boxes (forms under Mono) are answered Yes and their texts kept.
     Private Shared Function Driving(ByVal body As Action, ByVal ParamArray steps() As (Name As String, Act As Action(Of Form))) As List(Of String)
-        Dim texts As New List(Of String), n As Integer = 0
+        Dim texts As New List(Of String), n As Integer = 0, failure As Exception = Nothing
         Using t As New Timer With {.Interval = 100}
             AddHandler t.Tick, Sub()
                                    For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
@@ -32,18 +32,31 @@ Public Class DialogTests
                                        If m IsNot Nothing AndAlso f.Visible Then
                                            texts.Add(CStr(m.GetValue(f))) : f.DialogResult = DialogResult.Yes
                                        ElseIf n < steps.Length AndAlso f.Visible AndAlso f.GetType().Name = steps(n).Name Then
-                                           n += 1 : steps(n - 1).Act(f)
+                                           Dim act As Action(Of Form) = steps(n).Act : n += 1
+                                           f.BeginInvoke(New Action(Sub()
+                                                                        Try
+                                                                            act(f)
+                                                                        Catch ex As Exception
+                                                                            failure = ex : f.Close()
+                                                                        End Try
+                                                                    End Sub))
                                        End If
                                    Next
                                End Sub
             t.Start()
             body()
         End Using
+        If failure IsNot Nothing Then Throw failure
         Return texts
     End Function
 
+    ' Raises what Windows would: a key press, or the activation a window manager gives (bare Xvfb has none).
     Private Shared Sub Key(ByVal c As Control, ByVal k As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    Private Shared Sub Activate(ByVal f As Form)
+        GetType(Form).GetMethod("OnActivated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {EventArgs.Empty})
     End Sub
 
     Private Shared Function FreePort() As Integer
@@ -133,5 +146,121 @@ Public Class DialogTests
             Assert.Equal("W2 import", grid.DataRows.Cast(Of Xceed.Grid.DataRow).Single(Function(r) CInt(r.Cells("SysProgramID").Value) = p.SysProgramID).Cells("SysProgramName").Value)
             Assert.Equal(9, grid.Columns.Cast(Of Xceed.Grid.Column).Count(Function(c) c.Visible))
         End Using
+    End Sub
+    ' W3: a blank note is refused, a written one accepted; an image is zoomed, rotated and fitted; a list item is picked.
+    <Fact>
+    Public Sub W3_NotesImageViewerAndListSelection()
+        Using f As New NotesForm
+            f.Show()
+            Dim texts As List(Of String) = Driving(Sub() C(Of IButtonControl)(f, "ButtonOk").PerformClick())
+            Assert.Equal({"Please enter a note, blank entry is not allowed for this operation", "None"}, {texts.Single(), f.DialogResult.ToString()})
+            f.Notes = "Left the company"
+            C(Of IButtonControl)(f, "ButtonOk").PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+
+        Dim file As String = Path.Combine(_dir, "w3.png")
+        Using b As New Bitmap(400, 100)
+            b.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        Using f As New ImageViewerForm
+            f.InitializeForm(file)
+            f.Show()
+            Dim img As ImageControl = C(Of ImageControl)(f, "ImageControl1")
+            Dim tools As ToolStripItemCollection = C(Of ToolStrip)(f, "toolStrip1").Items
+            tools("toolZoomIn").PerformClick()
+            Assert.Equal(1.25, img.ZoomFactor)
+            tools("toolRotateRight").PerformClick()
+            Assert.Equal(New Size(100, 400), img.Image.Size)
+            tools("toolFittoScreen").PerformClick()
+            Assert.Equal(img.ClientSize.Height / 400, img.ZoomFactor)
+        End Using
+
+        Using f As New ListSelectionForm
+            f.AvailableList = New Obtaza.CodeBase.ListItemCollection From {New Obtaza.CodeBase.ListItem("Admins", "1"), New Obtaza.CodeBase.ListItem("Clerks", "2")}
+            f.InitializeForm()
+            f.Show()
+            C(Of ListBox)(f, "AvailableListBox").SelectedIndex = 1
+            C(Of IButtonControl)(f, "btnAdd").PerformClick()
+            C(Of IButtonControl)(f, "btnSave").PerformClick()
+            Assert.Equal({"Clerks"}, f.SelectedList.Cast(Of Obtaza.CodeBase.ListItem).Select(Function(i) i.ItemText))
+            Assert.Equal({"Admins"}, f.AvailableList.Cast(Of Obtaza.CodeBase.ListItem).Select(Function(i) i.ItemText))
+            Assert.False(f.DialogCancelled)
+        End Using
+    End Sub
+    ' A job of three steps as a caller hands it to ProgressGrid: the first succeeds, the second fails, the third warns.
+    Private Class ImportJob
+        Implements ISupportProgress
+        Public Event ProcessStart(ByVal sender As Object, ByVal e As EventArgs) Implements ISupportProgress.ProcessStart
+        Public Event ProcessEnd(ByVal sender As Object, ByVal e As EventArgs) Implements ISupportProgress.ProcessEnd
+        Public Event StepStart(ByVal sender As Object, ByVal e As StepStartEventArgs) Implements ISupportProgress.StepStart
+        Public Event StepProgress(ByVal sender As Object, ByVal e As StepProgressEventArgs) Implements ISupportProgress.StepProgress
+        Public Event StepEnd(ByVal sender As Object, ByVal e As StepEndEventArgs) Implements ISupportProgress.StepEnd
+        Public Event StepError(ByVal sender As Object, ByVal e As StepErrorEventArgs) Implements ISupportProgress.StepError
+        Public Event StepWarning(ByVal sender As Object, ByVal e As StepWarningEventArgs) Implements ISupportProgress.StepWarning
+        Public Function GetTitle() As String Implements ISupportProgress.GetTitle
+            Return "Import"
+        End Function
+        Public Function GetDescription() As String Implements ISupportProgress.GetDescription
+            Return "Imports the day's invoices"
+        End Function
+        Public Function GetDataSource() As Object Implements ISupportProgress.GetDataSource
+            Dim t As New DataTable
+            t.Columns.Add("Invoice")
+            t.Rows.Add("INV1") : t.Rows.Add("INV2")
+            Return t
+        End Function
+        Public Sub Run()
+            RaiseEvent ProcessStart(Me, EventArgs.Empty)
+            Dim first As New StepStartEventArgs(0, "Read file")
+            RaiseEvent StepStart(Me, first)
+            RaiseEvent StepProgress(Me, New StepProgressEventArgs(first, 5, 10))
+            RaiseEvent StepEnd(Me, New StepEndEventArgs(0, True, False))
+            RaiseEvent StepStart(Me, New StepStartEventArgs(1, "Post"))
+            RaiseEvent StepError(Me, New StepErrorEventArgs(1, "Post failed", "Account 4000 is closed"))
+            RaiseEvent StepEnd(Me, New StepEndEventArgs(1, False, False))
+            RaiseEvent StepStart(Me, New StepStartEventArgs(2, "Archive"))
+            RaiseEvent StepWarning(Me, New StepWarningEventArgs(2, "Archive folder nearly full", ""))
+            RaiseEvent StepEnd(Me, New StepEndEventArgs(2, True, True))
+            RaiseEvent ProcessEnd(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+    ' W4: the progress form runs its work when opened; the progress grid follows a job's steps and saves the text report.
+    <Fact>
+    Public Sub W4_ProgressFormAndProgressGridWithReport()
+        Using f As New ProgressForm
+            AddHandler f.OnFormOpened, Sub(s, e)
+                                           f.InitProgressBar(3)
+                                           For i As Integer = 1 To 3
+                                               f.IncrementProgress()
+                                           Next
+                                           e.ReturnedDialogResult = If(f.ProgressValue = 3, DialogResult.OK, DialogResult.Abort)
+                                       End Sub
+            Dim result As DialogResult
+            Driving(Sub() result = f.ShowDialog(), ("ProgressForm", AddressOf Activate))
+            Assert.Equal(DialogResult.OK, result)
+        End Using
+
+        Dim job As New ImportJob, report As String = Path.Combine(_dir, "w4.txt")
+        Using g As New ProgressGrid(job)
+            job.Run()
+            Assert.Equal({"3", "1", "1", "1"}, {"lblTotalCount", "lblSuccessCount", "lblErrorCount", "lblWarningCount"}.Select(Function(n) C(Of Label)(g, n).Text))
+            Driving(Sub() C(Of IButtonControl)(g, "btnSaveReport").PerformClick(),
+                    ("DialogForm", Sub(d)
+                                       d.Controls.OfType(Of ComboBox).Where(Function(b) b.GetType() Is GetType(ComboBox)).OrderBy(Function(b) b.Top).First().Text = report
+                                       d.Controls.OfType(Of System.Windows.Forms.Button).Single(Function(b) b.Text = "Save").PerformClick()
+                                   End Sub))
+            Dim shown As Integer
+            Driving(Sub() C(Of IButtonControl)(g, "btnViewData").PerformClick(),
+                    ("DataViewerForm", Sub(d)
+                                           shown = C(Of XGridControl)(d, "xgrid").DataRows.Count
+                                           d.Close()
+                                       End Sub))
+            Assert.Equal(2, shown)
+        End Using
+        Dim lines As String() = File.ReadAllLines(report)
+        Assert.Equal({"Import", "Total:3", "Error:1", "Success:1", "Warning:1"}, {lines(0), lines(2), lines(3), lines(4), lines(5)})
+        Assert.Equal({"Read file: 5 of 10", "Success", "", "Post failed", "Error", "Account 4000 is closed", "Archive folder nearly full", "Warning"}, {lines(7), lines(8), lines(9), lines(11), lines(12), lines(13), lines(15), lines(16)})
     End Sub
 End Class

@@ -9,6 +9,7 @@ Public Class DataViewerForm
 
     Public Sub New()
         xgrid = New XGrid.XGridControl
+        xgrid.Name = "xgrid"
         xgrid.Dock = DockStyle.Fill
         xgrid.ReadOnly = True
         Me.ClientSize = New Size(600, 400)
