@@ -50,13 +50,9 @@ Public Class DialogTests
         Return texts
     End Function
 
-    ' Raises what Windows would: a key press, or the activation a window manager gives (bare Xvfb has none).
-    Private Shared Sub Key(ByVal c As Control, ByVal k As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {New KeyEventArgs(k)})
-    End Sub
-
-    Private Shared Sub Activate(ByVal f As Form)
-        GetType(Form).GetMethod("OnActivated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {EventArgs.Empty})
+    ' Raises what Windows would (a key press, a box left, the activation a window manager gives: bare Xvfb has none).
+    Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
+        c.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
     End Sub
 
     Private Shared Function FreePort() As Integer
@@ -127,10 +123,10 @@ Public Class DialogTests
             Assert.Equal({"Name", "Town"}, grid.DataRows.Cast(Of Xceed.Grid.DataRow).Select(Function(r) CStr(r.Cells("FieldName").Value)))
             Dim row As Xceed.Grid.DataRow = grid.DataRows(1)
             grid.CurrentRow = row
-            Key(grid, Keys.Right) : Key(grid, Keys.F2)
+            Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Right)) : Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.F2))
             Dim editor As TextBox = grid.Controls.OfType(Of TextBox)().Single()
             editor.Text = "City"
-            Key(editor, Keys.Enter) : Key(grid, Keys.Enter)
+            Raise(editor, "OnKeyDown", New KeyEventArgs(Keys.Enter)) : Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         End Using
         Dim saved As New FieldSettings
         saved.Load("W2Customer")
@@ -238,7 +234,7 @@ Public Class DialogTests
                                            e.ReturnedDialogResult = If(f.ProgressValue = 3, DialogResult.OK, DialogResult.Abort)
                                        End Sub
             Dim result As DialogResult
-            Driving(Sub() result = f.ShowDialog(), ("ProgressForm", AddressOf Activate))
+            Driving(Sub() result = f.ShowDialog(), ("ProgressForm", Sub(p) Raise(p, "OnActivated", EventArgs.Empty)))
             Assert.Equal(DialogResult.OK, result)
         End Using
 
@@ -262,5 +258,147 @@ Public Class DialogTests
         Dim lines As String() = File.ReadAllLines(report)
         Assert.Equal({"Import", "Total:3", "Error:1", "Success:1", "Warning:1"}, {lines(0), lines(2), lines(3), lines(4), lines(5)})
         Assert.Equal({"Read file: 5 of 10", "Success", "", "Post failed", "Error", "Account 4000 is closed", "Archive folder nearly full", "Warning"}, {lines(7), lines(8), lines(9), lines(11), lines(12), lines(13), lines(15), lines(16)})
+    End Sub
+    Private Shared Function NewQueryBuilder() As QueryBuilder
+        Dim q As New QueryBuilder
+        q.QueryFields = New QueryFieldsCollection From {New QueryField("Name", "Customer", GetType(String)), New QueryField("Amount", "Amount", GetType(Decimal)),
+                                                        New QueryField("Posted", "Posted", GetType(Date)), New QueryField("Paid", "Paid", GetType(Boolean))}
+        q.InitializeForm()
+        q.Show()
+        Return q
+    End Function
+
+    ' One criterion as a user enters it: field, operator, then each value typed and left with Tab.
+    Private Shared Sub Criterion(ByVal q As QueryBuilder, ByVal field As Integer, ByVal op As String, ByVal ParamArray values() As String)
+        C(Of ComboBox)(q, "cboFields").SelectedIndex = field
+        Dim ops As ComboBox = C(Of ComboBox)(q, "cboOperator")
+        ops.SelectedIndex = ops.FindStringExact(op)
+        For i As Integer = 0 To values.Length - 1
+            Dim box As ComboBox = C(Of ComboBox)(q, "cboValue" & (i + 1))
+            box.Focus()
+            box.Text = values(i)
+            q.SelectNextControl(box, True, True, True, True)
+        Next
+    End Sub
+
+    ' W5: criteria joined with AND and a sort give the WHERE and ORDER BY clauses.
+    <Fact>
+    Public Sub W5_QueryBuilderGivesWhereAndOrderBy()
+        Using q As QueryBuilder = NewQueryBuilder()
+            Criterion(q, 0, "LIKE", "A%")
+            C(Of IButtonControl)(q, "btnAND").PerformClick()
+            Criterion(q, 1, "BETWEEN", "5", "10")
+            C(Of ComboBox)(q, "cboOrderFields").SelectedIndex = 0
+            C(Of ComboBox)(q, "cboSortType").SelectedIndex = 1
+            Raise(C(Of ComboBox)(q, "cboSortType"), "OnValidated", EventArgs.Empty)
+            C(Of IButtonControl)(q, "btnOK").PerformClick()
+            Assert.Equal({"WHERE (Name LIKE 'A%') AND (Amount BETWEEN 5 AND 10)", "ORDER BY Name DESC", "(Customer LIKE A%) AND (Amount BETWEEN (5 AND 10))"}, {q.WhereClause, q.OrderClause, q.DisplayCriteria})
+            Assert.True(q.HasFilter)
+        End Using
+    End Sub
+
+    ' Values are written by type (text quoted with quotes doubled, dates as yyyy-MM-dd, booleans 1/0, numbers bare) and each criterion keeps its own.
+    <Fact>
+    Public Sub QueryValuesAreWrittenByTypeAndKeptPerCriterion()
+        Using q As QueryBuilder = NewQueryBuilder()
+            Criterion(q, 0, "=", "O'Brien")
+            C(Of IButtonControl)(q, "btnOR").PerformClick()
+            Criterion(q, 2, ">", "2024-03-01")
+            C(Of IButtonControl)(q, "btnAND").PerformClick()
+            Criterion(q, 3, "=", "False")
+            C(Of IButtonControl)(q, "btnAND").PerformClick()
+            Criterion(q, 1, "BETWEEN", "1", "3")
+            C(Of IButtonControl)(q, "btnAND").PerformClick()
+            Criterion(q, 1, ">", "5")
+            C(Of IButtonControl)(q, "btnAND").PerformClick()
+            Criterion(q, 1, "<", "10")
+            Assert.Equal("WHERE (Name = 'O''Brien') OR (Posted > '2024-03-01') AND (Paid = 0) AND (Amount BETWEEN 1 AND 3) AND (Amount > 5) AND (Amount < 10)", q.WhereClause)
+        End Using
+    End Sub
+
+    ' Clear drops the criteria; OK without any gives WHERE 1=1 and no filter.
+    <Fact>
+    Public Sub QueryWithoutCriteriaSelectsAll()
+        Using q As QueryBuilder = NewQueryBuilder()
+            Criterion(q, 0, "=", "Ann")
+            C(Of IButtonControl)(q, "btnClear").PerformClick()
+            C(Of IButtonControl)(q, "btnOK").PerformClick()
+            Assert.Equal({"WHERE 1=1", "", "False"}, {q.WhereClause, q.OrderClause, q.HasFilter.ToString()})
+        End Using
+    End Sub
+
+    ' W6: a grid's columns hidden and shown, the sum row, Ctrl+F find, export to Excel XML and PDF.
+    <Fact>
+    Public Sub W6_GridColumnsSumsFindAndExport()
+        Dim t As New DataTable
+        t.Columns.Add("Name") : t.Columns.Add("Town") : t.Columns.Add("Amount", GetType(Decimal))
+        t.Rows.Add("Ann", "Leeds", 10.5D) : t.Rows.Add("Bob", "York", 2D) : t.Rows.Add("Cy", "Hull", 7.25D)
+        Using f As New Form With {.Text = "W6"}, grid As New XGridControl With {.Dock = DockStyle.Fill}
+            f.Controls.Add(grid)
+            grid.DataSource = t
+            f.Show()
+            grid.HideColumn("Town")
+            grid.ShowColumn("Amount", 1, "Total")
+            Assert.Equal({"Name", "Total"}, grid.Columns.Cast(Of Xceed.Grid.Column).Where(Function(c) c.Visible).OrderBy(Function(c) c.VisibleIndex).Select(Function(c) c.Title))
+            grid.SummaryRow = True
+            Assert.Equal(19.75D, grid.FixedFooterRows.OfType(Of Xceed.Grid.SummaryRow).Single().Cells("Amount").Value)
+
+            Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.F))
+            Using find As FindForm = System.Windows.Forms.Application.OpenForms.OfType(Of FindForm).Single()
+                C(Of ComboBox)(find, "cboColumns").SelectedItem = "Name"
+                C(Of TextBox)(find, "txtFindWhat").Text = "bob"
+                Raise(C(Of TextBox)(find, "txtFindWhat"), "OnValidating", New ComponentModel.CancelEventArgs())
+                C(Of IButtonControl)(find, "btnFind").PerformClick()
+                Assert.Same(grid.DataRows(1), grid.SelectedRows(0))
+            End Using
+
+            ' Each export is then handed to the desktop to open, which Mono refuses here (no file association).
+            Assert.Throws(Of ComponentModel.Win32Exception)(Sub() grid.ExportToExcel(_dir))
+            Assert.Throws(Of ComponentModel.Win32Exception)(Sub() grid.ExportToPdf(_dir))
+            Dim xml As String = File.ReadAllText(Directory.GetFiles(_dir, "*.xml").Single())
+            Assert.Contains("<Data ss:Type=""String"">Bob</Data>", xml)
+            Assert.DoesNotContain("York", xml)
+            Assert.StartsWith("%PDF", File.ReadAllText(Directory.GetFiles(_dir, "*.pdf").Single()))
+        End Using
+    End Sub
+
+    ' The Log folder's Enable flag reaches the paths control: with it off a missing log folder passes, a missing import folder does not.
+    <Fact>
+    Public Sub PathsAreCheckedOnlyWhereEnabled()
+        Using f As New ManagePathForm
+            For Each p As String In {"ImportPath", "ExportPath", "ReportPath", "ArchivePath", "OutputPath", "ErrorPath"}
+                GetType(ManagePathForm).GetProperty(p).SetValue(f, _dir)
+            Next
+            f.LogPath = Path.Combine(_dir, "nolog")
+            f.EnableLogPath = False
+            f.Show()
+            Assert.Empty(Driving(Sub() C(Of IButtonControl)(f, "btnOK").PerformClick()))
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+        Using f As New ManagePathForm
+            f.ImportPath = Path.Combine(_dir, "missing")
+            f.Show()
+            Assert.Equal({String.Format("Folder {0} does not exist.", f.ImportPath)}, Driving(Sub() C(Of IButtonControl)(f, "btnOK").PerformClick()))
+            Assert.True(f.Visible)
+        End Using
+    End Sub
+
+    ' A pickup-folder service sends through the folder, to each address of To and Cc.
+    <Fact>
+    Public Sub TestMailToPickupFolderKeepsAddresses()
+        Using t As New MailServerTestForm
+            t.InitializeForm(New MailService)
+            t.Show()
+            C(Of ComboBox)(t, "cboDelivery").SelectedIndex = 1
+            C(Of Control)(t, "txtPickupLocation").Text = _dir
+            C(Of Control)(t, "txtFrom").Text = "from@example.test"
+            C(Of Control)(t, "txtTo").Text = "a@example.test; b@example.test"
+            C(Of Control)(t, "txtCc").Text = "c@example.test"
+            C(Of Control)(t, "txtSubject").Text = "Pickup"
+            Assert.StartsWith("Message successfully created", Driving(Sub() C(Of IButtonControl)(t, "btnSend").PerformClick()).Single())
+        End Using
+        Dim mail As String = File.ReadAllText(Directory.GetFiles(_dir, "*.eml").Single())
+        Assert.Contains("To: a@example.test, b@example.test", mail)
+        Assert.Contains("Cc: c@example.test", mail)
     End Sub
 End Class
