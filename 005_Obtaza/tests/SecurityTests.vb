@@ -8,7 +8,7 @@ Imports Xunit
 
 ' Jobs S1-S9 of the security part against the SQL Server stand-in, logged in as the built-in admin; screens under xvfb-run -a.
 Public Class SecurityTests
-    Implements IClassFixture(Of SqlServerStandIn)
+    Implements IClassFixture(Of SqlServerStandIn), IDisposable
     Private Shared _n As Integer
     Private ReadOnly _sm As New SecurityManager
 
@@ -18,6 +18,10 @@ Public Class SecurityTests
         Obtaza.Windows.Forms.Application.DataServer = c
         Obtaza.Diagnostics.Application.DataServer = c
         Obtaza.Security.Application.SecurityToken = CType(_sm.LoginUser("admin", "admin"), SecurityToken)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        RemoveHandler System.Windows.Forms.Application.Idle, _pending
     End Sub
 
     Private Shared Function LoginOf(ByVal userId As Long) As SysLogin
@@ -35,7 +39,7 @@ Public Class SecurityTests
         Dim l As SysLogin = LoginOf(u.SysUserId)
         l.ModifiedBy = "admin"
         l.EnableAccount()
-        If pw IsNot Nothing Then l.ChangePassword(pw)
+        l.ChangePassword(pw)
         If role Then
             Dim r As UserRole = New UserRoles().AddNew()
             r.SysUserID = u.SysUserId : r.SysRoleID = 1 : r.DateAdded = Now : r.LoginName = "admin"
@@ -206,6 +210,9 @@ Public Class SecurityTests
             C(Of RadioButton)(f, "optFemale").Checked = True
             f.ValidateChildren()
             Reveal(f, "txtPinNumber").Text = "1234"
+            Dim cannotChange As CheckBox = C(Of CheckBox)(f, "chkUserCannotChangePassword")
+            Assert.False(cannotChange.Checked)
+            cannotChange.Checked = True
             Click(f, "btnSave")
             Answer(Sub(n)
                        C(Of TextBox)(n, "txtNotes").Text = "On leave"
@@ -240,6 +247,7 @@ Public Class SecurityTests
         Assert.Equal("Clerk", users(0).JobTitle)
         Assert.Equal(1, users(0).ManagerId)
         Assert.Equal("1234", LoginOf(l.SysUserID).PinNo)
+        Assert.False(LoginOf(l.SysUserID).AllowPasswordChange)
         Assert.Equal(l.SysUserID, _sm.ValidateLogin(l.LoginName, "pw2"))
     End Sub
 

@@ -123,7 +123,10 @@ Public Class ManageUserForm : Inherits BaseForm
             chkForcePasswordAtNextLogin.DataBindings.Add("Checked", _oLogin, "ChangePasswordOnNextLogon")
 
             chkUserCannotChangePassword.DataBindings.Clear()
-            chkUserCannotChangePassword.DataBindings.Add("Checked", _oLogin, "AllowPasswordChange")
+            ' The box says "cannot", the field says "allow": shown and stored inverted.
+            Dim cannotChange As Binding = chkUserCannotChangePassword.DataBindings.Add("Checked", _oLogin, "AllowPasswordChange")
+            AddHandler cannotChange.Format, Sub(s, e) e.Value = Not CBool(e.Value)
+            AddHandler cannotChange.Parse, Sub(s, e) e.Value = Not CBool(e.Value)
 
 
             'Do not allow some important system object
