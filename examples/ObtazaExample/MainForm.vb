@@ -20,6 +20,7 @@ Public Class MainForm
         Add("Security", "Logged-in users", Function() Ready(New LoggedInUsersForm, Sub(f) f.InitializeForm()))
         Add("Security", "Change my password", Function() Ready(New ChangePasswordForm, Sub(f) f.InitializeForm(identity.LoginId)))
         Add("Security", "System information", Function() Ready(New SystemInfoForm, Sub(f) f.InitializeForm(True)))
+        Add("Diagnostics", "Event viewer", Function() New Obtaza.Diagnostics.EventViewerForm)
         DialogsMenu.AddDialogs(Me)
     End Sub
 
