@@ -48,6 +48,7 @@ Module DialogsMenu
     Private Function UsersGrid() As Form
         Dim f As New Form With {.Text = "Users", .ClientSize = New Size(760, 420)}
         Dim grid As New XGridControl With {.Dock = DockStyle.Fill}
+        grid.FixedHeaderRows.Add(New Xceed.Grid.ColumnManagerRow)
         Dim bar As New ToolStrip
         For Each name As String In {"toolPrint", "toolPreview", "toolExcel", "toolPdf"}
             bar.Items.Add(New ToolStripButton With {.Name = name})

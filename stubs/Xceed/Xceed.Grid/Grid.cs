@@ -490,9 +490,10 @@ namespace Xceed.Grid
 		void BindColumns()
 		{
 			// A BindingSource given a type (as designers do) describes the items of that type; Mono's describes the type itself.
+			// A table type describes no items: its columns come with the table.
 			var t = (ds as BindingSource)?.DataSource as Type;
 			if (t != null && typeof(IList).IsAssignableFrom(t)) t = t.GetProperty("Item", new[] { typeof(int) })?.PropertyType ?? t;
-			var ps = t != null ? TypeDescriptor.GetProperties(t) : list == null ? null : ListBindingHelper.GetListItemProperties(list);
+			var ps = t != null ? (typeof(IListSource).IsAssignableFrom(t) ? null : TypeDescriptor.GetProperties(t)) : list == null ? null : ListBindingHelper.GetListItemProperties(list);
 			if (AutoCreateColumns && ps != null)
 				foreach (PropertyDescriptor p in ps)
 					if (Columns[p.Name] == null && !typeof(IBindingList).IsAssignableFrom(p.PropertyType)) { var c = new DataBoundColumn(); c.Initialize(p.Name); Columns.Add(c); }
