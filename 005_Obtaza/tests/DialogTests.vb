@@ -98,18 +98,24 @@ Public Class DialogTests
             t.Show()
             C(Of Control)(t, "txtSubject").Text = "W1 test mail"
             C(Of Control)(t, "txtMessage").Text = "Hello"
-            Dim texts As List(Of String) = Driving(Sub() C(Of IButtonControl)(t, "btnSend").PerformClick())
-            sink.Kill()
+            Dim texts As List(Of String)
+            Try
+                texts = Driving(Sub() C(Of IButtonControl)(t, "btnSend").PerformClick())
+            Finally
+                sink.Kill()
+            End Try
             Assert.StartsWith("Message successfully created", texts.Single())
             Dim received As String = sink.StandardOutput.ReadToEnd()
             Assert.Contains("Subject: W1 test mail", received)
             Assert.Contains("To: to@example.test", received)
         End Using
     End Sub
+
     ' W2: field labels of the table picked are edited in the grid and saved row by row; the programs list shows its nine columns.
     <Fact>
     Public Sub W2_FieldSettingsPerTableAndProgramsList()
         For Each fs As String() In {({"W2Customer", "Name"}), ({"W2Customer", "Town"}), ({"W2Supplier", "Code"})}
+            ' The insert sends the key its caller gives (none is a missing parameter); the table numbers its rows.
             Dim s As FieldSetting = New FieldSettings().AddNew()
             s.SysFieldSettingID = 0 : s.TableName = fs(0) : s.FieldName = fs(1) : s.UserLabel = fs(1) : s.PreferredWidth = 80
             s.Update()
@@ -143,6 +149,7 @@ Public Class DialogTests
             Assert.Equal(9, grid.Columns.Cast(Of Xceed.Grid.Column).Count(Function(c) c.Visible))
         End Using
     End Sub
+
     ' W3: a blank note is refused, a written one accepted; an image is zoomed, rotated and fitted; a list item is picked.
     <Fact>
     Public Sub W3_NotesImageViewerAndListSelection()
@@ -184,6 +191,7 @@ Public Class DialogTests
             Assert.False(f.DialogCancelled)
         End Using
     End Sub
+
     ' A job of three steps as a caller hands it to ProgressGrid: the first succeeds, the second fails, the third warns.
     Private Class ImportJob
         Implements ISupportProgress
@@ -259,6 +267,7 @@ Public Class DialogTests
         Assert.Equal({"Import", "Total:3", "Error:1", "Success:1", "Warning:1"}, {lines(0), lines(2), lines(3), lines(4), lines(5)})
         Assert.Equal({"Read file: 5 of 10", "Success", "", "Post failed", "Error", "Account 4000 is closed", "Archive folder nearly full", "Warning"}, {lines(7), lines(8), lines(9), lines(11), lines(12), lines(13), lines(15), lines(16)})
     End Sub
+
     Private Shared Function NewQueryBuilder() As QueryBuilder
         Dim q As New QueryBuilder
         q.QueryFields = New QueryFieldsCollection From {New QueryField("Name", "Customer", GetType(String)), New QueryField("Amount", "Amount", GetType(Decimal)),
@@ -366,9 +375,7 @@ Public Class DialogTests
     <Fact>
     Public Sub PathsAreCheckedOnlyWhereEnabled()
         Using f As New ManagePathForm
-            For Each p As String In {"ImportPath", "ExportPath", "ReportPath", "ArchivePath", "OutputPath", "ErrorPath"}
-                GetType(ManagePathForm).GetProperty(p).SetValue(f, _dir)
-            Next
+            f.ImportPath = _dir : f.ExportPath = _dir : f.ReportPath = _dir : f.ArchivePath = _dir : f.OutputPath = _dir : f.ErrorPath = _dir
             f.LogPath = Path.Combine(_dir, "nolog")
             f.EnableLogPath = False
             f.Show()
