@@ -2,11 +2,15 @@ Imports System.Configuration
 Imports Obtaza.Data.Core
 Imports Obtaza.Security
 
+<Assembly: System.Reflection.AssemblyProduct("ObtazaExample")>
+
 ' The host's part for the Obtaza library: its connection from App.config, the DataServer holders, the login and
 ' its token, then a window whose menu opens the library's screens.
 Module Program
     Sub Main(ByVal args As String())
         System.Windows.Forms.Application.EnableVisualStyles()
+        ' An error a screen leaves unhandled is shown, and the window stays open.
+        AddHandler System.Windows.Forms.Application.ThreadException, Sub(s, e) MessageBox.Show(e.Exception.Message, "ObtazaExample", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Dim server As New ServerConnection With {.ConnectionString = ConfigurationManager.ConnectionStrings("Obtaza").ConnectionString}
         Obtaza.Security.Application.DataServer = server
         Obtaza.Diagnostics.Application.DataServer = server
