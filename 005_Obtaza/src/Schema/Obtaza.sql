@@ -576,7 +576,8 @@ WHERE MailServiceID = @MailServiceID;
 GO
 
 -- First start: the system row, the built-in administrator (login admin, password admin: stored plain, the login
--- saves it encoded) in the built-in Administrators role, and the menu of the library's screens granted to it.
+-- saves it encoded) in the built-in Administrators role, the menu of the library's screens granted to it, and the
+-- field labels of the users list.
 INSERT INTO SysInfo (SystemId, ProductName, ProductDescription, MinorVersion, MajorVersion, BuildVersion,
   DateLastUpdated, ErrorReporting, IsOffline, InstanceCounter)
 VALUES (1, 'Obtaza', 'Obtaza security and event log', 0, 1, 0, GETDATE(), 0, 0, 0);
@@ -613,6 +614,12 @@ INSERT INTO SysMenuGroupItem (SysMenuGroupNo, SysMenuGroupItemNo, MenuName, Menu
 VALUES (2, 203, 'mnuFieldSettings', 'Field settings', 'Field labels per table', 3, 1, 0);
 INSERT INTO SysMenuGroupItem (SysMenuGroupNo, SysMenuGroupItemNo, MenuName, MenuText, ToolTipText, OrderNo, MenuLevel, ImageIndex)
 VALUES (2, 204, 'mnuPrograms', 'Scheduled programs', 'Programs run on a schedule', 4, 1, 0);
+INSERT INTO SysFieldSetting (TableName, FieldName, UserLabel, PreferredWidth, VisibleIndex, RecordTimeStamp)
+VALUES ('SysUser', 'Username', 'User name', 100, 0, GETDATE());
+INSERT INTO SysFieldSetting (TableName, FieldName, UserLabel, PreferredWidth, VisibleIndex, RecordTimeStamp)
+VALUES ('SysUser', 'FirstName', 'First name', 100, 1, GETDATE());
+INSERT INTO SysFieldSetting (TableName, FieldName, UserLabel, PreferredWidth, VisibleIndex, RecordTimeStamp)
+VALUES ('SysUser', 'LastName', 'Last name', 100, 2, GETDATE());
 INSERT INTO SysRoleMenuGroup (SysRoleId, SysMenuGroupNo, AddedBy, DateAdded)
 SELECT 1, SysMenuGroupNo, 'admin', GETDATE() FROM SysMenuGroup;
 INSERT INTO SysRoleMenuGroupItem (SysRoleId, SysMenuGroupNo, SysMenuGroupItemNo, AddedBy, DateAdded)
