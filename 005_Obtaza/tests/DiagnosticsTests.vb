@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Xml.Linq
 Imports Obtaza.Data.Core
 Imports Obtaza.Diagnostics
 Imports Xunit
