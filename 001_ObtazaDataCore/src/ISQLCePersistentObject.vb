@@ -1,8 +1,8 @@
 Imports System.Data
 
     ''' <summary>
-    ''' Same members as IPersistentObject, but declared apart, so implementing one does not
-    ''' implement the other.
+    ''' Declared apart from IPersistentObject, with the members the SQL CE classes use, so
+    ''' implementing one does not implement the other.
     ''' </summary>
     Public Interface ISQLCePersistentObject
 
