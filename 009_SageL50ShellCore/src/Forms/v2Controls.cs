@@ -4,7 +4,7 @@ using System.Windows.Forms;
 // The Obtaza.Windows.Forms.v2 controls that DatabaseBackUpForm is built with.
 namespace Obtaza.Windows.Forms.v2.Controls
 {
-    public enum BrowseButtonEditTypeEnum { FolderBrowserDialog, OpenFileDialog }
+    public enum BrowseButtonEditTypeEnum { FolderBrowserDialog }
 
     public class BrowseButtonEditEventArgs : EventArgs
     {
@@ -14,7 +14,7 @@ namespace Obtaza.Windows.Forms.v2.Controls
     public delegate void DialogFormClosedEventHandler(object sender, BrowseButtonEditEventArgs e);
 
     /// <summary>
-    /// Button edit whose button opens a folder or file dialog; the chosen path becomes its text.
+    /// Button edit whose button opens a folder dialog (the only DialogType used); the chosen path becomes its text.
     /// </summary>
     public class BrowseButtonEdit : DevExpress.XtraEditors.ButtonEdit
     {
@@ -33,16 +33,8 @@ namespace Obtaza.Windows.Forms.v2.Controls
         public void Browse()
         {
             DialogResult result;
-            if (DialogType == BrowseButtonEditTypeEnum.FolderBrowserDialog)
-            {
-                using (FolderBrowserDialog d = new FolderBrowserDialog { Description = DialogDescription, RootFolder = DialogRootFolder, ShowNewFolderButton = DialogShowNewFolderButton, SelectedPath = Text })
-                    if ((result = d.ShowDialog(this)) == DialogResult.OK) Text = d.SelectedPath;
-            }
-            else
-            {
-                using (OpenFileDialog d = new OpenFileDialog { Title = DialogDescription, Filter = DialogFilter, FileName = Text })
-                    if ((result = d.ShowDialog(this)) == DialogResult.OK) Text = d.FileName;
-            }
+            using (FolderBrowserDialog d = new FolderBrowserDialog { Description = DialogDescription, RootFolder = DialogRootFolder, ShowNewFolderButton = DialogShowNewFolderButton, SelectedPath = Text })
+                if ((result = d.ShowDialog(this)) == DialogResult.OK) Text = d.SelectedPath;
             if (DialogFormClosed != null) DialogFormClosed(this, new BrowseButtonEditEventArgs(result));
         }
     }
