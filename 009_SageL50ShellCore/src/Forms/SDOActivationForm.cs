@@ -1,3 +1,4 @@
+using System;
 using System.Windows.Forms;
 
 namespace SageL50Shell.Core.Forms
@@ -7,7 +8,8 @@ namespace SageL50Shell.Core.Forms
     // Implements : SageL50Shell.Core.Forms.FormBase
     //********************************************************** 
     /// <summary>
-    /// Asks for the Sage Data Objects serial number and key.
+    /// Asks for the Sage Data Objects serial number and key; OK is enabled only when both hold
+    /// 7 characters (SettingsFile.SDOValidNo).
     /// </summary>
     public class SDOActivationForm : FormBase
     {
@@ -25,11 +27,13 @@ namespace SageL50Shell.Core.Forms
         private void InitializeComponent()
         {
             this.serialNumberLabel = new Label { Text = "Serial Number:", Location = new System.Drawing.Point(12, 15), AutoSize = true };
-            this.serialNumberTextBox = new TextBox { Name = "serialNumberTextBox", Location = new System.Drawing.Point(110, 12), Width = 150 };
+            this.serialNumberTextBox = new TextBox { Name = "serialNumberTextBox", MaxLength = 7, Location = new System.Drawing.Point(110, 12), Width = 150 };
             this.keyLabel = new Label { Text = "Key:", Location = new System.Drawing.Point(12, 43), AutoSize = true };
-            this.keyTextBox = new TextBox { Name = "keyTextBox", Location = new System.Drawing.Point(110, 40), Width = 150 };
-            this.okButton = new Button { Name = "okButton", Text = "OK", DialogResult = DialogResult.OK, Location = new System.Drawing.Point(104, 75) };
+            this.keyTextBox = new TextBox { Name = "keyTextBox", MaxLength = 7, Location = new System.Drawing.Point(110, 40), Width = 150 };
+            this.okButton = new Button { Name = "okButton", Text = "OK", DialogResult = DialogResult.OK, Enabled = false, Location = new System.Drawing.Point(104, 75) };
             this.cancelButton = new Button { Name = "cancelButton", Text = "Cancel", DialogResult = DialogResult.Cancel, Location = new System.Drawing.Point(185, 75) };
+            this.serialNumberTextBox.TextChanged += new EventHandler(keys_TextChanged);
+            this.keyTextBox.TextChanged += new EventHandler(keys_TextChanged);
             this.ClientSize = new System.Drawing.Size(272, 110);
             this.Controls.AddRange(new Control[] { serialNumberLabel, serialNumberTextBox, keyLabel, keyTextBox, okButton, cancelButton });
             this.AcceptButton = okButton;
@@ -45,6 +49,11 @@ namespace SageL50Shell.Core.Forms
         public SDOActivationForm()
         {
             InitializeComponent();
+        }
+
+        private void keys_TextChanged(object sender, EventArgs e)
+        {
+            okButton.Enabled = serialNumberTextBox.Text.Length == 7 && keyTextBox.Text.Length == 7;
         }
     }
 }
