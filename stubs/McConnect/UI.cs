@@ -168,10 +168,7 @@ namespace Obtaza.McConnect.UI
 
 namespace Obtaza.McConnect.UI.Exceptions
 {
-    public class ApplicationException : Exception
-    {
-        public ApplicationException(string message) : base(message) { }
-    }
+    public class ApplicationException : Exception { }
 }
 
 namespace Obtaza.McConnect.UI.Forms

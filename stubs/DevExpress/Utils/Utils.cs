@@ -9,9 +9,9 @@ using System.Windows.Forms;
 
 namespace DevExpress.Utils
 {
-    public enum DefaultBoolean { Default, False }
-    public enum FormatType { None, Numeric }
-    public enum HorzAlignment { Default, Far }
+    public enum DefaultBoolean { False = 1 }
+    public enum FormatType { Numeric = 1 }
+    public enum HorzAlignment { Far = 1 }
     public enum ToolTipIconType { None }
 
     public class FormatInfo { public FormatType FormatType { get; set; } }

@@ -12,9 +12,9 @@ using DevExpress.XtraEditors.Repository;
 
 namespace DevExpress.XtraEditors
 {
-    public enum ImageLocation { Default, MiddleCenter }
-    public enum LineLocation { Default, Bottom }
-    public enum LabelLineOrientation { Default, Horizontal }
+    public enum ImageLocation { MiddleCenter = 1 }
+    public enum LineLocation { Bottom = 1 }
+    public enum LabelLineOrientation { Horizontal = 1 }
 
     public class SimpleButton : Button
     {
@@ -142,8 +142,8 @@ namespace DevExpress.XtraEditors
 
 namespace DevExpress.XtraEditors.Controls
 {
-    public enum BorderStyles { Default, NoBorder }
-    public enum ButtonPredefines { Ellipsis, Combo }
+    public enum BorderStyles { NoBorder = 1 }
+    public enum ButtonPredefines { Combo = 1 }
     public enum TextEditStyles { Standard, HideTextEditor }
 
     public class EditorButton
@@ -172,7 +172,7 @@ namespace DevExpress.XtraEditors.Controls
 
 namespace DevExpress.XtraEditors.Mask
 {
-    public enum MaskType { None, Numeric }
+    public enum MaskType { Numeric = 1 }
     public class MaskProperties { public MaskType MaskType { get; set; } }
 }
 

@@ -14,8 +14,8 @@ using Xceed.Grid.Viewers;
 namespace Xceed.Editors
 {
 	public static class Licenser { public static string LicenseKey { get; set; } }
-	public enum EnhancedBorderStyle { None, Flat, Raised, Sunken }
-	public enum ColumnWidthAdjustment { None }
+	public enum EnhancedBorderStyle { Raised = 2, Sunken = 3 }
+	public enum ColumnWidthAdjustment { }
 
 	public class WinButton : Button { public WinButton(string text) { Text = text; } }
 
@@ -27,8 +27,7 @@ namespace Xceed.Editors
 		protected override void OnPaint(PaintEventArgs e)
 		{
 			base.OnPaint(e);
-			if (bs == EnhancedBorderStyle.Flat) ControlPaint.DrawBorder(e.Graphics, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid);
-			else if (bs != EnhancedBorderStyle.None) ControlPaint.DrawBorder3D(e.Graphics, ClientRectangle, bs == EnhancedBorderStyle.Raised ? Border3DStyle.Raised : Border3DStyle.Sunken);
+			if (bs != 0) ControlPaint.DrawBorder3D(e.Graphics, ClientRectangle, bs == EnhancedBorderStyle.Raised ? Border3DStyle.Raised : Border3DStyle.Sunken);
 		}
 	}
 

@@ -20,8 +20,8 @@ namespace Xceed.Grid
 {
 	public static class Licenser { public static string LicenseKey { get; set; } }
 	public enum StatFunction { None, Sum }
-	public enum HorizontalAlignment { Left, Center, Right }
-	public enum VerticalAlignment { Top, Center, Bottom }
+	public enum HorizontalAlignment { Left }
+	public enum VerticalAlignment { Center = 1 }
 	public enum CreateControlMode { UseTemplateControl, OneInstancePerCellEditor }
 
 	public class AddingDataRowEventArgs : EventArgs { internal AddingDataRowEventArgs(DataRow r) { DataRow = r; } public DataRow DataRow { get; } }

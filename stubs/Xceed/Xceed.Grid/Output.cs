@@ -123,7 +123,7 @@ namespace Xceed.Grid
 namespace Xceed.Grid.Reporting
 {
 	public enum ExportFormat { Pdf }
-	public enum ReportLineThickness { None, OnePoint }
+	public enum ReportLineThickness { OnePoint = 1 }
 
 	/// <summary>A report of a grid: its rows under a page header of text elements.</summary>
 	public class Report
@@ -152,7 +152,7 @@ namespace Xceed.Grid.Reporting
 
 namespace Xceed.Grid.Exporting
 {
-	public enum CellDataFormat { Value, FormattedText }
+	public enum CellDataFormat { FormattedText = 1 }
 
 	/// <summary>Writes the grid's shown rows to a SpreadsheetML (Excel 2003 XML) file.</summary>
 	public class ExcelExporter
