@@ -305,6 +305,30 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
+    Public Sub S6_RemovesOneItemOfAGroupAndTheGroupWithItsLastItem()
+        Dim role As SysRole = NewRole()
+        Using f As New ManageMenuForm
+            f.InitializeForm(role.SysRoleID)
+            f.Show()
+            Dim tv As TreeView = C(Of TreeView)(f, "tvMenu")
+            Dim selected As TreeView = C(Of TreeView)(f, "tvSelected")
+            For Each item As String In {"101", "102"}
+                tv.SelectedNode = tv.Nodes("1").Nodes(item)
+                Click(f, "btnAdd")
+            Next
+            selected.SelectedNode = selected.Nodes("1").Nodes("101")
+            Click(f, "btnRemove")
+            Assert.Equal({"102"}, selected.Nodes("1").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Name))
+            Click(f, "btnSave")
+            Click(f, "btnSave")
+            selected.SelectedNode = selected.Nodes("1").Nodes("102")
+            Click(f, "btnRemove")
+            Assert.Equal(0, selected.Nodes.Count)
+        End Using
+        Assert.Equal({"Roles"}, role.MenuGroups(0).MenuGroupItems.Cast(Of Views.RoleMenuGroupItemView)().Select(Function(i) i.MenuText))
+    End Sub
+
+    <Fact>
     Public Sub S7_ChangesPasswordInTheDialog()
         Dim l As SysLogin = NewUser()
         Using f As New ChangePasswordForm

@@ -42,7 +42,7 @@ namespace dbsrv
                     System.Threading.Thread.Sleep(2 * 1000);
                     // The path is built from the current working directory, not the directory of
                     // this executable.
-                    var processPath = string.Format(@"{0}\BriteZa.exe", System.Environment.CurrentDirectory);
+                    var processPath = Path.Combine(System.Environment.CurrentDirectory, "BriteZa.exe");
                     // Newlines become #NL# so a multi-line message stays inside the single quoted
                     // argument.
                     error = error.Replace(System.Environment.NewLine, "#NL#");

@@ -1,5 +1,4 @@
 using System;
-using System.Diagnostics;
 using System.IO;
 using System.Reflection;
 using System.Threading;
@@ -9,12 +8,17 @@ namespace dbsrv.Tests
 {
     public class ProgramTests
     {
-        // Runs dbsrv's Main in a fresh folder holding a script named BriteZa.exe that writes the arguments it is started with.
+        // Copied as BriteZa.exe: writes the folder it runs from and the arguments it is started with.
+        static void Main(string[] args)
+        {
+            File.WriteAllText("folder.txt", AppDomain.CurrentDomain.BaseDirectory);
+            File.WriteAllText("args.txt", string.Join(" ", args));
+        }
+
+        // Runs dbsrv's Main in a fresh folder holding this program named BriteZa.exe.
         static string Run(string dir, params string[] args)
         {
-            var briteZa = Path.Combine(dir, "BriteZa.exe");
-            File.WriteAllText(briteZa, "#!/bin/sh\necho \"$@\" > args.txt\n");
-            Process.Start("chmod", "+x " + briteZa).WaitForExit();
+            File.Copy(typeof(ProgramTests).Assembly.Location, Path.Combine(dir, "BriteZa.exe"));
             var old = Environment.CurrentDirectory;
             Environment.CurrentDirectory = dir;
             try { Type.GetType("dbsrv.Program, dbsrv").GetMethod("Main", BindingFlags.Static | BindingFlags.NonPublic).Invoke(null, new object[] { args }); }
@@ -42,6 +46,7 @@ namespace dbsrv.Tests
             Assert.Equal("access data", File.ReadAllText(db));
             Assert.Single(Directory.GetFiles(dir, "data.accdb_????.??.??_??.??.??"));
             Assert.False(File.Exists(dir + "\\temp.accdb"));
+            Assert.Equal(dir, File.ReadAllText(Path.Combine(dir, "folder.txt")).TrimEnd('/'));
         }
 
         [Fact]

@@ -109,7 +109,7 @@ namespace BriteZa
                 FCPendInvoiceCredits.CreateDummyRecords();
             }
 
-            System.Diagnostics.Process.Start(MyFile.Join(Application.StartupPath, "dbsrv.exe"), Component.DatabasePath);
+            System.Diagnostics.Process.Start(System.IO.Path.Combine(Application.StartupPath, "dbsrv.exe"), Component.DatabasePath);
         }
 
         public static void DatabaseCompactAndRepair_AfterRun_ShowMessage(string[] commLineArgs)

@@ -109,6 +109,22 @@ namespace BriteZa.Tests
         static void Next(Form f) => Press(f, "Next >");
         static void Press(Form f, string text) => f.BeginInvoke((Action)(() => Ui.Button(f, text).PerformClick()));
 
+        /// <summary>Run as its own process by the test below, so that its program folder is this output folder, which holds dbsrv.exe as BriteZa's does.</summary>
+        static void Main() => DataMaintenanceManager.DatabaseCompactAndRepair_Run();
+
+        /// <summary>The main window's Compact &amp; Repair: dbsrv compacts the database and restarts a script named BriteZa.exe in the current folder.</summary>
+        [Fact]
+        public void P6_CompactAndRepairStartsDbsrvFromTheProgramFolder()
+        {
+            File.WriteAllText(Path.Combine(Dir, "BriteZa.exe"), "#!/bin/sh\necho \"$@\" > args.txt\n");
+            System.Diagnostics.Process.Start("chmod", "+x " + Path.Combine(Dir, "BriteZa.exe")).WaitForExit();
+            System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("mono", typeof(WindowTests).Assembly.Location) { UseShellExecute = false, WorkingDirectory = Dir }).WaitForExit();
+            var args = Path.Combine(Dir, "args.txt");
+            for (int i = 0; i < 200 && !File.Exists(args); i++) System.Threading.Thread.Sleep(100);
+            System.Threading.Thread.Sleep(100);
+            Assert.Equal("compactAndRepair=1|", File.ReadAllText(args).Trim());
+        }
+
         [Fact]
         public void P8_SetUpWizardValidatesEachPageBeforeMovingOn()
         {

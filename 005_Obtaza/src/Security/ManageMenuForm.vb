@@ -110,7 +110,7 @@ Public Class ManageMenuForm
             Dim parentNode As System.Windows.Forms.TreeNode = treeNode.Parent
             ' When the last item of a group is removed, the group goes too, so that an empty group
             ' is not saved.
-            tvSelected.Nodes.Remove(treeNode)
+            treeNode.Remove()
             If Not parentNode Is Nothing Then
                 If parentNode.Nodes.Count = 0 Then
                     tvSelected.Nodes.Remove(parentNode)
