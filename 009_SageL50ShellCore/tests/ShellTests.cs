@@ -63,9 +63,9 @@ namespace SageL50Shell.Core.Tests
         [Fact]
         public void H1_SageVersionComesFromTheLastTwoDigitsOfTheAssemblyName()
         {
+            Assert.NotNull(Shell.StartUpError);
             Assert.Equal("22", Component.GetSageShellVersion());
             Assert.Equal(2016, Component.SageLine50VersionYear);
-            Assert.NotNull(Shell.StartUpError);
             Assert.Contains("SageSettings_SDOv22_", SettingsFile.FilePath);
         }
 
