@@ -446,7 +446,7 @@ namespace DraleRen
                     }
                 }
 
-				if (message.To.Count==0)
+				if (message.To.Count==0 && this.CC.Count==0 && this.BCC.Count==0)
 				{
 					message.To.Add(string.Empty);//add empty for exchange
 				}

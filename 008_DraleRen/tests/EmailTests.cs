@@ -38,6 +38,7 @@ namespace DraleRen.Tests
                 Email bad = new Email("sender@example.test", new List<string> { "not an address" }, "E1 bad mail", "Body");
                 Email unticked = new Email("sender@example.test", new List<string> { "other@example.test" }, "E1 unticked", "Body");
                 unticked.SendEmail = false;
+                Email copyOnly = new Email("sender@example.test", new List<string>(), new List<string> { "copy@example.test" }, "E1 copy only", "Body");
                 processor.Emails.Add(good);
                 processor.Emails.Add(bad);
                 processor.Emails.Add(unticked);
@@ -53,6 +54,8 @@ namespace DraleRen.Tests
                 processor.EmailProcessComplete += (s, e) => events.Add("complete");
 
                 processor.SendEmailsSilent();
+                copyOnly.Send();
+                Assert.Equal(EmailResponce.SENT, copyOnly.Response);
                 sink.Kill();
                 string received = sink.StandardOutput.ReadToEnd();
 
@@ -64,6 +67,7 @@ namespace DraleRen.Tests
                 Assert.Contains("Body\nSignature", received.Replace("\r", ""));
                 Assert.DoesNotContain("E1 bad mail", received);
                 Assert.DoesNotContain("E1 unticked", received);
+                Assert.Contains("Subject: E1 copy only", received);
                 Assert.Contains("E1 bad mail", File.ReadAllText(string.Format("{0}\\{1:yyyy.MM.dd}.log", Component.ApplicationFolderLogPath, DateTime.Now)));
             }
         }
