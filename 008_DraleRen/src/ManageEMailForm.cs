@@ -62,7 +62,7 @@ namespace DraleRen
 			// closeButton
 			// 
 			this.closeButton.Anchor = ((System.Windows.Forms.AnchorStyles)((System.Windows.Forms.AnchorStyles.Top | System.Windows.Forms.AnchorStyles.Right)));
-			this.closeButton.DialogResult = System.Windows.Forms.DialogResult.OK;
+			this.closeButton.DialogResult = System.Windows.Forms.DialogResult.Cancel;
 			this.closeButton.Location = new System.Drawing.Point(404, 5);
 			this.closeButton.Name = "closeButton";
 			this.closeButton.Size = new System.Drawing.Size(75, 23);
@@ -221,7 +221,7 @@ namespace DraleRen
 
 		private void saveButton_Click(object sender, EventArgs e)
 		{
-			// Save carries DialogResult OK, so the form closes once this handler returns.
+			// Save carries DialogResult OK, so the form closes once this handler returns, unless confirming fails.
 			try
 			{
 				CursorBusy();
@@ -232,6 +232,7 @@ namespace DraleRen
 			catch (Exception err)
 			{
 				HandleError(err);
+				this.DialogResult = DialogResult.None;
 			}
 			finally
 			{
