@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using System.Linq;
 using System.Xml;
 using System.Drawing;
@@ -435,9 +436,9 @@ namespace DraleRen
                         }
                         else if (isDateTime)
                         {
-                            // Only the date part is written. For example, a value of 5 March at
-                            // 14:30 becomes "YYYY-MM-DD" for that day, and the time is dropped.
-                            _writer.WriteString(Convert.ToDateTime(val).ToString("yyyy-MM-dd"));
+                            // Date and time are written together. For example, a value of 5 March
+                            // at 14:30 becomes "YYYY-MM-DDT14:30:00" for that day.
+                            _writer.WriteString(Convert.ToDateTime(val).ToString("yyyy-MM-dd'T'HH:mm:ss", CultureInfo.InvariantCulture));
                         }
                         else if (val.GetType() == typeof(Bitmap))
                         {
@@ -452,7 +453,7 @@ namespace DraleRen
                         }
                         else
                         {
-                            _writer.WriteString(val.ToString());
+                            _writer.WriteString(Convert.ToString(val, CultureInfo.InvariantCulture));
                         }
 
                         _writer.WriteEndElement();                      // Data
@@ -641,7 +642,7 @@ namespace DraleRen
                     _writer.WriteStartElement("ss", "Cell", null);
                     // Columns with a Tag get the rotated title style and show their FieldName
                     // instead of their Title.
-                    if (columnRef.Tag != null)
+                    if (column.Tag != null)
                     {
                         _writer.WriteAttributeString("ss", "StyleID", null, "xTitleProduct");
                     }
@@ -653,7 +654,7 @@ namespace DraleRen
                     _writer.WriteStartElement("ss", "Data", null);
                     _writer.WriteAttributeString("ss", "Type", null, "String");
 
-                    if (columnRef.Tag != null)
+                    if (column.Tag != null)
                     {
                         _writer.WriteString(column.FieldName);
                     }
