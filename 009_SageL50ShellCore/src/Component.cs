@@ -59,7 +59,7 @@ namespace SageL50Shell.Core
                     Directory.CreateDirectory(AppDataPath);
 
                     //*** SET WRITE PERMISSIONS FOR ALL USERS FOR THIS FOLDER
-                    DirectorySecurity dSecurity = new DirectorySecurity(AppDataPath, AccessControlSections.All);
+                    DirectorySecurity dSecurity = new DirectorySecurity(AppDataPath, AccessControlSections.Access);
                     // "Users" is the local group name, so every user on the machine can write
                     // settings and logs here, not only the one who created the folder.
                     FileSystemAccessRule accRule = new FileSystemAccessRule("Users", FileSystemRights.FullControl, AccessControlType.Allow); //*** USERS
@@ -505,8 +505,8 @@ namespace SageL50Shell.Core
 
             Microsoft.VisualBasic.ApplicationServices.AssemblyInfo appInfo = new Microsoft.VisualBasic.ApplicationServices.AssemblyInfo(RunningApplication);
             string runningAppVersion = string.Format("{0}.{1}.{2}.{3}", appInfo.Version.Major, appInfo.Version.Minor, appInfo.Version.Build, appInfo.Version.Revision);
-            int dbVerison = Convert.ToInt32(infos.First.Version.Replace(".", ""));
-            int appVersion = Convert.ToInt32(runningAppVersion.Replace(".", ""));
+            System.Version dbVerison = new System.Version(infos.First.Version);
+            System.Version appVersion = new System.Version(runningAppVersion);
 
 
             /*Version Comparison
@@ -514,7 +514,7 @@ namespace SageL50Shell.Core
              * >0: DBVersion is greater than the current app version
              * <0: DBVersion is less than the current app version
              */
-            int compVersion = dbVerison - appVersion;
+            int compVersion = dbVerison.CompareTo(appVersion);
             // A database newer than the application is never upgraded. An older one is upgraded
             // only after the user confirms.
             if (compVersion == 0)
