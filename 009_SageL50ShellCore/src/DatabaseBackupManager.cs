@@ -32,12 +32,14 @@ namespace SageL50Shell.Core
                 throw new Exception(string.Format("Back up file: {0}{1}{0}{0}Already exists at the location specified! Change the file back-up name and click ok again.", Environment.NewLine, Path.GetFileName(zipBackUpFile)));
 
             string targetFileFullPath = MyFile.Join(targetFilePath, targetFileName);
+            bool copied = false;
             try
             {
                 // The temporary copy is made before zipping, so it is the copy rather than the
                 // live file that gets read. File.Copy fails if a file with that name already
                 // exists.
                 File.Copy(Component.DatabasePath, targetFileFullPath);
+                copied = true;
 
                 //Zip File
                 ZipFile zip = new ZipFile();
@@ -51,7 +53,7 @@ namespace SageL50Shell.Core
             }
             finally
             {
-                if (File.Exists(targetFileFullPath))
+                if (copied && File.Exists(targetFileFullPath))
                     File.Delete(targetFileFullPath);
             }
             

@@ -159,6 +159,9 @@ namespace SageL50Shell.Core.Tests
             Assert.False(File.Exists(Path.Combine(folder, "copy.DTA")));
             var again = Assert.Throws<Exception>(() => DatabaseBackupManager.BackupDatabase(folder, "copy.DTA"));
             Assert.Contains("Already exists", again.Message);
+            File.WriteAllText(Path.Combine(folder, "kept.DTA"), "kept");
+            Assert.ThrowsAny<IOException>(() => DatabaseBackupManager.BackupDatabase(folder, "kept.DTA"));
+            Assert.Equal("kept", File.ReadAllText(Path.Combine(folder, "kept.DTA")));
         }
 
         [Fact]
