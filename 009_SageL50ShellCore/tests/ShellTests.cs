@@ -217,6 +217,7 @@ namespace SageL50Shell.Core.Tests
             scripts.Add(new UpgradeScript("1.0.0.1", "1.0.0.2", ""));
             Assert.Empty(scripts[1].Scripts);
             Assert.Throws<Exception>(() => new UpgradeScript("1.0.0.3", "1.0.0.3", "C"));
+            Assert.Equal("1.0.1.0", new UpgradeScript("1.0.0.10", "1.0.1.0", "D").ToVersion);
         }
     }
 }

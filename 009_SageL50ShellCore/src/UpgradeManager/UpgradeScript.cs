@@ -27,9 +27,7 @@ namespace SageL50Shell.Core.UpgradeManager
         {
             #region Version Validation
 
-            int fromAppVerison = Convert.ToInt32(fromVersion.Replace(".", ""));
-            int toAppVersion = Convert.ToInt32(toVersion.Replace(".", ""));
-            if (toAppVersion <= fromAppVerison)
+            if (new Version(toVersion) <= new Version(fromVersion))
                 throw new Exception("Upgrade Script Error! FromVersion must be lower than ToVersion");
 
             #endregion
