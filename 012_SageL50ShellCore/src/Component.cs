@@ -33,9 +33,10 @@ namespace SageL50Shell.Core
                 if (!System.IO.Directory.Exists(rtnValue))
                 {
                     System.IO.Directory.CreateDirectory(rtnValue);
-                    DirectorySecurity ds = new DirectorySecurity(rtnValue, AccessControlSections.All);
+                    DirectorySecurity ds = new DirectorySecurity(rtnValue, AccessControlSections.Access);
                     FileSystemAccessRule rule = new FileSystemAccessRule("Users", FileSystemRights.FullControl, AccessControlType.Allow);
                     ds.SetAccessRule(rule);
+                    System.IO.Directory.SetAccessControl(rtnValue, ds);
                 }
                 return rtnValue;
             }
@@ -650,11 +651,11 @@ namespace SageL50Shell.Core
 
             AssemblyInfo assemblyInfo = new AssemblyInfo(RunningApplication);
             string shellVersion = String.Format("{0}.{1}.{2}.{3}", assemblyInfo.Version.Major.ToString(), assemblyInfo.Version.Minor.ToString(), assemblyInfo.Version.Build.ToString(), assemblyInfo.Version.Revision.ToString());
-            int dbVersionNumber = Convert.ToInt32(sysInfos.First.Version.Replace(".", String.Empty));
-            int shellVersionNumber = Convert.ToInt32(shellVersion.Replace(".", String.Empty));
+            System.Version dbVersionNumber = new System.Version(sysInfos.First.Version);
+            System.Version shellVersionNumber = new System.Version(shellVersion);
 
             //If the two versions match the db connection code is good
-            int difference = dbVersionNumber - shellVersionNumber;
+            int difference = dbVersionNumber.CompareTo(shellVersionNumber);
             if (difference == 0)
             {
                 return;
