@@ -155,6 +155,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
 			// Reset only after the command succeeds; a failing command leaves the state as it was
 			// so Update can be retried.
 			_dataRowState = DataRowState.Unchanged;
+			_sysID.OriginalValue = _sysID.CurrentValue;
 		}
         #endregion
 
@@ -254,11 +255,12 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
 		//-------------------------------------------------------
 		private void InitUpdateCommand(OleDbCommand cmd)
 		{
-			string stmt = "UPDATE SysInfo Set Description=?, Version=? where SysID=?";
-			// SysID is added last here because its "?" comes last, in the WHERE clause.
+			string stmt = "UPDATE SysInfo Set SysID=?, Description=?, Version=? where SysID=?";
+			// The original SysID is added last here because its "?" comes last, in the WHERE clause.
+			cmd.Parameters.AddWithValue(FIELD_SYSID, _sysID.CurrentValue.ToString());
 			cmd.Parameters.AddWithValue(FIELD_DESCRIPTION, Convert.ToString(_description.CurrentValue));
 			cmd.Parameters.AddWithValue(FIELD_VERSION, Convert.ToString(_version.CurrentValue));
-			cmd.Parameters.AddWithValue(FIELD_SYSID, _sysID.CurrentValue.ToString());
+			cmd.Parameters.AddWithValue("Original" + FIELD_SYSID, Convert.ToString(_sysID.OriginalValue));
 			cmd.CommandText = stmt;
 		}
 		//-------------------------------------------------------
