@@ -15,9 +15,7 @@ namespace SageL50Shell.Core.UpgradeManager
         /// <param name="sqlScript"></param>
         public UpgradeScript(string fromVersion, string toVersion, string sqlScript)
         {
-            int existingVersion = Convert.ToInt32(fromVersion.Replace(".", ""));
-            int desiredVersion = Convert.ToInt32(toVersion.Replace(".", ""));
-            if (desiredVersion <= existingVersion)
+            if (new Version(toVersion) <= new Version(fromVersion))
             {
                 throw new Exception("Upgrade Script Error! FromVersion must be lower than ToVersion");
             }
