@@ -672,10 +672,10 @@ namespace BriteZa.Forms
 
             System.Text.StringBuilder sbMessages = new System.Text.StringBuilder();
             FCSupplierInvoices invoices = new FCSupplierInvoices();
-            // Loads every invoice dated from 1 Jan 1900 to the day before the cutoff. Example: a
-            // cutoff of 15 Mar loads invoices up to 14 Mar. Unlike the grid's refresh, this uses
-            // Load rather than LoadPosted.
-            invoices.Load(new DateTime(1900, 1, 1), olderThan.AddDays(-1), string.Empty);
+            // Loads every posted invoice dated from 1 Jan 1900 to the day before the cutoff. Example: a
+            // cutoff of 15 Mar loads invoices up to 14 Mar. Like the grid's refresh, this uses
+            // LoadPosted.
+            invoices.LoadPosted(new DateTime(1900, 1, 1), olderThan.AddDays(-1), string.Empty);
             foreach (FCSupplierInvoice invoice in invoices)
             {
                 try
