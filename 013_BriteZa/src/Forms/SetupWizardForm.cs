@@ -56,6 +56,7 @@ namespace BriteZa.Forms
         private Obtaza.McConnect.UI.Controls.WizardPageTitlePanel rcAutoImportWizardTitelPanel;
         private DevExpress.XtraEditors.PanelControl panelControl13;
         private Obtaza.McConnect.Retail.UI.Controls.ManageAutoImportControl manageAutoImportControl1;
+        private System.Collections.Generic.List<MethodInvoker> savedRowStates = new System.Collections.Generic.List<MethodInvoker>();
 
         #region Private Properties
 
@@ -381,6 +382,7 @@ namespace BriteZa.Forms
             {
                 CursorBusy();
                 System.Text.StringBuilder saveInfo = new System.Text.StringBuilder();
+                CaptureRowStates();
                 // The transaction must be open before the first Update call, or the earlier writes
                 // would not be undone by the rollback in the catch block.
                 SageL50Shell.Core.Component.DataServer.BeginTransaction();
@@ -450,8 +452,8 @@ namespace BriteZa.Forms
             }
             catch (Exception error)
             {
-                // Rollback comes before ResetRowStates so the in-memory state is reset to match a
-                // database that no longer has the rows.
+                // Rollback comes before ResetRowStates so the in-memory state is returned to what it
+                // was before this save, matching the rolled-back database.
                 SageL50Shell.Core.Component.DataServer.Rollback();
                 ResetRowStates();
                 // Cancelling the move keeps the wizard open on the finish page. The user can then
@@ -466,31 +468,54 @@ namespace BriteZa.Forms
         }
 
         /// <summary>
-        /// After a rollback the database holds none of the wizard's rows, but the in-memory objects
-        /// may still carry the row states the failed save left on them. Marking every shop, link,
-        /// product category, tax code and parameter set as Added means the next press of Finish
-        /// inserts all of them again instead of skipping rows that look already saved.
+        /// Records the row state of every shop, link, product category, tax code and parameter set
+        /// before a save, so a rollback can return them to exactly that state.
+        /// </summary>
+        private void CaptureRowStates()
+        {
+            savedRowStates.Clear();
+            foreach (McConnect.BusinessObjects.SysShop SysShop in McConnect.ComponentManager.Shops)
+            {
+                System.Data.DataRowState state = SysShop.RowState;
+                savedRowStates.Add(delegate { SysShop.RowState = state; });
+            }
+
+            foreach (Retail.BusinessObjects.RCTransactionTypeLink RCTransactionTypeLink in Retail.ComponentManager.RCTransactionTypeLinks)
+            {
+                System.Data.DataRowState state = RCTransactionTypeLink.RowState;
+                savedRowStates.Add(delegate { RCTransactionTypeLink.RowState = state; });
+            }
+
+            foreach (Franchise.BusinessObjects.FCProductCategory FCProductCategory in Franchise.ComponentManager.FCProductCategorys)
+            {
+                System.Data.DataRowState state = FCProductCategory.RowState;
+                savedRowStates.Add(delegate { FCProductCategory.RowState = state; });
+            }
+
+            foreach (Franchise.BusinessObjects.FCTaxCode FCTaxCode in Franchise.ComponentManager.FCTaxCodes)
+            {
+                System.Data.DataRowState state = FCTaxCode.RowState;
+                savedRowStates.Add(delegate { FCTaxCode.RowState = state; });
+            }
+
+            System.Data.DataRowState generalState = McConnect.ComponentManager.ParameterInfo.RowState;
+            savedRowStates.Add(delegate { McConnect.ComponentManager.ParameterInfo.RowState = generalState; });
+            System.Data.DataRowState retailState = Retail.ComponentManager.ParameterInfo.RowState;
+            savedRowStates.Add(delegate { Retail.ComponentManager.ParameterInfo.RowState = retailState; });
+            System.Data.DataRowState franchiseState = Franchise.ComponentManager.ParameterInfo.RowState;
+            savedRowStates.Add(delegate { Franchise.ComponentManager.ParameterInfo.RowState = franchiseState; });
+        }
+
+        /// <summary>
+        /// After a rollback the database is back to its state before the save, but the in-memory
+        /// objects may still carry the row states the failed save left on them. Restoring the
+        /// states recorded before the save means the next press of Finish repeats exactly the
+        /// same inserts, updates and deletes.
         /// </summary>
         private void ResetRowStates()
         {
-            foreach (McConnect.BusinessObjects.SysShop SysShop in McConnect.ComponentManager.Shops)
-                SysShop.RowState = System.Data.DataRowState.Added;
-
-            // Transaction type links are reset the same way as shops, so a retried save inserts
-            // them again.
-            foreach (Retail.BusinessObjects.RCTransactionTypeLink RCTransactionTypeLink in Retail.ComponentManager.RCTransactionTypeLinks)
-                RCTransactionTypeLink.RowState = System.Data.DataRowState.Added;
-
-            foreach (Franchise.BusinessObjects.FCProductCategory FCProductCategory in Franchise.ComponentManager.FCProductCategorys)
-                FCProductCategory.RowState = System.Data.DataRowState.Added;
-
-            foreach (Franchise.BusinessObjects.FCTaxCode FCTaxCode in Franchise.ComponentManager.FCTaxCodes)
-                FCTaxCode.RowState = System.Data.DataRowState.Added;
-
-            // Don't forget to reset Row states for ParameterInfo's or else they won't update
-            McConnect.ComponentManager.ParameterInfo.RowState = System.Data.DataRowState.Added;
-            Retail.ComponentManager.ParameterInfo.RowState = System.Data.DataRowState.Added;
-            Franchise.ComponentManager.ParameterInfo.RowState = System.Data.DataRowState.Added;
+            foreach (MethodInvoker restore in savedRowStates)
+                restore();
         }
 
         #endregion       
