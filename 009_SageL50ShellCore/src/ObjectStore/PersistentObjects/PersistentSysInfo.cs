@@ -129,7 +129,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
             // The state is reset only after ExecuteNonQuery returns; if the command throws, the
             // row keeps its pending state and can be retried.
             this._dataRowState = DataRowState.Unchanged;
-
+            this._sysID.OriginalValue = this._sysID.CurrentValue;
         }
         #endregion
 
@@ -230,12 +230,13 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
         }
         private void InitUpdateCommand(OleDbCommand cmd)
         {
-            // SysID is the key in the WHERE clause and is bound last to match the final
+            // The loaded SysID is the key in the WHERE clause and is bound last to match the final
             // placeholder; changing the parameter order would update the wrong columns.
-            string strSQL = "UPDATE SysInfo Set Description=?, Version=? where SysID=?";
+            string strSQL = "UPDATE SysInfo Set SysID=?, Description=?, Version=? where SysID=?";
+            cmd.Parameters.AddWithValue(FIELD_SYSID, this._sysID.CurrentValue.ToString());
             cmd.Parameters.AddWithValue(FIELD_DESCRIPTION, Convert.ToString(this._description.CurrentValue));
             cmd.Parameters.AddWithValue(FIELD_VERSION, Convert.ToString(this._version.CurrentValue));
-            cmd.Parameters.AddWithValue(FIELD_SYSID, this._sysID.CurrentValue.ToString());
+            cmd.Parameters.AddWithValue("Original" + FIELD_SYSID, Convert.ToString(this._sysID.OriginalValue));
             cmd.CommandText = strSQL;
         }
         private void InitDeleteCommand(OleDbCommand cmd)
