@@ -3,7 +3,7 @@ Imports Obtaza.CodeBase
 Imports Obtaza.Data.Core
 Imports Xunit
 
-' C5's parts that need no OleDb: the managed CSV reader, the CSV adapter's file check, MyString.
+' The CSV parts that need no OleDb: the managed CSV reader, the CSV adapter's file check, MyString.
 Public Class CsvTests
     Private Shared Function Read(ByVal text As String, ByVal header As Boolean) As DataTable
         Dim file As String = Path.GetTempFileName()

@@ -2,7 +2,7 @@ Imports Obtaza.Data.Core
 Imports Obtaza.Security
 Imports Xunit
 
-' C4: a table object of the library saved and read back through its stored procedures on the stand-in.
+' A table object of the library saved and read back through its stored procedures on the stand-in.
 Public Class PersistentObjectTests
     Implements IClassFixture(Of SqlServerStandIn)
     Private ReadOnly _server As New ServerConnection

@@ -5,7 +5,7 @@ Imports System.Net.Sockets
 Imports Obtaza.Data.Core
 Imports Xunit
 
-' C4: the shared connection and its transaction, against the stand-in.
+' The shared connection and its transaction, against the stand-in.
 Public Class ServerConnectionTests
     Implements IClassFixture(Of SqlServerStandIn)
     Private ReadOnly _server As New ServerConnection

@@ -3,7 +3,7 @@ Imports System.IO
 Imports Obtaza.Data.Core
 Imports Xunit
 
-' C6 through the SQLCe classes on a database file each test makes (the SqlServerCe stand-in keeps it in SQLite).
+' The SQLCe classes, on a database file each test makes (the SqlServerCe stand-in keeps it in SQLite).
 Public Class SqlCeTests
     Implements IDisposable
 

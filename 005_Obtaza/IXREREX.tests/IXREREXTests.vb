@@ -6,18 +6,18 @@ Imports IXREREX.Controls
 Imports IXREREX.DBObject
 Imports Xunit
 
-' P1, P2, the script texts of P4, the query split and P5 of IXREREX; forms under xvfb-run -a. No OleDb object is made.
+' IXREREX's main window, query tabs, script texts, query split and result grids; forms under xvfb-run -a. No OleDb object is made.
 Public Class IXREREXTests
     Private ReadOnly _dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
 
-    Private Shared Function Get_(ByVal o As Object, ByVal name As String) As Object
+    Private Shared Function PrivateField(ByVal o As Object, ByVal name As String) As Object
         ' A WithEvents name is a property over the field "_name".
         Return If(o.GetType().GetField(name, Flags), o.GetType().GetField("_" & name, Flags)).GetValue(o)
     End Function
 
     Private Shared Function Memo(ByVal page As QueryTabPage) As String
-        Return CType(Get_(Get_(page, "_queryViewer"), "memoEdit1"), Control).Text
+        Return CType(PrivateField(PrivateField(page, "_queryViewer"), "memoEdit1"), Control).Text
     End Function
 
     ' Clicks the button of that text on the next dialog (message box or file dialog) that opens.
@@ -49,23 +49,23 @@ Public Class IXREREXTests
         Return tabs
     End Function
 
-    ' P1: the main window opens with its toolbar, tabs and tree; before a connection only Connect works.
+    ' The main window opens with its toolbar, tabs and tree; before a connection only Connect works.
     <Fact>
-    Public Sub P1_MainWindowOpensWithOnlyConnectEnabled()
+    Public Sub MainWindowOpensWithOnlyConnectEnabled()
         Using f As New MainForm
             f.InitializeForm()
             f.Show()
-            Dim enabled = {"toolConnect", "toolNewQuery", "toolOpenFile", "toolExecute", "toolSave", "toolSaveAll"}.Select(Function(n) CType(Get_(f, n), ToolStripItem).Enabled)
+            Dim enabled = {"toolConnect", "toolNewQuery", "toolOpenFile", "toolExecute", "toolSave", "toolSaveAll"}.Select(Function(n) CType(PrivateField(f, n), ToolStripItem).Enabled)
             Assert.Equal({True, False, False, False, False, False}, enabled)
             Assert.Equal("Access Management Studio Light", f.Text)
-            Assert.Equal(5, CType(Get_(f, "imageList1"), ImageList).Images.Count)
-            Assert.Equal(0, CType(Get_(f, "queryTabControl1"), QueryTabControl).TabPages.Count)
+            Assert.Equal(5, CType(PrivateField(f, "imageList1"), ImageList).Images.Count)
+            Assert.Equal(0, CType(PrivateField(f, "queryTabControl1"), QueryTabControl).TabPages.Count)
         End Using
     End Sub
 
-    ' P2: a file opened in a tab is edited, saved to its file and read back; Save All writes every tab.
+    ' A file opened in a tab is edited, saved to its file and read back; Save All writes every tab.
     <Fact>
-    Public Sub P2_TabsAreSavedToTheirFilesAndReadBack()
+    Public Sub TabsAreSavedToTheirFilesAndReadBack()
         Dim a = Path.Combine(_dir, "a.sql"), b = Path.Combine(_dir, "b.sql")
         File.WriteAllText(a, "select 1") : File.WriteAllText(b, "select 2")
         Using host As New Form
@@ -92,7 +92,7 @@ Public Class IXREREXTests
 
     ' A file already open is selected and refused; another file of the same name and new pages get numbered captions.
     <Fact>
-    Public Sub P2_OpenTwiceIsRefusedAndCaptionsAreNumbered()
+    Public Sub OpenTwiceIsRefusedAndCaptionsAreNumbered()
         Dim a = Path.Combine(_dir, "a.sql"), other = Path.Combine(Directory.CreateDirectory(Path.Combine(_dir, "o")).FullName, "a.sql")
         File.WriteAllText(a, "") : File.WriteAllText(other, "")
         Using host As New Form
@@ -109,7 +109,7 @@ Public Class IXREREXTests
 
     ' A new page: Save As cancelled keeps it dirty under its caption; Save As chosen writes the file and names the tab.
     <Fact>
-    Public Sub P2_SaveAsCancelledKeepsThePageUnsaved()
+    Public Sub SaveAsCancelledKeepsThePageUnsaved()
         Using host As New Form
             Dim tabs = NewTabs(host)
             tabs.AddQueryPage("select 1")
@@ -124,11 +124,11 @@ Public Class IXREREXTests
 
     ' Closing a changed tab asks first: No keeps it, Yes closes it.
     <Fact>
-    Public Sub P2_ClosingAChangedTabAsksFirst()
+    Public Sub ClosingAChangedTabAsksFirst()
         Using f As New MainForm
             f.InitializeForm()
             f.Show()
-            Dim tabs = CType(Get_(f, "queryTabControl1"), QueryTabControl)
+            Dim tabs = CType(PrivateField(f, "queryTabControl1"), QueryTabControl)
             Dim close = Sub() GetType(MainForm).GetMethod("queryTabControl1_CloseButtonClick", Flags).Invoke(f, {tabs, EventArgs.Empty})
             tabs.AddQueryPage("select 1")
             tabs.SelectedTabPage.AppendQuery("select 2")
@@ -139,9 +139,9 @@ Public Class IXREREXTests
         End Using
     End Sub
 
-    ' P4 script texts for a table Customers (ID key, CustomerID, Name) built here as the schema would give it.
+    ' Script texts for a table Customers (ID key, CustomerID, Name) built here as the schema would give it.
     <Fact>
-    Public Sub P4_ScriptTextsOfATableAndItsFields()
+    Public Sub ScriptTextsOfATableAndItsFields()
         Dim types As New DataTable
         types.Columns.Add("NativeDataType", GetType(Integer)) : types.Columns.Add("ColumnSize", GetType(Long)) : types.Columns.Add("DataType")
         types.Rows.Add(3, 10, "System.Int32") : types.Rows.Add(130, 255, "System.String")
@@ -169,7 +169,7 @@ Public Class IXREREXTests
 
     ' Only rows of TABLE_TYPE "table" make a Table.
     <Fact>
-    Public Sub P4_AViewRowIsNoTable()
+    Public Sub AViewRowIsNoTable()
         Dim schema As New DataTable
         schema.Columns.Add("TABLE_TYPE") : schema.Columns.Add("TABLE_NAME")
         Assert.Equal("Invalid Object Type: VIEW", Assert.Throws(Of Exception)(Function() New Table(schema.Rows.Add("VIEW", "v"))).Message)
@@ -185,17 +185,17 @@ Public Class IXREREXTests
         End Using
     End Sub
 
-    ' P4 execute without a connection: every statement runs, each error is listed and the Messages tab shows in red.
+    ' Execute without a connection: every statement runs, each error is listed and the Messages tab shows in red.
     <Fact>
-    Public Sub P4_ExecuteWithoutConnectionReportsEachErrorInRed()
+    Public Sub ExecuteWithoutConnectionReportsEachErrorInRed()
         Using host As New Form, v As New QueryViewer With {.Dock = DockStyle.Fill}
             host.Controls.Add(v) : host.Show()
             v.InitializeControl("select * from t" & vbLf & "update t set a = 1")
             v.ExecuteQuery()
-            Dim messages = CType(Get_(v, "messageTextBox"), TextBox)
+            Dim messages = CType(PrivateField(v, "messageTextBox"), TextBox)
             Assert.Equal(2, messages.Text.Split({"Data Server Not Initialized"}, StringSplitOptions.None).Length - 1)
             Assert.Equal(Color.Red, messages.ForeColor)
-            Assert.Same(Get_(v, "messagesTabPage"), CType(Get_(v, "resultTabControl"), TabControl).SelectedTab)
+            Assert.Same(PrivateField(v, "messagesTabPage"), CType(PrivateField(v, "resultTabControl"), TabControl).SelectedTab)
         End Using
     End Sub
 
@@ -209,9 +209,9 @@ Public Class IXREREXTests
         Return g
     End Function
 
-    ' P5: results as CSV, group by a field from the grid's menu, export to Excel.
+    ' Results as CSV, group by a field from the grid's menu, export to Excel.
     <Fact>
-    Public Sub P5_ResultGridCopiesGroupsAndExports()
+    Public Sub ResultGridCopiesGroupsAndExports()
         Using host As New Form, g = Grid()
             host.Controls.Add(g) : host.Show()
             Dim nl = Environment.NewLine
@@ -228,16 +228,16 @@ Public Class IXREREXTests
         End Using
     End Sub
 
-    ' P5 through the viewer's toolbar: quick search hides the rows without the text, Clear shows them, the group-by row hides.
+    ' The result grid through the viewer's toolbar: quick search hides the rows without the text, Clear shows them, the group-by row hides.
     <Fact>
-    Public Sub P5_QuickSearchAndGroupByRowFromTheToolbar()
+    Public Sub QuickSearchAndGroupByRowFromTheToolbar()
         Using host As New Form, v As New QueryViewer With {.Dock = DockStyle.Fill}
             host.Controls.Add(v) : host.Show()
             v.InitializeControl()
             Dim g = Grid()
-            CType(Get_(v, "resultContainerPanel"), Panel).Controls.Add(g)
-            Dim click = Sub(n As String) CType(Get_(v, n), ToolStripButton).PerformClick()
-            CType(Get_(v, "toolQuickSearchText"), ToolStripTextBox).Text = " ab "
+            CType(PrivateField(v, "resultContainerPanel"), Panel).Controls.Add(g)
+            Dim click = Sub(n As String) CType(PrivateField(v, n), ToolStripButton).PerformClick()
+            CType(PrivateField(v, "toolQuickSearchText"), ToolStripTextBox).Text = " ab "
             click("toolQuickSerachGo")
             Assert.Equal({True, False}, g.DataRows.Cast(Of Xceed.Grid.DataRow).Select(Function(r) r.Visible))
             click("toolQuickSerachClear")

@@ -3,7 +3,7 @@ Imports Obtaza.Data.Core
 Imports Obtaza.Diagnostics
 Imports Xunit
 
-' D1-D3 against the SQL Server stand-in; the screens run under xvfb-run.
+' The event log, its viewer screens and the log writers against the SQL Server stand-in; the screens run under xvfb-run.
 Public Class DiagnosticsTests
     Implements IClassFixture(Of SqlServerStandIn)
     Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
@@ -19,7 +19,7 @@ Public Class DiagnosticsTests
         Return events
     End Function
 
-    ' D1: an event logged is found again under its date and by a search on its fields; a captured screen is kept.
+    ' An event logged is found again under its date and by a search on its fields; a captured screen is kept.
     <Fact>
     Public Sub EventIsFoundByDateAndBySearch()
         EventManager.CreateErrorEvent("D1", "Posting", "bob", "It failed", "Stack")
@@ -60,7 +60,7 @@ Public Class DiagnosticsTests
         End Using
     End Sub
 
-    ' D2: the viewer lists the dates and shows the first date's events; the detail form steps through them.
+    ' The viewer lists the dates and shows the first date's events; the detail form steps through them.
     <Fact>
     Public Sub ViewerShowsTheDayAndDetailStepsThroughIt()
         EventManager.CreateInfoEvent("D2", "p", "ann", "one", "", "", "", "")
@@ -84,7 +84,7 @@ Public Class DiagnosticsTests
         End Using
     End Sub
 
-    ' D3: a log written as XML, as text and as CSV, read back.
+    ' A log written as XML, as text and as CSV, read back.
     <Fact>
     Public Sub LogsAreWrittenAsXmlTextAndCsv()
         Dim info As New ApplicationServices.AssemblyInfo(GetType(EventManager).Assembly)

@@ -7,7 +7,7 @@ Imports Obtaza.Windows.Forms
 Imports Obtaza.Windows.Forms.XGrid
 Imports Xunit
 
-' W1-W6: the library's dialogs against the SQL Server stand-in and an aiosmtpd sink; run under xvfb-run -a.
+' The library's dialogs against the SQL Server stand-in and an aiosmtpd sink; run under xvfb-run -a.
 Public Class DialogTests
     Implements IClassFixture(Of SqlServerStandIn)
     Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
@@ -62,9 +62,9 @@ Public Class DialogTests
         l.Stop()
     End Function
 
-    ' W1: a mail service entered in the setup form is saved; its test dialog sends a mail to an SMTP sink.
+    ' A mail service entered in the setup form is saved; its test dialog sends a mail to an SMTP sink.
     <Fact>
-    Public Sub W1_MailServiceIsSavedAndSendsATestMail()
+    Public Sub MailServiceIsSavedAndSendsATestMail()
         Dim port As Integer = FreePort()
         Using f As New MailServiceSetupForm
             f.InitializeForm(0)
@@ -111,9 +111,9 @@ Public Class DialogTests
         End Using
     End Sub
 
-    ' W2: field labels of the table picked are edited in the grid and saved row by row; the programs list shows its nine columns.
+    ' Field labels of the table picked are edited in the grid and saved row by row; the programs list shows its nine columns.
     <Fact>
-    Public Sub W2_FieldSettingsPerTableAndProgramsList()
+    Public Sub FieldSettingsPerTableAndProgramsList()
         For Each fs As String() In {({"W2Customer", "Name"}), ({"W2Customer", "Town"}), ({"W2Supplier", "Code"})}
             ' The insert sends the key its caller gives (none is a missing parameter); the table numbers its rows.
             Dim s As FieldSetting = New FieldSettings().AddNew()
@@ -150,9 +150,9 @@ Public Class DialogTests
         End Using
     End Sub
 
-    ' W3: a blank note is refused, a written one accepted; an image is zoomed, rotated and fitted; a list item is picked.
+    ' A blank note is refused, a written one accepted; an image is zoomed, rotated and fitted; a list item is picked.
     <Fact>
-    Public Sub W3_NotesImageViewerAndListSelection()
+    Public Sub NotesImageViewerAndListSelection()
         Using f As New NotesForm
             f.Show()
             Dim texts As List(Of String) = Driving(Sub() C(Of IButtonControl)(f, "ButtonOk").PerformClick())
@@ -230,9 +230,9 @@ Public Class DialogTests
         End Sub
     End Class
 
-    ' W4: the progress form runs its work when opened; the progress grid follows a job's steps and saves the text report.
+    ' The progress form runs its work when opened; the progress grid follows a job's steps and saves the text report.
     <Fact>
-    Public Sub W4_ProgressFormAndProgressGridWithReport()
+    Public Sub ProgressFormAndProgressGridWithReport()
         Using f As New ProgressForm
             AddHandler f.OnFormOpened, Sub(s, e)
                                            f.InitProgressBar(3)
@@ -290,9 +290,9 @@ Public Class DialogTests
         Next
     End Sub
 
-    ' W5: criteria joined with AND and a sort give the WHERE and ORDER BY clauses.
+    ' Criteria joined with AND and a sort give the WHERE and ORDER BY clauses.
     <Fact>
-    Public Sub W5_QueryBuilderGivesWhereAndOrderBy()
+    Public Sub QueryBuilderGivesWhereAndOrderBy()
         Using q As QueryBuilder = NewQueryBuilder()
             Criterion(q, 0, "LIKE", "A%")
             C(Of IButtonControl)(q, "btnAND").PerformClick()
@@ -336,9 +336,9 @@ Public Class DialogTests
         End Using
     End Sub
 
-    ' W6: a grid's columns hidden and shown, the sum row, Ctrl+F find, export to Excel XML and PDF.
+    ' A grid's columns hidden and shown, the sum row, Ctrl+F find, export to Excel XML and PDF.
     <Fact>
-    Public Sub W6_GridColumnsSumsFindAndExport()
+    Public Sub GridColumnsSumsFindAndExport()
         Dim t As New DataTable
         t.Columns.Add("Name") : t.Columns.Add("Town") : t.Columns.Add("Amount", GetType(Decimal))
         t.Rows.Add("Ann", "Leeds", 10.5D) : t.Rows.Add("Bob", "York", 2D) : t.Rows.Add("Cy", "Hull", 7.25D)

@@ -6,10 +6,10 @@ Imports Xunit
 ' The library's data and token holders are shared, and so are the WinForms dialogs: one test at a time in this assembly.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' Jobs S1-S9 of the security part against the SQL Server stand-in, logged in as the built-in admin; screens under xvfb-run -a.
+' The security part (login and logout, consoles, user, role and menu forms, password change, system info, encoding) against the SQL Server stand-in, logged in as the built-in admin; screens under xvfb-run -a.
 Public Class SecurityTests
     Implements IClassFixture(Of SqlServerStandIn), IDisposable
-    Private Shared _n As Integer
+    Private Shared _nameCounter As Integer
     Private ReadOnly _sm As New SecurityManager
 
     Public Sub New(ByVal server As SqlServerStandIn)
@@ -31,16 +31,16 @@ Public Class SecurityTests
     End Function
 
     ' A new user through the library's calls: its login enabled, given a password, and the Administrators role.
-    Private Shared Function NewUser(Optional ByVal pw As String = "pw1", Optional ByVal role As Boolean = True) As SysLogin
-        _n += 1
+    Private Shared Function NewUser(Optional ByVal pw As String = "pw1", Optional ByVal withAdminRole As Boolean = True) As SysLogin
+        _nameCounter += 1
         Dim u As SysUser = New SysUsers().AddNew()
-        u.Username = "user" & _n : u.FirstName = "Ann" : u.LastName = "Lee"
+        u.Username = "user" & _nameCounter : u.FirstName = "Ann" : u.LastName = "Lee"
         u.Update()
         Dim l As SysLogin = LoginOf(u.SysUserId)
         l.ModifiedBy = "admin"
         l.EnableAccount()
         l.ChangePassword(pw)
-        If role Then
+        If withAdminRole Then
             Dim r As UserRole = New UserRoles().AddNew()
             r.SysUserID = u.SysUserId : r.SysRoleID = 1 : r.DateAdded = Now : r.LoginName = "admin"
             r.Update()
@@ -49,9 +49,9 @@ Public Class SecurityTests
     End Function
 
     Private Shared Function NewRole() As SysRole
-        _n += 1
+        _nameCounter += 1
         Dim r As SysRole = New SysRoles().AddNew()
-        r.RoleName = "role" & _n : r.Description = "Role " & _n : r.DateCreated = Now : r.CreatedBy = "admin"
+        r.RoleName = "role" & _nameCounter : r.Description = "Role " & _nameCounter : r.DateCreated = Now : r.CreatedBy = "admin"
         r.Update()
         Return r
     End Function
@@ -103,7 +103,7 @@ Public Class SecurityTests
     Private Shared ReadOnly Ok As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.OK
 
     <Fact>
-    Public Sub S1_LogsInByNameAndPassword()
+    Public Sub LogsInByNameAndPassword()
         Dim l As SysLogin = NewUser()
         Dim token As SecurityToken = CType(_sm.LoginUser(l.LoginName, "pw1"), SecurityToken)
         Dim id As UserIdentity = CType(token.Identity, UserIdentity)
@@ -114,7 +114,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S2_LogsOutOneAndAllAndForcesLogOut()
+    Public Sub LogsOutOneAndAllAndForcesLogOut()
         Dim a As SysLogin = NewUser(), b As SysLogin = NewUser()
         Dim token As SecurityToken = CType(_sm.LoginUser(a.LoginName, "pw1"), SecurityToken)
         _sm.LoginUser(b.LoginName, "pw1")
@@ -149,7 +149,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S3_ConsolesListUsersAndRoles()
+    Public Sub ConsolesListUsersAndRoles()
         Dim l As SysLogin = NewUser()
         Using f As New SecurityConsoleForm
             f.InitializeForm(True)
@@ -175,7 +175,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S4_AddsUserThroughTheForm()
+    Public Sub AddsUserThroughTheForm()
         Using f As New ManageUserForm
             f.InitializeForm()
             f.Show()
@@ -199,7 +199,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S4_EditsUserLoginAndRoles()
+    Public Sub EditsUserLoginAndRoles()
         Dim l As SysLogin = NewUser()
         Using f As New ManageUserForm
             f.InitializeForm(CInt(l.SysUserID))
@@ -252,7 +252,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S5_AddsEditsAndDeletesRole()
+    Public Sub AddsEditsAndDeletesRole()
         Dim id As Integer
         Using f As New ManageRolesForm
             f.InitializeForm()
@@ -285,7 +285,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S6_GrantsMenuGroupsAndItemsToRole()
+    Public Sub GrantsMenuGroupsAndItemsToRole()
         Dim role As SysRole = NewRole()
         Using f As New ManageMenuForm
             f.InitializeForm(role.SysRoleID)
@@ -305,7 +305,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S6_RemovesOneItemOfAGroupAndTheGroupWithItsLastItem()
+    Public Sub RemovesOneItemOfAGroupAndTheGroupWithItsLastItem()
         Dim role As SysRole = NewRole()
         Using f As New ManageMenuForm
             f.InitializeForm(role.SysRoleID)
@@ -329,7 +329,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S7_ChangesPasswordInTheDialog()
+    Public Sub ChangesPasswordInTheDialog()
         Dim l As SysLogin = NewUser()
         Using f As New ChangePasswordForm
             f.InitializeForm(CInt(l.SysUserID))
@@ -348,7 +348,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S8_SystemInfoUserMenusAndCompanies()
+    Public Sub SystemInfoUserMenusAndCompanies()
         Assert.Equal("Obtaza", _sm.SystemInfo.ProductName)
         Dim users As New SysUsers
         users.Load(CInt(NewUser().SysUserID))
@@ -373,7 +373,7 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
-    Public Sub S9_EncodesTextAndConnectionStringPassword()
+    Public Sub EncodesTextAndConnectionStringPassword()
         Dim d As New DataProtectionService
         Assert.Equal("YQBkAG0AaQBuAA==", d.Encrypt("admin"))
         Assert.Equal("admin", d.Decrypt("YQBkAG0AaQBuAA=="))
@@ -432,7 +432,7 @@ Public Class SecurityTests
 
     <Fact>
     Public Sub LoginWithoutRoleIsRefused()
-        Assert.Throws(Of AvUserNotAssociatedWithAnyRoleException)(Function() _sm.LoginUser(NewUser(role:=False).LoginName, "pw1"))
+        Assert.Throws(Of AvUserNotAssociatedWithAnyRoleException)(Function() _sm.LoginUser(NewUser(withAdminRole:=False).LoginName, "pw1"))
     End Sub
 
     <Fact>

@@ -23,10 +23,10 @@ namespace dbsrv.Tests
             Environment.CurrentDirectory = dir;
             try { Type.GetType("dbsrv.Program, dbsrv").GetMethod("Main", BindingFlags.Static | BindingFlags.NonPublic).Invoke(null, new object[] { args }); }
             finally { Environment.CurrentDirectory = old; }
-            var result = Path.Combine(dir, "args.txt");
-            for (int i = 0; i < 50 && !File.Exists(result); i++) Thread.Sleep(100);
+            var argsFile = Path.Combine(dir, "args.txt");
+            for (int i = 0; i < 50 && !File.Exists(argsFile); i++) Thread.Sleep(100);
             Thread.Sleep(100);
-            return File.ReadAllText(result).Trim();
+            return File.ReadAllText(argsFile).Trim();
         }
 
         static string NewDir()

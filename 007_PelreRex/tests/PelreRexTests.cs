@@ -78,7 +78,7 @@ namespace PelreRex.Tests
         }
 
         [Fact]
-        public void R1_NoLicenseFileIsRefusedByTheServer()
+        public void NoLicenseFileIsRefusedByTheServer()
         {
             File.Delete(Config.GetLicenseFileName("MCTEST"));
             Config._clientCode = "C1";
@@ -100,10 +100,10 @@ namespace PelreRex.Tests
         public void LicenseFileIsRefusedWhenTheServerCannotBeReached()
         {
             WriteLicenseFile(LicenseXml(100, 14, 5, 2));
-            String server = Config.BaseURLOverwrite;
+            String savedBaseUrl = Config.BaseURLOverwrite;
             Config.BaseURLOverwrite = "http://127.0.0.1:" + FreePort();
             try { Assert.StartsWith("It has been 2 days since the license could be validated on-line.", Assert.Throws<ValidateLicenseExException>(() => LicenseService.ValidateLicenseEx("MCTEST")).Message); }
-            finally { Config.BaseURLOverwrite = server; }
+            finally { Config.BaseURLOverwrite = savedBaseUrl; }
         }
 
         [Fact]
@@ -115,7 +115,7 @@ namespace PelreRex.Tests
         }
 
         [Fact]
-        public void R2_NewerVersionOffersTheDownload()
+        public void NewerVersionOffersTheDownload()
         {
             String offered = null;
             using (System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 200 })

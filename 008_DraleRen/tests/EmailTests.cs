@@ -16,7 +16,7 @@ namespace DraleRen.Tests
     {
         private static string SettingsFile { get { return Component.ApplicationFolderPath + "\\Settings.xml"; } }
 
-        // E1: a silent send of a good mail, a mail with a bad address and an unticked one to an
+        // A silent send of a good mail, a mail with a bad address and an unticked one to an
         // SMTP sink (Debian's aiosmtpd) on this machine, the server coming from the settings.
         [Fact]
         public void SendEmailsSilent_SendsToSmtpServerOfSettingsAndCollectsResponses()
@@ -88,7 +88,7 @@ namespace DraleRen.Tests
             Assert.Equal(50, processor.ProgressPercent);
         }
 
-        // E1: the e-mail grid filled with two mails, exported as a SpreadsheetML workbook of its
+        // The e-mail grid filled with two mails, exported as a SpreadsheetML workbook of its
         // shown columns in their order.
         [Fact]
         public void XLExporter_WritesTheShownColumnsOfTheEmailGrid()

@@ -46,7 +46,7 @@ namespace SageL50Shell.Core.Tests
     public class StartUpTests
     {
         [Fact]
-        public void H1_DataPathComesFromTheSettingsFileAndMustHoldACompanyFile()
+        public void DataPathComesFromTheSettingsFileAndMustHoldACompanyFile()
         {
             Assert.Equal(Properties.Resources.MsgError_SageBasePathNotProvidedMessage, Shell.StartUpError);
             SettingsFile.ResetSageBasePath(Shell.Dir);
@@ -61,7 +61,7 @@ namespace SageL50Shell.Core.Tests
         }
 
         [Fact]
-        public void H1_SageVersionComesFromTheLastTwoDigitsOfTheAssemblyName()
+        public void SageVersionComesFromTheLastTwoDigitsOfTheAssemblyName()
         {
             Assert.NotNull(Shell.StartUpError);
             Assert.Equal("22", Component.GetSageShellVersion());
@@ -70,7 +70,7 @@ namespace SageL50Shell.Core.Tests
         }
 
         [Fact]
-        public void H1_RegistrationAsksForTheKeysAgainWhileTheSageDataObjectsRefuseThem()
+        public void RegistrationAsksForTheKeysAgainWhileTheSageDataObjectsRefuseThem()
         {
             Assert.NotNull(Shell.StartUpError);
             SettingsFile.ResetSageBasePath(Shell.Dir);
@@ -91,7 +91,7 @@ namespace SageL50Shell.Core.Tests
         }
 
         [Fact]
-        public void H1_CompanyLoginGoesThroughTheCompanyAndLoginForms()
+        public void CompanyLoginGoesThroughTheCompanyAndLoginForms()
         {
             MethodInfo login = typeof(Component).GetMethod("SageLine50Login", BindingFlags.NonPublic | BindingFlags.Static);
             bool loggedIn = false;
@@ -110,7 +110,7 @@ namespace SageL50Shell.Core.Tests
         }
 
         [Fact]
-        public void H1_AMissingDatabaseIsRaisedThenCopiedFromTheTemplate_MissingHere()
+        public void AMissingDatabaseIsRaisedThenCreationFailsWithoutTheTemplate()
         {
             MethodInfo check = typeof(Component).GetMethod("CheckConnection", BindingFlags.NonPublic | BindingFlags.Static);
             File.Move(Shell.Database, Shell.Database + ".away");
@@ -134,7 +134,7 @@ namespace SageL50Shell.Core.Tests
     public class ServiceTests
     {
         [Fact]
-        public void H2_BackUpFormZipsTheDatabaseIntoTheChosenFolder()
+        public void BackUpFormZipsTheDatabaseIntoTheChosenFolder()
         {
             Assert.NotNull(Shell.StartUpError);
             string folder = Directory.CreateDirectory(Path.Combine(Shell.Dir, "backups")).FullName;
@@ -165,7 +165,7 @@ namespace SageL50Shell.Core.Tests
         }
 
         [Fact]
-        public void H2_SettingsAreSavedAndReadBack()
+        public void SettingsAreSavedAndReadBack()
         {
             Assert.NotNull(Shell.StartUpError);
             SettingsFile.ResetSageBasePath(Shell.Dir);
@@ -183,7 +183,7 @@ namespace SageL50Shell.Core.Tests
         }
 
         [Fact]
-        public void H2_ErrorOfLastResortIsWrittenToANewLogFileEachTime()
+        public void ErrorOfLastResortIsWrittenToANewLogFileEachTime()
         {
             Assert.NotNull(Shell.StartUpError);
             string source = "Test" + Guid.NewGuid().ToString("N");
@@ -197,7 +197,7 @@ namespace SageL50Shell.Core.Tests
         }
 
         [Fact]
-        public void H2_LicenceAgreementReturnsTheUsersChoice()
+        public void LicenceAgreementReturnsTheUsersChoice()
         {
             using (var form = new License.AcceptLicenseAgreementForm())
             {

@@ -3,7 +3,7 @@ Imports Xunit
 ''' <summary>Screens and pickers; run under xvfb-run.</summary>
 Public Class FormTests
 
-    ' G1: the company list shows the companies of the data folder (not one whose SETUP.DTA cannot be opened), and the
+    ' The company list shows the companies of the data folder (not one whose SETUP.DTA cannot be opened), and the
     ' login form connects with the name and password typed in.
     <Fact>
     Public Sub CompanyListAndLoginForm()
@@ -25,7 +25,7 @@ Public Class FormTests
         Assert.Equal("MANAGER", MySage.SageApplication.SageUserName)
     End Sub
 
-    ' G2: the code pickers list what the company holds.
+    ' The code pickers list what the company holds.
     <Fact>
     Public Sub PickersListTheCompanyCodes()
         Dim c As New Company

@@ -11,7 +11,7 @@ Public Class SageTests
         Return c
     End Function
 
-    ' G1: log in to a company; a wrong password keeps the last good login.
+    ' Log in to a company; a wrong password keeps the last good login.
     <Fact>
     Public Sub LoginConnectsAndWrongPasswordIsRefused()
         Dim c As New Company
@@ -35,7 +35,7 @@ Public Class SageTests
         Assert.Throws(Of Exception)(Function() app.Line50)
     End Sub
 
-    ' G2: each lookup the services use.
+    ' Each lookup the services use.
     <Fact>
     Public Sub LookupsReadTheCompanyRecords()
         Dim c As New Company
@@ -67,7 +67,7 @@ Public Class SageTests
         Assert.Throws(Of Exception)(Function() MySage.GetDeliveryAddress("B002", 2))
     End Sub
 
-    ' G3: bank transfer, bank payment, journal.
+    ' Bank transfer, bank payment, journal.
     <Fact>
     Public Sub BankTransferPaymentAndJournalArePosted()
         Dim c As New Company
@@ -102,7 +102,7 @@ Public Class SageTests
         Assert.Empty(c.Rows("TransactionPost"))
     End Sub
 
-    ' G3: purchase invoice and payment, allocated against each other.
+    ' Purchase invoice and payment, allocated against each other.
     <Fact>
     Public Sub PurchaseInvoicePaymentAndAllocation()
         Dim c As New Company
@@ -128,7 +128,7 @@ Public Class SageTests
         Assert.Equal(0L, invoice.ReturnedURN)
     End Sub
 
-    ' G3: sales invoice, opening balance (defaults written back) and receipt.
+    ' Sales invoice, opening balance (defaults written back) and receipt.
     <Fact>
     Public Sub SalesInvoiceOpeningBalanceAndReceipt()
         Dim c As New Company
@@ -152,7 +152,7 @@ Public Class SageTests
         Assert.EndsWith("cannot have Nominal Analysis Items", withLines.Exceptions.Single().Message)
     End Sub
 
-    ' G3: a sales order becomes an invoice with stock, free-text and comment lines.
+    ' A sales order becomes an invoice with stock, free-text and comment lines.
     <Fact>
     Public Sub OrderIsPostedAsInvoice()
         Dim c As New Company
@@ -187,7 +187,7 @@ Public Class SageTests
         Assert.Empty(c.Rows("InvoiceRecord"))
     End Sub
 
-    ' G3: supplier, customer and nominal account imports; duplicates are errors or, when ignored, warnings.
+    ' Supplier, customer and nominal account imports; duplicates are errors or, when ignored, warnings.
     <Fact>
     Public Sub AccountsAreImportedAndDuplicatesReported()
         Dim c As New Company

@@ -21,7 +21,7 @@ namespace BriteZa.Tests
         const string EngineKey = @"SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\BriteZaTestAccessEngine";
 
         [Fact]
-        public void P7_WithoutTheAccessEngineStartUpOffersItsDownload()
+        public void WithoutTheAccessEngineStartUpOffersItsDownload()
         {
             Registry.LocalMachine.DeleteSubKey(EngineKey, false);
             var seen = Ui.Run(() => Main(),
@@ -33,7 +33,7 @@ namespace BriteZa.Tests
 
         /// <summary>The licence server stand-in on a free 127.0.0.1 port, PelreRex's setting pointed at it; no licence file.</summary>
         [Fact]
-        public void P7_WithoutALicenceStartUpEndsAtTheLicenceCheck()
+        public void WithoutALicenceStartUpEndsAtTheLicenceCheck()
         {
             var listener = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
             listener.Start();
@@ -64,7 +64,7 @@ namespace BriteZa.Tests
         }
 
         [Fact]
-        public void P6_FailedCompactAndRepairIsShownWithItsMessage()
+        public void FailedCompactAndRepairIsShownWithItsMessage()
         {
             var seen = Ui.Run(() => DataMaintenanceManager.DatabaseCompactAndRepair_AfterRun_ShowMessage(new[] { "compactAndRepair=0|File in use#NL#by another user" }),
                 ("MessageBoxForm", f => Ui.Answer(f, DialogResult.OK)));
@@ -114,19 +114,19 @@ namespace BriteZa.Tests
 
         /// <summary>The main window's Compact &amp; Repair: dbsrv compacts the database and restarts a script named BriteZa.exe in the current folder.</summary>
         [Fact]
-        public void P6_CompactAndRepairStartsDbsrvFromTheProgramFolder()
+        public void CompactAndRepairStartsDbsrvFromTheProgramFolder()
         {
             File.WriteAllText(Path.Combine(Dir, "BriteZa.exe"), "#!/bin/sh\necho \"$@\" > args.txt\n");
             System.Diagnostics.Process.Start("chmod", "+x " + Path.Combine(Dir, "BriteZa.exe")).WaitForExit();
             System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("mono", typeof(WindowTests).Assembly.Location) { UseShellExecute = false, WorkingDirectory = Dir }).WaitForExit();
-            var args = Path.Combine(Dir, "args.txt");
-            for (int i = 0; i < 200 && !File.Exists(args); i++) System.Threading.Thread.Sleep(100);
+            var argsFile = Path.Combine(Dir, "args.txt");
+            for (int i = 0; i < 200 && !File.Exists(argsFile); i++) System.Threading.Thread.Sleep(100);
             System.Threading.Thread.Sleep(100);
-            Assert.Equal("compactAndRepair=1|", File.ReadAllText(args).Trim());
+            Assert.Equal("compactAndRepair=1|", File.ReadAllText(argsFile).Trim());
         }
 
         [Fact]
-        public void P8_SetUpWizardValidatesEachPageBeforeMovingOn()
+        public void SetUpWizardValidatesEachPageBeforeMovingOn()
         {
             var shop = McConnect.ComponentManager.Shops.AddNew();
             shop.ShopCode = "R1";
@@ -159,7 +159,7 @@ namespace BriteZa.Tests
         }
 
         [Fact]
-        public void P9_MainWindowOpensPurgeBackUpAndUpdateCheckAndAsksForARestart()
+        public void MainWindowOpensPurgeBackUpAndUpdateCheckAndAsksForARestart()
         {
             var seen = Ui.Run(() =>
             {
@@ -189,7 +189,7 @@ namespace BriteZa.Tests
             f.BeginInvoke((Action)(() => f.MainMenuStrip.Items.Cast<ToolStripItem>().Single(i => i.Text.Replace("&&", "&") == item.Replace("&&", "&")).PerformClick()));
 
         [Fact]
-        public void P10_PurgeWithoutASelectedInvoiceIsRefused()
+        public void PurgeWithoutASelectedInvoiceIsRefused()
         {
             bool purgeOnHistoryTab = true;
             var seen = Ui.Run(() =>
