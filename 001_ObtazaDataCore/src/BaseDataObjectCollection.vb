@@ -133,17 +133,17 @@ Public MustInherit Class BaseDataObjectCollection(Of T)
     Public Overridable Function Search(ByVal oQuery As Query) As Boolean
         Dim oQueryFilters As ArrayList = oQuery.Filters()
         Dim sql As String = String.Format("SELECT * FROM {0} WHERE ", GetBaseTableName())
-        Dim filterClause As String = String.Empty
+        Dim searchCondition As String = String.Empty
         Dim clauses As New ArrayList
 
         Dim i As Integer
         For i = 0 To oQueryFilters.Count - 1
             Dim flts As Filters = CType(oQueryFilters(0), Filters)
-            filterClause = ProcessFilters(flts)
-            filterClause = String.Format("({0})", filterClause)
+            searchCondition = ProcessFilters(flts)
+            searchCondition = String.Format("({0})", searchCondition)
         Next
 
-        sql = String.Format("{0} {1}", sql, filterClause)
+        sql = String.Format("{0} {1}", sql, searchCondition)
         Dim cmd As SqlCommand = PrepareTextCommand(sql)
         Return ProcessReader(cmd.ExecuteReader)
     End Function
@@ -155,24 +155,24 @@ Public MustInherit Class BaseDataObjectCollection(Of T)
     End Function
 
     Protected Overloads Function ProcessFilters(ByVal oFilters As Filters) As String
-        Dim filterClause As String = String.Empty
-        Dim Count As Integer = oFilters.Count
+        Dim clause As String = String.Empty
+        Dim filterCount As Integer = oFilters.Count
         Dim i As Integer = 0
         Dim clauses As New ArrayList
-        Dim objType As Object
+        Dim filterItem As Object
 
-        While (i < Count)
+        While (i < filterCount)
 
-            objType = oFilters.Item(i)
+            filterItem = oFilters.Item(i)
 
-            If objType.GetType() Is GetType(Filters) Then
-                filterClause = ProcessFilters(objType)
+            If filterItem.GetType() Is GetType(Filters) Then
+                clause = ProcessFilters(filterItem)
                 i += 1
-                clauses.Add(filterClause)
+                clauses.Add(clause)
 
             Else
-                filterClause = String.Format("({0})", BuildFilterClause(objType))
-                clauses.Add(filterClause)
+                clause = String.Format("({0})", BuildFilterClause(filterItem))
+                clauses.Add(clause)
                 i += 1
             End If
 
@@ -209,7 +209,7 @@ Public MustInherit Class BaseDataObjectCollection(Of T)
 
         Dim fCls As String
         If field.DataType Is GetType(String) Then
-            fCls = String.Format("{0} {1} '{2}'", field.FieldName, SqlComparisionOperator.GetKeyword(field.FilterOperator), Replace(Convert.ToString(field.Value), "'", "''"))
+            fCls = String.Format("{0} {1} '{2}'", field.FieldName, SqlComparisionOperator.GetKeyword(field.FilterOperator), Replace(field.Value, "'", "''"))
 
         ElseIf field.DataType Is GetType(DateTime) Then
 
@@ -220,7 +220,7 @@ Public MustInherit Class BaseDataObjectCollection(Of T)
             End If
 
         Else
-            fCls = String.Format("{0} {1} '{2}'", field.FieldName, SqlComparisionOperator.GetKeyword(field.FilterOperator), Replace(Convert.ToString(field.Value), "'", "''"))
+            fCls = String.Format("{0} {1} '{2}'", field.FieldName, SqlComparisionOperator.GetKeyword(field.FilterOperator), Replace(field.Value, "'", "''"))
         End If
 
         Return fCls
@@ -245,13 +245,13 @@ Public MustInherit Class BaseDataObjectCollection(Of T)
         Try
             Dim yesRecordsFound As Boolean = reader.HasRows
             Me.Clear()
-            Dim lb As Object
+            Dim newItem As Object
             If reader.HasRows() Then
                 While reader.Read
                     'Create new instance of dataobject and populate
-                    lb = Me.AddNew
+                    newItem = Me.AddNew
                     Dim iper As IPersistentObject
-                    iper = CType(lb, IPersistentObject)
+                    iper = CType(newItem, IPersistentObject)
                     iper.DBServer = _server
                     iper.Populate(reader)
                 End While

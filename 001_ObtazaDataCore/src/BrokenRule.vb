@@ -60,7 +60,6 @@ Public Class BrokenRule
     End Sub
 
     Public Function Copy() As BrokenRule
-        Dim rule As New BrokenRule(RecordID, RuleException, SourceField, Description, DataSource)
-        Return rule
+        Return New BrokenRule(RecordID, RuleException, SourceField, Description, DataSource)
     End Function
 End Class

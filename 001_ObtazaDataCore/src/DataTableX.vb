@@ -127,18 +127,18 @@ Imports System.Data.OleDb
             End If
             Dim tempCopy As String = String.Empty
             Try
-                Dim filePath As String = IO.Path.GetDirectoryName(csvFileFullPath)
+                Dim folderPath As String = IO.Path.GetDirectoryName(csvFileFullPath)
                 Dim fileNameOnly As String = IO.Path.GetFileName(csvFileFullPath)
                 Dim commandText As String = String.Empty
                 If fileNameOnly.Trim.Contains(" ") Then
-                    tempCopy = String.Format("{0}\{1}", filePath, IO.Path.GetFileName(IO.Path.GetTempFileName))
+                    tempCopy = String.Format("{0}\{1}", folderPath, IO.Path.GetFileName(IO.Path.GetTempFileName))
                     IO.File.Copy(csvFileFullPath, tempCopy)
                     commandText = String.Format("SELECT * FROM {0}", IO.Path.GetFileName(tempCopy))
                 Else
                     commandText = String.Format("SELECT * FROM {0}", fileNameOnly)
                 End If
 
-                Dim connectionString As String = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties=Text;", filePath)
+                Dim connectionString As String = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties=Text;", folderPath)
                 Using cn As New OleDbConnection(connectionString)
                     cn.Open()
                     Dim da As New OleDbDataAdapter

@@ -44,7 +44,6 @@ Imports Obtaza.CodeBase
         End Property
 
         Public Overrides Function Copy() As CodeBase.CollectionItemBase
-            Dim oNewItem As New DataValueItem(ItemText, ItemKey)
-            Return oNewItem
+            Return New DataValueItem(ItemText, ItemKey)
         End Function
     End Class

@@ -219,7 +219,7 @@ Public MustInherit Class OleDbBaseDataObjectCollection(Of T)
         Dim strSearch As String = String.Empty
         Dim iFilterCount As Integer = oFilters.Count
         Dim i As Integer = 0
-        Dim aryParameters As New ArrayList
+        Dim clauses As New ArrayList
         Dim strSearchClause As String
         While i < iFilterCount
             Dim oFilterItem As Object = oFilters.Item(i)
@@ -227,21 +227,21 @@ Public MustInherit Class OleDbBaseDataObjectCollection(Of T)
             If oFilterItem.GetType() Is GetType(Filters) Then
                 strSearch = Me.ProcessFilters(CType(oFilterItem, Filters))
                 i = i + 1
-                aryParameters.Add(strSearch)
+                clauses.Add(strSearch)
             Else
                 strSearch = String.Format("({0})", Me.BuildFilterClause(CType(oFilterItem, Filter)))
-                aryParameters.Add(strSearch)
+                clauses.Add(strSearch)
                 i = i + 1
             End If
         End While
 
         strSearchClause = String.Empty
-        If aryParameters.Count = 1 Then
-            strSearchClause = aryParameters(0)
+        If clauses.Count = 1 Then
+            strSearchClause = clauses(0)
         Else
-            For j As Integer = 0 To aryParameters.Count - 1
-                strSearchClause = String.Format("{0} {1}", strSearchClause, aryParameters(j))
-                If j + 1 < aryParameters.Count Then
+            For j As Integer = 0 To clauses.Count - 1
+                strSearchClause = String.Format("{0} {1}", strSearchClause, clauses(j))
+                If j + 1 < clauses.Count Then
                     strSearchClause = String.Format("{0} {1}", strSearchClause, [Enum].GetName(GetType(LogicalOperator), oFilters.LogicalOperator))
                 Else
                     strSearchClause = String.Format("({0})", strSearchClause)
@@ -270,7 +270,7 @@ Public MustInherit Class OleDbBaseDataObjectCollection(Of T)
             where = String.Format("{0} {1} '{2}'",
                                   field.FieldName,
                                   SqlComparisionOperator.GetKeyword(field.FilterOperator),
-                                  Replace(Convert.ToString(field.Value), "'", "''"))
+                                  Replace(field.Value, "'", "''"))
         ElseIf field.DataType Is GetType(DateTime) Then
 
             If Not (field.FilterOperator = FilterOperator.IsLike) And
@@ -389,8 +389,7 @@ Public MustInherit Class OleDbBaseDataObjectCollection(Of T)
             Dim cmd As IDbCommand
 
             cmd = PrepareTextCommand(String.Format("SELECT Count(*) FROM {0}", Me.GetBaseTableName))
-            Dim iRecordCount As Integer = CInt(cmd.ExecuteScalar)
-            Return iRecordCount
+            Return CInt(cmd.ExecuteScalar)
         End Get
     End Property
 

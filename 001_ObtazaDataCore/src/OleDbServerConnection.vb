@@ -184,9 +184,7 @@ Public Class OleDbServerConnection
         Open()
         Dim cmd As New OleDbCommand(sqlString, _
             CType(ActiveConnection, OleDb.OleDbConnection))
-        Dim oDataReader As OleDbDataReader
-        oDataReader = cmd.ExecuteReader()
-        Return oDataReader
+        Return cmd.ExecuteReader()
     End Function
 
     <Obsolete("This method is now obsolete.Please use ExecuteProcAndReturnReader")> _
@@ -197,9 +195,7 @@ Public Class OleDbServerConnection
         cmd.CommandText = storedProcedureName
         cmd.Connection = CType(_activeConnection, OleDb.OleDbConnection)
         cmd.Transaction = CType(_activeTransaction, OleDb.OleDbTransaction)
-        Dim oDataReader As OleDbDataReader
-        oDataReader = cmd.ExecuteReader()
-        Return oDataReader
+        Return cmd.ExecuteReader()
     End Function
     ''' <summary>
     ''' Execute a stored procedure and return everything in a data reader
@@ -214,9 +210,7 @@ Public Class OleDbServerConnection
         cmd.CommandText = storedProcedureName
         cmd.Connection = CType(_activeConnection, OleDb.OleDbConnection)
         cmd.Transaction = CType(_activeTransaction, OleDb.OleDbTransaction)
-        Dim oDataReader As OleDbDataReader
-        oDataReader = cmd.ExecuteReader()
-        Return oDataReader
+        Return cmd.ExecuteReader()
     End Function
     ''' <summary>
     ''' Execute specified SqlCommand object and return a DataReader
@@ -227,9 +221,7 @@ Public Class OleDbServerConnection
     Public Function ExecuteCommandAndReturnReader(ByVal cmd As OleDbCommand) As OleDbDataReader
         Open()
         cmd.Connection = CType(_activeConnection, OleDb.OleDbConnection)
-        Dim reader As OleDbDataReader
-        reader = cmd.ExecuteReader
-        Return reader
+        Return cmd.ExecuteReader
     End Function
     ''' <summary>
     ''' Execute SqlCommand object and return datatable
@@ -250,9 +242,7 @@ Public Class OleDbServerConnection
         Dim cmd As New OleDbCommand(sqlString, _
             CType(ActiveConnection, OleDb.OleDbConnection))
         cmd.CommandType = CommandType.Text
-        Dim rowsAffected As Integer
-        rowsAffected = cmd.ExecuteNonQuery()
-        Return rowsAffected
+        Return cmd.ExecuteNonQuery()
     End Function
     ''' <summary>
     ''' Execute and return the results as scalar. Returns nothing if the sql statement does not return any values

@@ -208,14 +208,14 @@ Public Class SQLBackupManager
             ' Bytes become kilobytes through floating division, rounded to even on assignment to
             ' Long. For example, 1536 bytes gives 1.5, which becomes 2, and 2560 bytes gives 2.5,
             ' which also becomes 2.
-            Dim totalBytesToTransfer As Long = e.TotalBytesToTransfer / 1024
-            Dim totalBytesTransferred As Long = e.BytesTransferred / 1024
+            Dim totalKilobytesToTransfer As Long = e.TotalBytesToTransfer / 1024
+            Dim kilobytesTransferred As Long = e.BytesTransferred / 1024
 
 
             ' SaveProgress fires for several event types, some with no byte totals. Those are
             ' skipped, as is any file under 512 bytes, whose total rounds to 0.
-            If totalBytesToTransfer > 0 Then
-                _zipProgresEventHandler.Invoke(totalBytesTransferred, totalBytesToTransfer)
+            If totalKilobytesToTransfer > 0 Then
+                _zipProgresEventHandler.Invoke(kilobytesTransferred, totalKilobytesToTransfer)
 
             End If
 

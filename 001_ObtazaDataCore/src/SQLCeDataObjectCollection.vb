@@ -242,20 +242,20 @@ Public MustInherit Class SQLCeBaseDataObjectCollection(Of T)
         Dim index As Integer = 0
         Dim partsArrayList As ArrayList = New ArrayList
 
-        Dim count As Integer = oFilters.Count()
-        Do While index < count
-            Dim o As Object
+        Dim filterCount As Integer = oFilters.Count()
+        Do While index < filterCount
+            Dim filterItem As Object
 
-            o = oFilters.Item(index)
+            filterItem = oFilters.Item(index)
             
             ' The type test is exact. An entry whose type only derives from Filters is not
             ' recursed into; it goes down the Filter branch instead.
-            If o.GetType() Is GetType(Filters) Then
-                filterString = ProcessFilters(CType(o, Filters))
+            If filterItem.GetType() Is GetType(Filters) Then
+                filterString = ProcessFilters(CType(filterItem, Filters))
                 index = index + 1
                 partsArrayList.Add(filterString)
             Else
-                filterString = String.Format("({0})", BuildFilterClause(CType(o, Filter)))
+                filterString = String.Format("({0})", BuildFilterClause(CType(filterItem, Filter)))
                 partsArrayList.Add(filterString)
                 index = index + 1
             End If
@@ -273,9 +273,9 @@ Public MustInherit Class SQLCeBaseDataObjectCollection(Of T)
             'logical operator applies to all parameters added outside of its parenthesis
             'ie. ((parameter1 <logicaloperator> parameter2) <logicaloperator> parameter3)
         
-            For Off As Integer = 0 To partsArrayList.Count - 1
-                sqlCondition = String.Format("{0} {1}", sqlCondition, partsArrayList.Item(Off))
-                If Off + 1 < partsArrayList.Count Then
+            For partIndex As Integer = 0 To partsArrayList.Count - 1
+                sqlCondition = String.Format("{0} {1}", sqlCondition, partsArrayList.Item(partIndex))
+                If partIndex + 1 < partsArrayList.Count Then
                     ' The enum member name is written straight into the SQL text, so
                     ' LogicalOperator member names must also be valid SQL keywords.
                     sqlCondition = String.Format("{0} {1}", sqlCondition, [Enum].GetName(GetType(LogicalOperator), oFilters.LogicalOperator))
@@ -371,7 +371,7 @@ Public MustInherit Class SQLCeBaseDataObjectCollection(Of T)
         Try
             ' Captured before any Read. The return value says whether the query matched rows,
             ' whatever ThrowNoDataException is set to.
-            Dim _hasRows As Boolean = reader.HasRows
+            Dim hasRows As Boolean = reader.HasRows
 
 
             'populate the generic collection object
@@ -406,7 +406,7 @@ Public MustInherit Class SQLCeBaseDataObjectCollection(Of T)
             ' Runs only after a successful load, including an empty load when ThrowNoDataException
             ' is off.
             OnProcessReaderComplete()
-            Return _hasRows
+            Return hasRows
 
         Catch ex As Exception
             Throw (ex)
@@ -444,8 +444,7 @@ Public MustInherit Class SQLCeBaseDataObjectCollection(Of T)
             ' Counts every row of the base table, so FilterClause and earlier searches do not
             ' narrow it. Each read runs a new query.
             Dim cmd As IDbCommand = PrepareTextCommand(String.Format("SELECT Count(*) FROM {0}", GetBaseTableName()))
-            Dim rowCount As Integer = CType(cmd.ExecuteScalar(), Integer)
-            Return rowCount
+            Return CType(cmd.ExecuteScalar(), Integer)
         End Get
     End Property
 

@@ -184,15 +184,12 @@ Public Class SQLCeServerConnection
     Public Function ExecuteAndReturnReader(ByVal sqlString As String) As SqlCeDataReader
         Me.Open()
         Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection)
-        Dim rdr As SqlCeDataReader = cmd.ExecuteReader
 
-        Return rdr
+        Return cmd.ExecuteReader
     End Function
 
     <Obsolete("This method is now obsolete.Please use ExecuteProcAndReturnReader")> _
     Public Function ExecuteSP(ByVal storedProcedureName As String) As SqlCeDataReader
-        Dim rdr As SqlCeDataReader
-
         'Establush connection if not present
         Me.Open()
 
@@ -206,14 +203,10 @@ Public Class SQLCeServerConnection
         End With
 
         'Execute Stored Proc
-        rdr = cmd.ExecuteReader
-
-        Return rdr
+        Return cmd.ExecuteReader
     End Function
 
     Public Function ExecuteProcAndReturnReader(ByVal storedProcedureName As String) As SqlCeDataReader
-        Dim rdr As SqlCeDataReader
-
         'Establush connection if not present
         Me.Open()
 
@@ -227,9 +220,7 @@ Public Class SQLCeServerConnection
         End With
 
         'Execute Stored Proc
-        rdr = cmd.ExecuteReader
-
-        Return rdr
+        Return cmd.ExecuteReader
     End Function
 
     ''' <summary>
@@ -240,8 +231,6 @@ Public Class SQLCeServerConnection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function ExecuteCommandAndReturnReader(ByVal cmd As SqlCeCommand) As SqlCeDataReader
-        Dim rdr As SqlCeDataReader
-
         'Establush connection if not present
         Me.Open()
         ' The caller's connection is replaced by the active one. Its Transaction and parameters
@@ -249,9 +238,7 @@ Public Class SQLCeServerConnection
         cmd.Connection = _activeConnection
 
         'Execute command
-        rdr = cmd.ExecuteReader
-
-        Return rdr
+        Return cmd.ExecuteReader
     End Function
 
     ''' <summary>
@@ -277,7 +264,6 @@ Public Class SQLCeServerConnection
 
 
     Public Function ExecuteNonQuery(ByVal sqlString As String) As Integer
-        Dim result As Integer
         Me.Open()
 
         Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection)
@@ -286,10 +272,8 @@ Public Class SQLCeServerConnection
         cmd.CommandType = CommandType.Text
 
         'Execute query and get result
-        result = cmd.ExecuteNonQuery()
-
         'Return 
-        Return result
+        Return cmd.ExecuteNonQuery()
     End Function
 
     Public Function ExecuteScalar(ByVal sqlString As Object) As Object
@@ -302,19 +286,19 @@ Public Class SQLCeServerConnection
         cmd.CommandType = CommandType.Text
 
         'Execute query and get result
-        Dim r As Object = cmd.ExecuteScalar()
+        Dim scalarValue As Object = cmd.ExecuteScalar()
 
         ' No rows and a database null both come back as Nothing, so callers cannot tell them
         ' apart.
-        If r Is Nothing Then
+        If scalarValue Is Nothing Then
             Return Nothing
         End If
 
-        If r.GetType Is GetType(DBNull) Then
+        If scalarValue.GetType Is GetType(DBNull) Then
             Return Nothing
         End If
 
-        Return r
+        Return scalarValue
     End Function
 
     ''' <summary>

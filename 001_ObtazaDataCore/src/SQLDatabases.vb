@@ -80,7 +80,7 @@ Public Class SQLDatabases(Of SQLDatabase)
             For Each database As Obtaza.Data.Core.SQLDatabase In _databases
                 ' Same rule as the instance lookup: trimmed, case-sensitive, first match. Neither
                 ' name nor any stored Name may be Nothing.
-                If CType(database, Obtaza.Data.Core.SQLDatabase).Name.Trim = name.Trim Then
+                If database.Name.Trim = name.Trim Then
                     Return database
                 End If
             Next

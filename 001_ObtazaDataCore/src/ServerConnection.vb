@@ -82,9 +82,9 @@ Public Class ServerConnection
     ''' and the caller owns and must close it.
     ''' </summary>
     Public Function GetNewConnection() As Common.DbConnection
-        Dim activeConnection As New SqlConnection(_connectionString)
-        activeConnection.Open()
-        Return activeConnection
+        Dim newConnection As New SqlConnection(_connectionString)
+        newConnection.Open()
+        Return newConnection
     End Function
     ''' <summary>
     ''' Setting this does not change IsTransactionActive.
@@ -167,8 +167,7 @@ Public Class ServerConnection
         ' The reader stays open on the shared connection. The caller must close it before another
         ' command uses the connection, unless the connection string enables multiple active result
         ' sets.
-        Dim reader As SqlDataReader = oComm.ExecuteReader
-        Return reader
+        Return oComm.ExecuteReader
     End Function
 
     'executes a stored procedure
@@ -180,9 +179,7 @@ Public Class ServerConnection
         comm.CommandText = storedProcedureName
         comm.Connection = CType(Me._activeConnection, SqlConnection)
         comm.Transaction = CType(_activeTransaction, SqlClient.SqlTransaction)
-        Dim reader As SqlDataReader
-        reader = comm.ExecuteReader
-        Return reader
+        Return comm.ExecuteReader
     End Function
 
 
@@ -195,9 +192,7 @@ Public Class ServerConnection
         ' Passes the current transaction, or Nothing when none is active, so the procedure runs
         ' inside any open transaction.
         comm.Transaction = CType(_activeTransaction, SqlClient.SqlTransaction)
-        Dim reader As SqlDataReader
-        reader = comm.ExecuteReader
-        Return reader
+        Return comm.ExecuteReader
     End Function
 
     ''' <summary>
@@ -208,8 +203,7 @@ Public Class ServerConnection
         ' The caller's connection is replaced by the shared one. The command's Transaction is left
         ' as the caller set it.
         cmd.Connection = CType(_activeConnection, SqlConnection)
-        Dim reader As SqlDataReader = cmd.ExecuteReader
-        Return reader
+        Return cmd.ExecuteReader
     End Function
 
     ''' <summary>
@@ -232,17 +226,14 @@ Public Class ServerConnection
         Open()
         Dim comm As New SqlCommand(sqlString, Me.ActiveConnection)
         comm.CommandType = CommandType.Text
-        Dim value As Integer = comm.ExecuteNonQuery
-        Return value
+        Return comm.ExecuteNonQuery
     End Function
 
     Public Shared Function BuildConnectionString(ByVal serverName As String, ByVal databaseName As String, ByVal userName As String, ByVal password As String) As String
-        Dim connectionstring As String
         ' Values are inserted verbatim, so a value containing ';' changes how the string is
         ' parsed. Persist Security Info=True keeps the password readable in ConnectionString after
         ' the connection opens.
-        connectionstring = String.Format("Data Source={0};Initial Catalog={1};Persist Security Info=True;User ID={2};Password={3}", serverName, databaseName, userName, password)
-        Return connectionstring
+        Return String.Format("Data Source={0};Initial Catalog={1};Persist Security Info=True;User ID={2};Password={3}", serverName, databaseName, userName, password)
 
     End Function
 
@@ -252,8 +243,7 @@ Public Class ServerConnection
 
         ' SMO returns a DataTable, and SQLServerInstances reads its columns by position.
         Dim list As DataTable = SmoApplication.EnumAvailableSqlServers
-        Dim instances As New SQLServerInstances(Of SQLServerInstance)(list)
-        Return instances
+        Return New SQLServerInstances(Of SQLServerInstance)(list)
     End Function
 
 End Class

@@ -76,9 +76,9 @@ Inherits Data.Core.BaseDataObjectCollection(Of T)
     Protected Overrides Function AddNewCore() As Object
         ' Entries created through AddNew get this collection's server, since the object factory
         ' may not have given them one.
-        Dim isDo As IPersistentObject = CType(MyBase.AddNewCore(), IPersistentObject)
-        isDo.DBServer = _server
-        Return isDo
+        Dim newEntry As IPersistentObject = CType(MyBase.AddNewCore(), IPersistentObject)
+        newEntry.DBServer = _server
+        Return newEntry
     End Function
 
 End Class

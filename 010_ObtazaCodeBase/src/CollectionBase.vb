@@ -114,8 +114,7 @@ Public Class ListItem
     Inherits CollectionItemBase
 
     Public Overloads Overrides Function Copy() As CollectionItemBase
-        Dim li As ListItem = New ListItem(ItemText, ItemKey)
-        Return li
+        Return New ListItem(ItemText, ItemKey)
     End Function
 
     Public Sub New(ByVal text As String, ByVal value As String)

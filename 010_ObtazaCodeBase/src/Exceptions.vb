@@ -104,8 +104,7 @@ Public Class AvUserInputValidationFailureException
     Public Overrides ReadOnly Property Message As String
         Get
             ' The text comes from resources, so it follows the resource culture.
-            Dim msg As String = My.Resources.DataValidationFailure
-            Return msg
+            Return My.Resources.DataValidationFailure
         End Get
     End Property
 End Class
@@ -158,8 +157,7 @@ Public Class AvSystemNotInitializedException
 
     Public Overrides ReadOnly Property Message As String
         Get
-            Dim msg As String = String.Format("Application was unable to load required system information from the database. Application is not yet initialized.", vbCrLf)
-            Return msg
+            Return String.Format("Application was unable to load required system information from the database. Application is not yet initialized.", vbCrLf)
         End Get
     End Property
 End Class

@@ -3,8 +3,8 @@ Imports System.Configuration
 Public Class MyConfigFile
     Protected Shared Function GetKeyValueConfigurationElement(ByVal key As String) As KeyValueConfigurationElement
         ' Opens the running executable's config file on every call, so edits to the file are seen.
-        Dim appSettings As System.Configuration.Configuration = System.Configuration.ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
-        Dim element As KeyValueConfigurationElement = appSettings.AppSettings.Settings(key)
+        Dim config As System.Configuration.Configuration = System.Configuration.ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
+        Dim element As KeyValueConfigurationElement = config.AppSettings.Settings(key)
         If element Is Nothing Then
             ' A missing key throws instead of returning Nothing.
             Throw New AvAppsettingsKeyNotFoundException(key)

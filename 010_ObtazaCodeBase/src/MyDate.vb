@@ -17,18 +17,18 @@ Imports System.Globalization
     ''' </summary>
     Public ReadOnly Property StartOfWeek() As DateTime
         Get
-            Dim tmpIncrement As Integer = 0
+            Dim daysToAdd As Integer = 0
             Select Case _dateValue.DayOfWeek
-                Case DayOfWeek.Sunday : tmpIncrement = 0
-                Case DayOfWeek.Monday : tmpIncrement = -1
-                Case DayOfWeek.Tuesday : tmpIncrement = -2
-                Case DayOfWeek.Wednesday : tmpIncrement = -3
-                Case DayOfWeek.Thursday : tmpIncrement = -4
-                Case DayOfWeek.Friday : tmpIncrement = -5
-                Case DayOfWeek.Saturday : tmpIncrement = -6
+                Case DayOfWeek.Sunday : daysToAdd = 0
+                Case DayOfWeek.Monday : daysToAdd = -1
+                Case DayOfWeek.Tuesday : daysToAdd = -2
+                Case DayOfWeek.Wednesday : daysToAdd = -3
+                Case DayOfWeek.Thursday : daysToAdd = -4
+                Case DayOfWeek.Friday : daysToAdd = -5
+                Case DayOfWeek.Saturday : daysToAdd = -6
             End Select
 
-            Return _dateValue.AddDays(tmpIncrement)
+            Return _dateValue.AddDays(daysToAdd)
         End Get
     End Property
     ''' <summary>
@@ -36,18 +36,18 @@ Imports System.Globalization
     ''' </summary>
     Public ReadOnly Property EndOfWeek() As DateTime
         Get
-            Dim tmpIncrement As Integer = 0
+            Dim daysToAdd As Integer = 0
             Select Case _dateValue.DayOfWeek
-                Case DayOfWeek.Sunday : tmpIncrement = 6
-                Case DayOfWeek.Monday : tmpIncrement = 5
-                Case DayOfWeek.Tuesday : tmpIncrement = 4
-                Case DayOfWeek.Wednesday : tmpIncrement = 3
-                Case DayOfWeek.Thursday : tmpIncrement = 2
-                Case DayOfWeek.Friday : tmpIncrement = 1
-                Case DayOfWeek.Saturday : tmpIncrement = 0
+                Case DayOfWeek.Sunday : daysToAdd = 6
+                Case DayOfWeek.Monday : daysToAdd = 5
+                Case DayOfWeek.Tuesday : daysToAdd = 4
+                Case DayOfWeek.Wednesday : daysToAdd = 3
+                Case DayOfWeek.Thursday : daysToAdd = 2
+                Case DayOfWeek.Friday : daysToAdd = 1
+                Case DayOfWeek.Saturday : daysToAdd = 0
             End Select
 
-            Return _dateValue.AddDays(tmpIncrement)
+            Return _dateValue.AddDays(daysToAdd)
         End Get
     End Property
     ''' <summary>
@@ -137,17 +137,17 @@ Imports System.Globalization
     Public Class Now
         Public Shared ReadOnly Property ddMMyy() As String
             Get
-                Return String.Format("{0}", DateTime.Now.ToString("ddMMyy"))
+                Return DateTime.Now.ToString("ddMMyy")
             End Get
         End Property
         Public Shared ReadOnly Property ddMMyyyy() As String
             Get
-                Return String.Format("{0}", DateTime.Now.ToString("ddMMyyyy"))
+                Return DateTime.Now.ToString("ddMMyyyy")
             End Get
         End Property
         Public Shared ReadOnly Property ddMMyyyyhhmm24() As String
             Get
-                Return String.Format("{0}", DateTime.Now.ToString("yyMMddmm HH:mm"))
+                Return DateTime.Now.ToString("yyMMddmm HH:mm")
             End Get
         End Property
         ''' <summary>
@@ -156,8 +156,8 @@ Imports System.Globalization
         ''' </summary>
         Public Shared ReadOnly Property WeekNumber() As Integer
             Get
-                Dim cal As CultureInfo = CultureInfo.CurrentCulture
-                Return cal.Calendar.GetWeekOfYear(DateTime.Now, CalendarWeekRule.FirstDay, DayOfWeek.Monday)
+                Dim culture As CultureInfo = CultureInfo.CurrentCulture
+                Return culture.Calendar.GetWeekOfYear(DateTime.Now, CalendarWeekRule.FirstDay, DayOfWeek.Monday)
             End Get
         End Property
     End Class

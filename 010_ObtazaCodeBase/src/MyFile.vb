@@ -30,7 +30,7 @@ Public Class MyFile
     Public Shared Function GetRegisteredTypeName(ByVal fileName As String) As String
         Dim info As New SHFILEINFO()
         SHGetFileInfo(fileName, 0, info, CUInt(Marshal.SizeOf(info)), SHGFI_TYPENAME)
-        Return Convert.ToString(info.szTypeName.Trim())
+        Return info.szTypeName.Trim()
     End Function
     ''' <summary>
     ''' Gets the icon that is registered For the given file.
@@ -111,12 +111,10 @@ Public Class MyFile
     ''' abbreviation, year and 12-hour time to the second, then ".txt".
     ''' </summary>
     Public Shared Function AppendNow(ByVal fileName As String) As String
-        Dim toReturn As String = ""
         Dim onlyFileName As String = Path.GetFileNameWithoutExtension(fileName)
-        Dim justFileName As String = String.Format("{0}_{1}", onlyFileName, DateTime.Now.ToString("ddMMMyyyyhhmmss"))
+        Dim stampedFileName As String = String.Format("{0}_{1}", onlyFileName, DateTime.Now.ToString("ddMMMyyyyhhmmss"))
         Dim extension As String = Path.GetExtension(fileName)
-        toReturn = String.Format("{0}{1}", justFileName, extension)
-        Return toReturn
+        Return String.Format("{0}{1}", stampedFileName, extension)
     End Function
     ''' <summary>
     ''' With Z: mapped to "\\host\share", "Z:\docs\a.txt" becomes "\\host\share\docs\a.txt". Other

@@ -9,13 +9,11 @@ Public Class MyImage
     Public Shared Function Convert(ByVal base64String As String) As Image
         Try
             Dim bytes() As Byte = System.Convert.FromBase64String(base64String)
-            Dim figure As Image
             ' The stream is left open because an Image from Image.FromStream needs its stream for
             ' as long as the image is used.
             Dim msNew As New MemoryStream(bytes, 0, bytes.Length)
             msNew.Write(bytes, 0, bytes.Length)
-            figure = Image.FromStream(msNew, True)
-            Return figure
+            Return Image.FromStream(msNew, True)
         Catch ex As Exception
             Throw New Exception(String.Format("Unable to convert string to image. Error:{0}", ex.Message))
         End Try

@@ -9,8 +9,7 @@ Namespace CodeBase
 
         Public Overrides ReadOnly Property Message() As String
             Get
-                Dim msg As String = String.Format("Application was unable to load required system information from the database. Application is not yet initialized.", vbNewLine)
-                Return msg
+                Return String.Format("Application was unable to load required system information from the database. Application is not yet initialized.", vbNewLine)
             End Get
         End Property
     End Class

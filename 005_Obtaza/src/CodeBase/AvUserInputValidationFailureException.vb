@@ -14,8 +14,7 @@ Namespace CodeBase
         ''' </summary>
         Public Overrides ReadOnly Property Message() As String
             Get
-                Dim msg As String = My.Resources.DataValidationFailure
-                Return msg
+                Return My.Resources.DataValidationFailure
             End Get
         End Property
 #End Region

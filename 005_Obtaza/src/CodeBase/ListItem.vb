@@ -9,8 +9,7 @@ Namespace CodeBase
         ''' the other.
         ''' </summary>
         Public Overrides Function Copy() As CollectionItemBase
-            Dim newItem As New ListItem(Me.ItemText, Me.ItemKey)
-            Return newItem
+            Return New ListItem(Me.ItemText, Me.ItemKey)
 
         End Function
     End Class

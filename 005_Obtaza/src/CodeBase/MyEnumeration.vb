@@ -22,9 +22,9 @@ Namespace CodeBase
             Dim returnString As String = ""
             Try
                 Dim upperCount As Integer = 0
-                Dim tempChar As String = ""
+                Dim currentWord As String = ""
 
-                tempChar = enumToString.Substring(0, 1).ToUpper
+                currentWord = enumToString.Substring(0, 1).ToUpper
 
                 For i As Integer = 1 To enumToString.Length - 1
                     Dim letter As Char = enumToString(i)
@@ -32,18 +32,18 @@ Namespace CodeBase
                         If upperCount = 0 Then
                             returnString = enumToString.Substring(0, i)
                         Else
-                            returnString = String.Format("{0} {1}", returnString, tempChar)
+                            returnString = String.Format("{0} {1}", returnString, currentWord)
                         End If
-                        tempChar = letter.ToString
+                        currentWord = letter.ToString
                         upperCount += 1
                     Else
-                        tempChar = tempChar & letter.ToString
+                        currentWord = currentWord & letter.ToString
                     End If
                 Next
 
-                ' The last word is still held in tempChar when the loop ends, so it has to be
+                ' The last word is still held in currentWord when the loop ends, so it has to be
                 ' added here.
-                returnString = String.Format("{0} {1}", returnString, tempChar)
+                returnString = String.Format("{0} {1}", returnString, currentWord)
             Catch ex As Exception
                 returnString = enumToString
             End Try

@@ -23,7 +23,7 @@ Namespace CodeBase
         Public Shared Function GetRegisteredTypeName(ByVal fileName As String) As String
             Dim sh As New SHFILEINFO()
             SHGetFileInfo(fileName, 0, sh, CUInt(Runtime.InteropServices.Marshal.SizeOf(sh)), SHGFI_TYPENAME)
-            Return Convert.ToString(sh.szTypeName.Trim())
+            Return sh.szTypeName.Trim()
         End Function
 
         Public Shared Function GetRegisteredIcon(ByVal fileName As String) As Drawing.Icon
@@ -138,17 +138,17 @@ Namespace CodeBase
                 End If
 
                 ' Only the "X:" drive part is passed as the local name.
-                Dim error1 As Integer = WNetGetConnection(originalPath.Substring(0, 2), sb, size)
+                Dim resultCode As Integer = WNetGetConnection(originalPath.Substring(0, 2), sb, size)
 
-                If error1 = 0 Then
+                If resultCode = 0 Then
 
                     Dim pathInfo As New DirectoryInfo(originalPath)
 
                     ' Strips the root, e.g. "Z:\", leaving the relative part to append to the
                     ' share.
-                    Dim unc As String = IO.Path.GetFullPath(originalPath).Substring(IO.Path.GetPathRoot(originalPath).Length)
+                    Dim relativePath As String = IO.Path.GetFullPath(originalPath).Substring(IO.Path.GetPathRoot(originalPath).Length)
 
-                    Return IO.Path.Combine(sb.ToString.TrimEnd(), unc)
+                    Return IO.Path.Combine(sb.ToString.TrimEnd(), relativePath)
 
                 End If
 

@@ -24,8 +24,7 @@ Namespace CodeBase
                 Dim stream As New MemoryStream(bytes, 0, bytes.Length)
                 stream.Write(bytes, 0, bytes.Length)
                 ' True turns on embedded colour management.
-                Dim image As Drawing.Image = Drawing.Image.FromStream(stream, True)
-                Return image
+                Return Drawing.Image.FromStream(stream, True)
             Catch ex As Exception
                 Throw New Exception(String.Format("Unable to convert string to image. Error:{0}", ex.Message))
             End Try

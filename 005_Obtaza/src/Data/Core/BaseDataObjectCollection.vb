@@ -288,7 +288,7 @@ Namespace Data.Core
                 filterClause = String.Format("{0} {1} '{2}'", _
                                                   field.FieldName, _
                                                   SqlComparisionOperator.GetKeyword(field.FilterOperator), _
-                                                  Replace(Convert.ToString(field.Value), "'", "''"))
+                                                  Replace(field.Value, "'", "''"))
             ElseIf field.DataType Is GetType(Date) Then
                 If field.FilterOperator <> FilterOperator.IsLike And field.FilterOperator <> FilterOperator.IsNotLike Then
                     filterClause = String.Format("{0} {1} '{2}'", _
@@ -412,8 +412,7 @@ Namespace Data.Core
         Public ReadOnly Property RecordCount() As Integer
             Get
                 Dim cmd As IDbCommand = PrepareTextCommand(String.Format("SELECT Count(*) FROM {0}", GetBaseTableName()))
-                Dim rCount As Integer = CInt(cmd.ExecuteScalar)
-                Return rCount
+                Return CInt(cmd.ExecuteScalar)
             End Get
         End Property
 

@@ -43,11 +43,11 @@ Namespace Data.Core
             End If
             Dim tempCopy As String = String.Empty
             Try
-                Dim filePath As String = IO.Path.GetDirectoryName(_fileName)
+                Dim folderPath As String = IO.Path.GetDirectoryName(_fileName)
                 Dim fileNameOnly As String = IO.Path.GetFileName(_fileName)
                 Dim commandText As String = String.Empty
                 If fileNameOnly.Trim.Contains(" ") Then
-                    tempCopy = String.Format("{0}\{1}", filePath, IO.Path.GetFileName(IO.Path.GetTempFileName))
+                    tempCopy = String.Format("{0}\{1}", folderPath, IO.Path.GetFileName(IO.Path.GetTempFileName))
                     IO.File.Copy(_fileName, tempCopy)
                     commandText = String.Format("SELECT * FROM {0}", IO.Path.GetFileName(tempCopy))
                 Else
@@ -55,9 +55,9 @@ Namespace Data.Core
                 End If
                 Dim connectionString As String = String.Empty
                 If _hasHeader Then
-                    connectionString = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties={1}Text;HDR=YES;FTM=Delimited{1}", filePath, CodeBase.MyString.DoubleQuotes)
+                    connectionString = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties={1}Text;HDR=YES;FTM=Delimited{1}", folderPath, CodeBase.MyString.DoubleQuotes)
                 Else
-                    connectionString = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties={1}Text;HDR=NO;FTM=Delimited{1}", filePath, CodeBase.MyString.DoubleQuotes)
+                    connectionString = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties={1}Text;HDR=NO;FTM=Delimited{1}", folderPath, CodeBase.MyString.DoubleQuotes)
                 End If
                 Using cn As New OleDbConnection(connectionString)
                     cn.Open()

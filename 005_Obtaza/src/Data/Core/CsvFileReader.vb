@@ -20,17 +20,17 @@ Namespace Data.Core
             Dim csvFileTable As New DataTable
 
             Try
-                Dim counterForHeader As Boolean = True
+                Dim columnsPending As Boolean = True
                 Dim csvFile As IO.StreamReader = IO.File.OpenText(_fileName)
                 Dim linesRead As Integer = 0
                 While Not csvFile.EndOfStream
                     Dim currentLine As String = csvFile.ReadLine
                     Dim currentValues As String() = currentLine.Split(",".ToCharArray())
-                    If Not _hasHeader And counterForHeader Then
-                        For headerCount As Integer = 0 To currentValues.Length - 1
-                            csvFileTable.Columns.Add(String.Format("F{0}", headerCount), GetType(String))
+                    If Not _hasHeader And columnsPending Then
+                        For columnIndex As Integer = 0 To currentValues.Length - 1
+                            csvFileTable.Columns.Add(String.Format("F{0}", columnIndex), GetType(String))
                         Next
-                        counterForHeader = False
+                        columnsPending = False
                     End If
                     Try
                         csvFileTable.Rows.Add(currentValues)

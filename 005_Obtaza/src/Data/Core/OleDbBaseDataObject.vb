@@ -753,9 +753,7 @@ Namespace Data.Core
                 '********************************************************************
                 Dim objCmd As IDbCommand = Me.PrepareTextCommand(String.Format("SELECT Count(*) FROM {0}", Me.GetBaseTableName))
 
-                Dim intRecCount As Integer = CInt(objCmd.ExecuteScalar())
-
-                Return intRecCount
+                Return CInt(objCmd.ExecuteScalar())
 
             End Get
 
@@ -798,8 +796,8 @@ Namespace Data.Core
             '********************************************************************
             ' Set active connection information into the command object
             '********************************************************************
-            command.Connection = CType(Me._server.ActiveConnection, IDbConnection)
-            command.Transaction = CType(Me._server.ActiveTransaction, IDbTransaction)
+            command.Connection = Me._server.ActiveConnection
+            command.Transaction = Me._server.ActiveTransaction
 
         End Sub
 

@@ -192,9 +192,7 @@ Namespace Data.Core
             Me.Open()
 
             Dim cmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection))
-            Dim reader As ADO.OleDbDataReader = cmd.ExecuteReader()
-
-            ExecuteAndReturnReader = reader
+            Return cmd.ExecuteReader()
 
         End Function
 
@@ -294,8 +292,7 @@ Namespace Data.Core
 
             Dim objCmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection))
             objCmd.CommandType = CommandType.Text
-            Dim count As Integer = objCmd.ExecuteNonQuery
-            ExecuteNonQuery = count
+            Return objCmd.ExecuteNonQuery
 
         End Function
 

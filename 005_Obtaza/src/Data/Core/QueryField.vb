@@ -166,8 +166,7 @@ Namespace Data.Core
         End Property
 
         Public Overrides Function Copy() As CodeBase.CollectionItemBase
-            Dim oField As QueryField = CType(Me.MemberwiseClone, QueryField)
-            Return oField
+            Return CType(Me.MemberwiseClone, QueryField)
         End Function
 
 

@@ -239,14 +239,14 @@ Public Class SQLServerInstance
     Public ReadOnly Property Databases() As Object
         Get
             'returns a data collection object containing the list of databases 
-            Dim db As New Microsoft.SqlServer.Management.Smo.Server(Name)
+            Dim server As New Microsoft.SqlServer.Management.Smo.Server(Name)
             ' A new SMO Server object is built from Name each time this property is read, and each
             ' read queries the server again. Callers that need the list more than once should keep
             ' the result.
-            Dim d As New SQLDatabases(Of SQLDatabase)()
+            Dim databaseList As New SQLDatabases(Of SQLDatabase)()
                 ' SMO connects when the database list is first enumerated, so an unreachable or
                 ' unknown server throws at this point, not at construction.
-                For Each dbase As Microsoft.SqlServer.Management.Smo.Database In db.Databases
+                For Each dbase As Microsoft.SqlServer.Management.Smo.Database In server.Databases
                     'add only the non-system databases to the collection
                     If Not dbase.IsSystemObject Then
                         'create and add a sqldatabase instance for the current database 
@@ -257,10 +257,10 @@ Public Class SQLServerInstance
                         sdb.ActiveConnections = dbase.ActiveConnections
                         sdb.Name = dbase.Name
                         sdb.Status = dbase.State
-                        d.Add(sdb)
+                        databaseList.Add(sdb)
                     End If
                 Next
-                Return d
+                Return databaseList
         End Get
         End Property
 End Class

@@ -195,22 +195,18 @@ Namespace Data.Core
         Public Function ExecuteAndReturnReader(ByVal sqlString As String) As SqlClient.SqlDataReader
             Open()
             Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection)
-            Dim sqlDataReader As SqlClient.SqlDataReader
-            sqlDataReader = sqlCommand.ExecuteReader()
-            Return sqlDataReader
+            Return sqlCommand.ExecuteReader()
         End Function
 
         <Obsolete("This method is now obsolete.Please use ExecuteProcAndReturnReader", False)> _
         Public Function ExecuteSP(ByVal storedProcedureName As String) As SqlClient.SqlDataReader
             Open()
             Dim sqlCommand As New SqlClient.SqlCommand()
-            Dim sqlDataReader As SqlClient.SqlDataReader
             sqlCommand.CommandType = CommandType.StoredProcedure
             sqlCommand.CommandText = storedProcedureName
             sqlCommand.Connection = _activeConnection
             sqlCommand.Transaction = _activeTransaction
-            sqlDataReader = sqlCommand.ExecuteReader()
-            Return sqlDataReader
+            Return sqlCommand.ExecuteReader()
         End Function
 
         ''' <summary>
@@ -220,21 +216,17 @@ Namespace Data.Core
         Public Function ExecuteProcAndReturnReader(ByVal storedProcedureName As String) As SqlClient.SqlDataReader
             Open()
             Dim sqlCommand As New SqlClient.SqlCommand()
-            Dim sqlDataReader As SqlClient.SqlDataReader
             sqlCommand.CommandType = CommandType.StoredProcedure
             sqlCommand.CommandText = storedProcedureName
             sqlCommand.Connection = _activeConnection
             sqlCommand.Transaction = _activeTransaction
-            sqlDataReader = sqlCommand.ExecuteReader()
-            Return sqlDataReader
+            Return sqlCommand.ExecuteReader()
         End Function
 
         Public Function ExecuteCommandAndReturnReader(ByVal cmd As SqlClient.SqlCommand) As SqlClient.SqlDataReader
             Open()
             cmd.Connection = _activeConnection
-            Dim sqlDataReader As SqlClient.SqlDataReader
-            sqlDataReader = cmd.ExecuteReader()
-            Return sqlDataReader
+            Return cmd.ExecuteReader()
         End Function
 
         Public Function ExecuteCommandAndReturnTable(ByVal cmd As SqlClient.SqlCommand) As DataTable
@@ -250,13 +242,10 @@ Namespace Data.Core
 
         Public Function ExecuteNonQuery(ByVal sqlString As String) As Integer
             Open()
-            Dim affectedRows As Integer
             Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection)
 
             sqlCommand.CommandType = CommandType.Text
-            affectedRows = sqlCommand.ExecuteNonQuery()
-
-            Return affectedRows
+            Return sqlCommand.ExecuteNonQuery()
 
         End Function
 
@@ -271,8 +260,7 @@ Namespace Data.Core
         Public Function GetServerInstances()
             Dim smoApp As New Microsoft.SqlServer.Management.Smo.SmoApplication()
             Dim dataTable As DataTable = Microsoft.SqlServer.Management.Smo.SmoApplication.EnumAvailableSqlServers()
-            Dim sqlServerInstances As SQLServerInstances(Of SQLServerInstance) = New SQLServerInstances(Of SQLServerInstance)(dataTable)
-            Return sqlServerInstances
+            Return New SQLServerInstances(Of SQLServerInstance)(dataTable)
         End Function
 
     End Class
