@@ -30,8 +30,8 @@ Public Class ManageMenuForm
             Next menuItem
         Next menuGroup
         Me.tvSelected.Nodes.Clear()
-        Dim rm As RoleMenuGroupViews = _oRole.MenuGroups
-        For Each menuGroup As RoleMenuGroupView In rm
+        Dim roleGroups As RoleMenuGroupViews = _oRole.MenuGroups
+        For Each menuGroup As RoleMenuGroupView In roleGroups
             Dim node As System.Windows.Forms.TreeNode = Me.tvSelected.Nodes.Add(menuGroup.SysMenuGroupNo.ToString, menuGroup.MenuText, 0, 0)
             Dim items As RoleMenuGroupItemViews = menuGroup.MenuGroupItems
             For Each menuItem As RoleMenuGroupItemView In items
@@ -151,15 +151,15 @@ Public Class ManageMenuForm
         Me.Cursor = Cursors.WaitCursor
         Try
             Application.DataServer.BeginTransaction()
-            Dim rm As New RoleMenuGroups()
-            Dim ri As New RoleMenuGroupItems()
-            Dim r As New RoleMenuGroups
+            Dim newGroups As New RoleMenuGroups()
+            Dim newGroupItems As New RoleMenuGroupItems()
+            Dim existingGroups As New RoleMenuGroups
             'Delete existing role menu groups
 
-            r.Delete(_oRole.SysRoleID)
+            existingGroups.Delete(_oRole.SysRoleID)
 
             For Each treeNode As System.Windows.Forms.TreeNode In tvSelected.Nodes
-                Dim menuGroup As RoleMenuGroup = rm.AddNew()
+                Dim menuGroup As RoleMenuGroup = newGroups.AddNew()
                 menuGroup.AddedBy = SecurityManager.LoginName
                 menuGroup.DateAdded = DateTime.Now
                 menuGroup.SysMenuGroupNo = CInt(treeNode.Name)
@@ -167,11 +167,11 @@ Public Class ManageMenuForm
                 menuGroup.Update()
 
                 ' Each child node here is a menu item of the group.
-                For Each parentNode As System.Windows.Forms.TreeNode In treeNode.Nodes
-                    Dim item As RoleMenuGroupItem = ri.AddNew()
+                For Each itemNode As System.Windows.Forms.TreeNode In treeNode.Nodes
+                    Dim item As RoleMenuGroupItem = newGroupItems.AddNew()
                     item.AddedBy = SecurityManager.LoginName
                     item.DateAdded = DateTime.Now
-                    item.SysMenuGroupItemNo = CInt(parentNode.Name)
+                    item.SysMenuGroupItemNo = CInt(itemNode.Name)
                     item.SysMenuGroupNo = CInt(treeNode.Name)
                     item.SysRoleId = _oRole.SysRoleID
                     item.Update()

@@ -371,14 +371,14 @@ Public Class ManageUserForm : Inherits BaseForm
 
         If form.ShowDialog = DialogResult.OK Then
             'reload the password
-            Dim _OLogins As New SysLogins
+            Dim logins As New SysLogins
             ' The login is reloaded after the dialog reports OK, and its stored password is copied
             ' into _oLogin so the form's login object matches what was saved.
-            _OLogins.Load(_oUser.SysUserId)
+            logins.Load(_oUser.SysUserId)
 
-            Dim olog As SysLogin = _OLogins(0)
+            Dim reloadedLogin As SysLogin = logins(0)
 
-            _oLogin.Password = olog.Password
+            _oLogin.Password = reloadedLogin.Password
             MyMessageBox.Show("Password has been changed successfully")
             ' The password is already stored by the dialog, so the form is not marked dirty.
             Me.IsDirty = False
@@ -469,12 +469,12 @@ Public Class ManageUserForm : Inherits BaseForm
                     ' that role is deleted, and a new link is added. Re-adding a role the user
                     ' already has replaces it rather than duplicating it. Each link is written at
                     ' once by Update, not by the Save button.
-                    Dim _oUserRoles As New UserRoles
-                    _oUserRoles.Load(_oUser.SysUserId)
+                    Dim userRoles As New UserRoles
+                    userRoles.Load(_oUser.SysUserId)
 
-                    _oUserRoles.Delete(_oUser.SysUserId, CType((item.ItemKey), Integer))
+                    userRoles.Delete(_oUser.SysUserId, CType((item.ItemKey), Integer))
 
-                    oUserRole = _oUserRoles.AddNew
+                    oUserRole = userRoles.AddNew
                     oUserRole.SysRoleID = CType(item.ItemKey, Integer)
                     oUserRole.SysUserID = _oUser.SysUserId
                     oUserRole.DateAdded = DateTime.Now
@@ -517,15 +517,15 @@ Public Class ManageUserForm : Inherits BaseForm
 
                 ' Only the first selected row is removed, even when several rows are selected. Its
                 ' role id is read from the subitem named "Id".
-                Dim oUserRole As New UserRoles()
-                oUserRole.Load(_oUser.SysUserId)
+                Dim userRoles As New UserRoles()
+                userRoles.Load(_oUser.SysUserId)
 
                 ' Cancelling leaves through Exit Sub before anything is deleted, and the Finally
                 ' block still restores the cursor.
                 If MyMessageBox.IsConfirmed("Are you sure you wish to remove this role?") = False Then Exit Sub
 
                 'remove item from selected collection
-                oUserRole.Delete(_oUser.SysUserId, CType(item.Text, Integer))
+                userRoles.Delete(_oUser.SysUserId, CType(item.Text, Integer))
 
                 'refresh the role listing for this user
                 InitTabRoles()

@@ -100,7 +100,7 @@ Public Class PersistentSysLogin
 		Set(ByVal value As Long) 
 			' Only a real value change reports Modified. Assigning the same value still marks the
 			' field dirty below.
-			If (_sysUserID.CurrentValue <> CType(value, Long)) Then
+			If (_sysUserID.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_SYSUSERID)
 			End If
     
@@ -115,7 +115,7 @@ Public Class PersistentSysLogin
 			Return CStr(_loginName.CurrentValue)
 		End Get
 		Set(ByVal value As String) 
-			If (_loginName.CurrentValue <> CType(value, String)) Then
+			If (_loginName.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_LOGINNAME)
 			End If
     
@@ -130,7 +130,7 @@ Public Class PersistentSysLogin
 			Return CStr(_password.CurrentValue)
 		End Get
 		Set(ByVal value As String) 
-			If (_password.CurrentValue <> CType(value, String)) Then
+			If (_password.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_PASSWORD)
 			End If
     
@@ -145,7 +145,7 @@ Public Class PersistentSysLogin
 			Return CStr(_pinNo.CurrentValue)
 		End Get
 		Set(ByVal value As String) 
-			If (_pinNo.CurrentValue <> CType(value, String)) Then
+			If (_pinNo.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_PINNO)
 			End If
     
@@ -160,7 +160,7 @@ Public Class PersistentSysLogin
 			Return CBool(_disabled.CurrentValue)
 		End Get
 		Set(ByVal value As Boolean) 
-			If (_disabled.CurrentValue <> CType(value, Boolean)) Then
+			If (_disabled.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_DISABLED)
 			End If
     
@@ -175,7 +175,7 @@ Public Class PersistentSysLogin
 			Return CBool(_loggedIn.CurrentValue)
 		End Get
 		Set(ByVal value As Boolean) 
-			If (_loggedIn.CurrentValue <> CType(value, Boolean)) Then
+			If (_loggedIn.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_LOGGEDIN)
 			End If
     
@@ -190,7 +190,7 @@ Public Class PersistentSysLogin
 			Return CStr(_workStationName.CurrentValue)
 		End Get
 		Set(ByVal value As String) 
-			If (_workStationName.CurrentValue <> CType(value, String)) Then
+			If (_workStationName.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_WORKSTATIONNAME)
 			End If
     
@@ -205,7 +205,7 @@ Public Class PersistentSysLogin
 			Return CBool(_builtIn.CurrentValue)
 		End Get
 		Set(ByVal value As Boolean) 
-			If (_builtIn.CurrentValue <> CType(value, Boolean)) Then
+			If (_builtIn.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_BUILTIN)
 			End If
     
@@ -220,7 +220,7 @@ Public Class PersistentSysLogin
 			Return CDate(_dateLoggedIn.CurrentValue)
 		End Get
 		Set(ByVal value As DateTime) 
-			If (_dateLoggedIn.CurrentValue <> CType(value, DateTime)) Then
+			If (_dateLoggedIn.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_DATELOGGEDIN)
 			End If
     
@@ -235,7 +235,7 @@ Public Class PersistentSysLogin
 			Return CDate(_dateLoggedOut.CurrentValue)
 		End Get
 		Set(ByVal value As DateTime) 
-			If (_dateLoggedOut.CurrentValue <> CType(value, DateTime)) Then
+			If (_dateLoggedOut.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_DATELOGGEDOUT)
 			End If
     
@@ -250,7 +250,7 @@ Public Class PersistentSysLogin
 			Return CBool(_allowPasswordChange.CurrentValue)
 		End Get
 		Set(ByVal value As Boolean) 
-			If (_allowPasswordChange.CurrentValue <> CType(value, Boolean)) Then
+			If (_allowPasswordChange.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_ALLOWPASSWORDCHANGE)
 			End If
     
@@ -265,7 +265,7 @@ Public Class PersistentSysLogin
 			Return CBool(_passwordNeverExpires.CurrentValue)
 		End Get
 		Set(ByVal value As Boolean) 
-			If (_passwordNeverExpires.CurrentValue <> CType(value, Boolean)) Then
+			If (_passwordNeverExpires.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_PASSWORDNEVEREXPIRES)
 			End If
     
@@ -280,7 +280,7 @@ Public Class PersistentSysLogin
 			Return CBool(_changePasswordOnNextLogon.CurrentValue)
 		End Get
 		Set(ByVal value As Boolean) 
-			If (_changePasswordOnNextLogon.CurrentValue <> CType(value, Boolean)) Then
+			If (_changePasswordOnNextLogon.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_CHANGEPASSWORDONNEXTLOGON)
 			End If
     
@@ -295,7 +295,7 @@ Public Class PersistentSysLogin
 			Return CDate(_datePasswordChanged.CurrentValue)
 		End Get
 		Set(ByVal value As DateTime) 
-			If (_datePasswordChanged.CurrentValue <> CType(value, DateTime)) Then
+			If (_datePasswordChanged.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_DATEPASSWORDCHANGED)
 			End If
     
@@ -310,7 +310,7 @@ Public Class PersistentSysLogin
 			Return CInt(_passwordRenewAfter.CurrentValue)
 		End Get
 		Set(ByVal value As Integer) 
-			If (_passwordRenewAfter.CurrentValue <> CType(value, Integer)) Then
+			If (_passwordRenewAfter.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_PASSWORDRENEWAFTER)
 			End If
     
@@ -325,7 +325,7 @@ Public Class PersistentSysLogin
 			Return CDate(_accountExpiryDate.CurrentValue)
 		End Get
 		Set(ByVal value As DateTime) 
-			If (_accountExpiryDate.CurrentValue <> CType(value, DateTime)) Then
+			If (_accountExpiryDate.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_ACCOUNTEXPIRYDATE)
 			End If
     
@@ -340,7 +340,7 @@ Public Class PersistentSysLogin
 			Return CDate(_dateLastModified.CurrentValue)
 		End Get
 		Set(ByVal value As DateTime) 
-			If (_dateLastModified.CurrentValue <> CType(value, DateTime)) Then
+			If (_dateLastModified.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_DATELASTMODIFIED)
 			End If
     
@@ -355,7 +355,7 @@ Public Class PersistentSysLogin
 			Return CStr(_modifiedBy.CurrentValue)
 		End Get
 		Set(ByVal value As String) 
-			If (_modifiedBy.CurrentValue <> CType(value, String)) Then
+			If (_modifiedBy.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_MODIFIEDBY)
 			End If
     
@@ -370,7 +370,7 @@ Public Class PersistentSysLogin
 			Return CDate(_dateCreated.CurrentValue)
 		End Get
 		Set(ByVal value As DateTime) 
-			If (_dateCreated.CurrentValue <> CType(value, DateTime)) Then
+			If (_dateCreated.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_DATECREATED)
 			End If
     
@@ -385,7 +385,7 @@ Public Class PersistentSysLogin
 			Return CStr(_notes.CurrentValue)
 		End Get
 		Set(ByVal value As String) 
-			If (_notes.CurrentValue <> CType(value, String)) Then
+			If (_notes.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_NOTES)
 			End If
     
@@ -400,7 +400,7 @@ Public Class PersistentSysLogin
 			Return CStr(_sysNotes.CurrentValue)
 		End Get
 		Set(ByVal value As String) 
-			If (_sysNotes.CurrentValue <> CType(value, String)) Then
+			If (_sysNotes.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_SYSNOTES)
 			End If
     
@@ -415,7 +415,7 @@ Public Class PersistentSysLogin
 			Return CDate(_recordTimeStamp.CurrentValue)
 		End Get
 		Set(ByVal value As DateTime) 
-			If (_recordTimeStamp.CurrentValue <> CType(value, DateTime)) Then
+			If (_recordTimeStamp.CurrentValue <> value) Then
 				DataStateChanged(DataRowState.Modified, FIELD_RECORDTIMESTAMP)
 			End If
     
@@ -614,7 +614,7 @@ Public Class PersistentSysLogin
 	Protected Overridable Sub ValidateField()
 		' Starts False and turns True on any failure, and the throw at the end fires only when it
 		' is True.
-		Dim ok As Boolean = Not True
+		Dim hasErrors As Boolean = False
 		Dim exceptions As List(Of AvDataException) = New List(Of AvDataException)
 
 		For Each dataField As DataField In _fields
@@ -626,14 +626,14 @@ Public Class PersistentSysLogin
 					' Trim makes a whitespace-only value count as missing. With the defaults,
 					' LoginName or Notes set to "   " is reported.
 					If (dataField.CurrentValue.ToString.Trim = String.Empty) Then
-						ok = True
+						hasErrors = True
 						exceptions.Add(New AvMissingDataException(dataField))
 					End If
 				ElseIf (dataField.DataType Is GetType(DateTime)) Then
 					' A non-nullable date left at MyDateTime.MinValue is treated as unset.
 					' DateCreated therefore has to be assigned before the first insert.
 					If (MyDateTime.IsMinValue(CDate(dataField.CurrentValue))) Then
-						ok = True
+						hasErrors = True
 						exceptions.Add(New AvInvalidDataException(dataField))
 					End If
 				End If
@@ -643,14 +643,14 @@ Public Class PersistentSysLogin
 			'validate for data overflow
 			If (dataField.DataType Is GetType(String)) Then
 				If (dataField.CurrentValue.ToString.Length > dataField.MaxLength) Then
-					ok = True
+					hasErrors = True
 					exceptions.Add(New AvDataOverflowException(dataField))
 				End If
 			End If
 
 		Next
 
-		If (ok) Then
+		If (hasErrors) Then
 			Throw New AvValidationException("Update", TABLE_NAME, exceptions)
 		End If
 	End Sub

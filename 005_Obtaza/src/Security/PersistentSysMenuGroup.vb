@@ -223,7 +223,7 @@ Public Class PersistentSysMenuGroup
     ''' </summary>
     Protected Overridable Sub ValidateField()
         Dim hasErrors As Boolean = False
-        Dim ex As New List(Of AvDataException)
+        Dim exceptions As New List(Of AvDataException)
 
         Dim field As DataField
         For Each field In _fields
@@ -231,12 +231,12 @@ Public Class PersistentSysMenuGroup
                 If field.DataType Is GetType(System.String) Then
                     If field.CurrentValue.ToString.Trim = String.Empty Then
                         hasErrors = True
-                        ex.Add(New AvMissingDataException(field))
+                        exceptions.Add(New AvMissingDataException(field))
                     End If
                 ElseIf field.DataType Is GetType(System.DateTime) Then
                     If field.CurrentValue = MyDateTime.MinValue Then
                         hasErrors = True
-                        ex.Add(New AvInvalidDataException(field))
+                        exceptions.Add(New AvInvalidDataException(field))
                     End If
                 End If
             End If
@@ -246,13 +246,13 @@ Public Class PersistentSysMenuGroup
             If field.DataType Is GetType(System.String) Then
                 If field.CurrentValue.ToString.Length > field.MaxLength Then
                     hasErrors = True
-                    ex.Add(New AvDataOverflowException(field))
+                    exceptions.Add(New AvDataOverflowException(field))
                 End If
             End If
         Next
 
         If hasErrors Then
-            Throw New AvValidationException("Update", TABLE_NAME, ex)
+            Throw New AvValidationException("Update", TABLE_NAME, exceptions)
         End If
     End Sub
 

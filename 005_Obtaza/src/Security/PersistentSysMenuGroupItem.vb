@@ -435,7 +435,7 @@ Public Class PersistentSysMenuGroupItemCollection(Of T)
         cmd.Parameters.Add("SysMenuGroupItemNo", SqlDbType.Int)
         cmd.Parameters("SysMenuGroupItemNo").Value = sysMenuGroupItemNo
 
-        Dim tmp As Integer = cmd.ExecuteNonQuery()
+        Dim rowsAffected As Integer = cmd.ExecuteNonQuery()
 
     End Sub
 

@@ -185,7 +185,7 @@ Namespace Security
         ''' range-checked, so a key of 0 passes.
         ''' </summary>
         Protected Overridable Sub ValidateField()
-            Dim valid As Boolean = False
+            Dim hasErrors As Boolean = False
             Dim errors As List(Of AvDataException) = New List(Of AvDataException)
 
             For Each field As DataField In _fields
@@ -193,14 +193,14 @@ Namespace Security
                     If field.DataType Is GetType(String) Then
                         ' Whitespace counts as missing: "   " trims to empty.
                         If field.CurrentValue.ToString().Trim() = String.Empty Then
-                            valid = True
+                            hasErrors = True
                             errors.Add(New AvMissingDataException(field))
                         End If
                     ElseIf field.DataType Is GetType(DateTime) Then
                         ' MyDateTime.MinValue is the unset marker written by SetDefaults, so a
                         ' non-nullable date that was never assigned fails here.
                         If field.CurrentValue = MyDateTime.MinValue Then
-                            valid = True
+                            hasErrors = True
                             errors.Add(New AvInvalidDataException(field))
                         End If
                     End If
@@ -209,12 +209,12 @@ Namespace Security
                 ' 31-character AddedBy exceeds MaxLength 30 and raises AvDataOverflowException.
                 If field.DataType Is GetType(String) Then
                     If field.CurrentValue.ToString().Length > field.MaxLength Then
-                        valid = True
+                        hasErrors = True
                         errors.Add(New AvDataOverflowException(field))
                     End If
                 End If
             Next
-            If valid Then
+            If hasErrors Then
                 Throw New AvValidationException("Update", TABLE_NAME, errors)
             End If
         End Sub

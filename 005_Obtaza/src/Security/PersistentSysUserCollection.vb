@@ -71,7 +71,7 @@ Public Class PersistentSysUserCollection(Of T)
 
         cmd.Parameters.Add("SysUserId", SqlDbType.Int)
         cmd.Parameters("SysUserId").Value = sysUserId    ' Filter Value
-        Dim x As Integer = cmd.ExecuteNonQuery()    ' rows affected
+        Dim rowsAffected As Integer = cmd.ExecuteNonQuery()    ' rows affected
 
     End Sub
 

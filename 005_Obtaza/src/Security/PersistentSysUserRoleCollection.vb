@@ -75,7 +75,7 @@ Public Class PersistentSysUserRoleCollection(Of T)
         cmd.Parameters("SysUserID").Value = sysUserID    ' Filter Value
         cmd.Parameters.Add("SysRoleID", SqlDbType.Int)
         cmd.Parameters("SysRoleID").Value = sysRoleID    ' Filter Value
-        Dim x As Integer = cmd.ExecuteNonQuery()    ' rows affected
+        Dim rowsAffected As Integer = cmd.ExecuteNonQuery()    ' rows affected
 
     End Sub
 

@@ -60,14 +60,14 @@ Public Class RoleListControl
 
     Private Sub RefreshData()
 
-        Dim b As New SysRoles
+        Dim roles As New SysRoles
         ' Exceptions from Load are not caught here. In the button and double-click handlers they
         ' end in a message box, but from InitializeControl they reach the caller.
-        b.ThrowNoDataException = True
-        b.Load()
+        roles.ThrowNoDataException = True
+        roles.Load()
 
         ' This replaces the designer's BindingSource1 with the freshly loaded roles.
-        xgrid.DataSource = b
+        xgrid.DataSource = roles
 
 
     End Sub

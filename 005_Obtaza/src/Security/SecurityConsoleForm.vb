@@ -320,11 +320,11 @@ Public Class SecurityConsoleForm
     Private Sub mnuNewRole_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNewRole.Click, mnuNewRole1.Click, mnuNewRole2.Click, toolNewRole.Click
         Me.Cursor = Cursors.WaitCursor
         Try
-            Dim userForm As New ManageRolesForm()
+            Dim roleForm As New ManageRolesForm()
 
-            userForm.InitializeForm()
+            roleForm.InitializeForm()
 
-            userForm.ShowDialog()
+            roleForm.ShowDialog()
             ProcessRolesNodeClick()
         Catch ex As Exception
             HandleError(ex)

@@ -26,9 +26,9 @@ Namespace Security
         Public Function LogOutUser(ByVal userId As Integer) As Boolean
             Try
                 Application.DataServer.Open()
-                Dim i As Integer
-                i = Application.DataServer.ExecuteNonQuery(String.Format("exec syslogin_LogOutUser {0}", userId))
-                If i = 0 Then Throw New System.Exception("call to syslogin_LogOutUser returned 0")
+                Dim rowsAffected As Integer
+                rowsAffected = Application.DataServer.ExecuteNonQuery(String.Format("exec syslogin_LogOutUser {0}", userId))
+                If rowsAffected = 0 Then Throw New System.Exception("call to syslogin_LogOutUser returned 0")
                 Return True
             Catch ex As System.Exception
                 Throw ex
@@ -52,10 +52,10 @@ Namespace Security
 
             Try
 
-                Dim l As New SysLogins
+                Dim loggedInLogins As New SysLogins
                 Dim userInfo As New SysLogin
-                l.Search(New SysLogin().Fields.Item("LoggedIn"), 1)
-                Return l
+                loggedInLogins.Search(New SysLogin().Fields.Item("LoggedIn"), 1)
+                Return loggedInLogins
 
             Catch ex As System.Exception
                 Throw ex
@@ -97,9 +97,9 @@ Namespace Security
                 cmd.Parameters.Add("UserId", SqlDbType.Int)
                 cmd.Parameters("WorkStationId").Value = My.Computer.Name
                 cmd.Parameters("UserId").Value = userId
-                Dim i As Integer
-                i = cmd.ExecuteNonQuery()
-                If i = 0 Then
+                Dim rowsAffected As Integer
+                rowsAffected = cmd.ExecuteNonQuery()
+                If rowsAffected = 0 Then
                     Throw New Exception("call to syslogin_LoginUser returned 0")
                 End If
 
@@ -118,9 +118,7 @@ Namespace Security
 
 
         Public Function LoginUser(ByVal username As String, ByVal password As String) As System.Security.Principal.IPrincipal
-            Dim userid As Integer
-            userid = ValidateLogin(username, password)
-            Return LoginUser(userid)
+            Return LoginUser(ValidateLogin(username, password))
         End Function
 
         Public Function ValidateLogin(ByVal loginName As String, ByVal password As String) As Integer
@@ -169,9 +167,9 @@ Namespace Security
         Public ReadOnly Property SystemInfo() As SysInfo
             Get
                 Application.DataServer.Open()
-                Dim s As New SysInfos
-                s.Load()
-                Return s(0)
+                Dim systemInfos As New SysInfos
+                systemInfos.Load()
+                Return systemInfos(0)
             End Get
         End Property
 

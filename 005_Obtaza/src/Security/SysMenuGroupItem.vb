@@ -26,14 +26,11 @@ Public Class MenuItems
     Public Overloads Function Load(ByVal groupNo As Integer) As Boolean
         ' Call the sysmenugroupitem_Select
         Dim cmd As SqlCommand
-        Dim ok As Boolean
 
         cmd = PrepareSpCommand("sysmenugroupitem_Select")
         cmd.Parameters.Add("SysMenuGroupNo", SqlDbType.Int)
         cmd.Parameters("SysMenuGroupNo").Value = groupNo
-        ok = ProcessReader(cmd.ExecuteReader)
-
-        Return ok
+        Return ProcessReader(cmd.ExecuteReader)
     End Function
 
     Public Sub New()

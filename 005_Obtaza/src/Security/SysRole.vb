@@ -81,14 +81,11 @@ Public Class RoleMenuGroups
         ' This is used for initialising a treeview control when creating groups
         ' forms for sysroles
         Dim cmd As SqlCommand
-        Dim ok As Boolean
 
         cmd = PrepareSpCommand("sysrolemenugroup_Select")
         cmd.Parameters.Add("RoleId", SqlDbType.Int)
         cmd.Parameters("RoleId").Value = roleId
-        ok = ProcessReader(cmd.ExecuteReader)
-
-        Return (ok)
+        Return ProcessReader(cmd.ExecuteReader)
     End Function
 
     ''' <summary>
