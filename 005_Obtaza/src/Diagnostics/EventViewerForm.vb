@@ -65,7 +65,7 @@ Public Class EventViewerForm
     ''' The grid columns, including the added img column, must exist before InitializeForm binds the
     ''' first date. AddingDataRow writes to the img cell of every row.
     ''' </summary>
-    Private Sub EventListForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EventViewerForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InitializeGridControl()
         InitializeForm()
     End Sub

@@ -150,10 +150,10 @@ Public Class LogFileWriter
 
     Public Sub WriteTabbedEntry(ByVal message As String, ByVal type As EventLogEntryType) Implements ILogger.WriteTabbedEntry
 
-        Dim s As String
+        Dim tabbedMessage As String
 
-        s = String.Format("{0}{1}", Chr(9), message)
-        WriteEntry(s, type)
+        tabbedMessage = String.Format("{0}{1}", Chr(9), message)
+        WriteEntry(tabbedMessage, type)
 
     End Sub
 

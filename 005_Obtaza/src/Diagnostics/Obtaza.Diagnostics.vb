@@ -47,14 +47,14 @@ Public Class XmlLogWriter : Implements ILogger
     Sub Initialize(ByVal title As String, ByVal applicationInfo As Microsoft.VisualBasic.ApplicationServices.AssemblyInfo) Implements Diagnostics.ILogger.Initialize
         _appInfo = applicationInfo
         _tempFileName = My.Computer.FileSystem.GetTempFileName
-        Dim type As String
+        Dim stylesheetInstruction As String
         Dim writerSettings As New System.Xml.XmlWriterSettings
         writerSettings.Indent = True
         _writer = New System.Xml.XmlTextWriter(_tempFileName, Nothing)
         _writer.WriteStartDocument(True)
         ' The href is relative, so the stylesheet is looked up beside the saved log file.
-        type = "type=""text/xsl"" href=""logfile.xslt"""
-        _writer.WriteProcessingInstruction("xml-stylesheet", type)
+        stylesheetInstruction = "type=""text/xsl"" href=""logfile.xslt"""
+        _writer.WriteProcessingInstruction("xml-stylesheet", stylesheetInstruction)
         _writer.WriteStartElement("ApplicationLog")
         _writer.WriteAttributeString("dateGenerated", Date.Now.ToString("dd/MM/yyyy HH:mm"))
         _writer.WriteStartElement("Application")

@@ -12,16 +12,16 @@ Namespace Diagnostics
 
         Public Overloads Function Load() As Boolean
 
-            Dim r As System.Data.SqlClient.SqlDataReader
+            Dim reader As System.Data.SqlClient.SqlDataReader
 
             If _defaultOrderBy = String.Empty Then
-                r = _server.ExecuteProcAndReturnReader("sysevententry_SelectAll")
+                reader = _server.ExecuteProcAndReturnReader("sysevententry_SelectAll")
             Else
                 Dim c As System.Data.SqlClient.SqlCommand = CType(PrepareTextCommand(String.Format("Select * From {0} {1}", _tableName, _defaultOrderBy)), SqlClient.SqlCommand)
-                r = c.ExecuteReader
+                reader = c.ExecuteReader
             End If
 
-            Return ProcessReader(r)
+            Return ProcessReader(reader)
 
         End Function
 

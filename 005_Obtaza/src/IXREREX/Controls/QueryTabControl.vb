@@ -75,14 +75,14 @@ Class QueryTabControl
         ' unused, so a second "a.sql" becomes "a.sql (1)".
         If baseName <> "Query" AndAlso IsQueryTabPageNameUnique(baseName) Then Return baseName
 
-        Dim s As String = String.Empty
+        Dim candidateName As String = String.Empty
         Dim i As Integer = 1
         Do
-            s = String.Format("{0} ({1})", baseName, i)
+            candidateName = String.Format("{0} ({1})", baseName, i)
             i += 1
-        Loop While Not IsQueryTabPageNameUnique(s)
+        Loop While Not IsQueryTabPageNameUnique(candidateName)
 
-        Return s
+        Return candidateName
     End Function
 
     Private Function IsQueryTabPageNameUnique(ByVal name As String) As Boolean

@@ -234,10 +234,10 @@ Public Class QueryViewer
 
         ' The panel holds n grids and n - 1 splitters, so (Count + 1) \ 2 is n. Example: page 292
         ' with three grids gives five controls and 292 \ 3 = 97, raised to the 100 minimum.
-        Dim i As Integer = Me.resultTabPage.Height \ ((Me.resultContainerPanel.Controls.Count + 1) \ 2)
+        Dim gridHeight As Integer = Me.resultTabPage.Height \ ((Me.resultContainerPanel.Controls.Count + 1) \ 2)
 
-        If i < 100 Then
-            i = 100
+        If gridHeight < 100 Then
+            gridHeight = 100
         End If
 
         '-- loop thru, set the height of evry grid 
@@ -247,7 +247,7 @@ Public Class QueryViewer
             If c.[GetType]() Is GetType(ResultGrid) Then
 
                 c.Dock = DockStyle.Top
-                c.Height = i
+                c.Height = gridHeight
 
                 resultGrid = DirectCast(c, ResultGrid)
             End If
@@ -255,8 +255,8 @@ Public Class QueryViewer
 
         ' Count includes splitters. In the example, 5 * 100 = 500 exceeds 292, so the panel grows
         ' and the auto-scrolling tab page shows a scroll bar.
-        If Me.resultContainerPanel.Controls.Count * i > Me.resultTabPage.Height Then
-            Me.resultContainerPanel.Height = Me.resultContainerPanel.Controls.Count * i
+        If Me.resultContainerPanel.Controls.Count * gridHeight > Me.resultTabPage.Height Then
+            Me.resultContainerPanel.Height = Me.resultContainerPanel.Controls.Count * gridHeight
         Else
             Me.resultContainerPanel.Height = Me.resultTabPage.Height
         End If

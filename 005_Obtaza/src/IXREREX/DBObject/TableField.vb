@@ -121,8 +121,7 @@ Namespace Global.IXREREX.DBObject
         ''' For example, a field named OrderId gives FIELD_ORDERID.
         ''' </summary>
         Public Function GetConstantName() As String
-            Dim name As String = "FIELD_" + Me.Name.ToUpper()
-            Return name
+            Return "FIELD_" + Me.Name.ToUpper()
         End Function
 
         ''' <summary>

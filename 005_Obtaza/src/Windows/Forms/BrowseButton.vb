@@ -514,18 +514,18 @@ Namespace Windows.Forms
         Private Sub FormatButtonAppareance()
             ' CreateGraphics is used only to measure the caption; the size margins are 2x width
             ' for "...", +20 px for text only and +22 px for text beside the icon.
-            Dim b As System.Drawing.Graphics = Me.CreateGraphics
+            Dim measureGraphics As System.Drawing.Graphics = Me.CreateGraphics
             Me.TextAlign = Drawing.ContentAlignment.MiddleCenter
             Me.Image = Nothing
             Select Case _visualStyle
                 Case VisualStyleEnum.TextWithElipses
                     Me.Text = "..."
-                    Me.Width = CInt(b.MeasureString(Me.Text, Me.Font).Width * 2)
-                    Me.Height = CInt(b.MeasureString(Me.Text, Me.Font).Height + 10)
+                    Me.Width = CInt(measureGraphics.MeasureString(Me.Text, Me.Font).Width * 2)
+                    Me.Height = CInt(measureGraphics.MeasureString(Me.Text, Me.Font).Height + 10)
                 Case VisualStyleEnum.TextOnly
                     Me.Text = GetText()
-                    Me.Width = CInt(b.MeasureString(Me.Text, Me.Font).Width + 20)
-                    Me.Height = CInt(b.MeasureString(Me.Text, Me.Font).Height + 10)
+                    Me.Width = CInt(measureGraphics.MeasureString(Me.Text, Me.Font).Width + 20)
+                    Me.Height = CInt(measureGraphics.MeasureString(Me.Text, Me.Font).Height + 10)
                 Case VisualStyleEnum.IconOnly
                     Me.Text = String.Empty
                     Me.Image = GetIcon()
@@ -537,8 +537,8 @@ Namespace Windows.Forms
                     Me.ImageAlign = Drawing.ContentAlignment.MiddleLeft
                     Me.Text = String.Format("   {0}", GetText)
                     Me.TextAlign = Drawing.ContentAlignment.MiddleCenter
-                    Me.Width = CInt(b.MeasureString(Me.Text, Me.Font).Width + 22)
-                    Me.Height = CInt(b.MeasureString(Me.Text, Me.Font).Height + 10)
+                    Me.Width = CInt(measureGraphics.MeasureString(Me.Text, Me.Font).Width + 22)
+                    Me.Height = CInt(measureGraphics.MeasureString(Me.Text, Me.Font).Height + 10)
             End Select : MoveWithBuddy()
         End Sub
 

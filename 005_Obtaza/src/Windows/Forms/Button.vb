@@ -31,7 +31,7 @@ Namespace Windows.Forms
         ''' type leaves Name unchanged.
         ''' </summary>
         Private Sub InitiliazeButtonType()
-            Me.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left, System.Windows.Forms.AnchorStyles)
+            Me.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left
 
             Select Case _buttonType
                 Case ButtonType.Standard
@@ -42,7 +42,7 @@ Namespace Windows.Forms
                 Case ButtonType.Close
                     Me.Text = "Close"
                     Me.Name = "btnClose"
-                    Me.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+                    Me.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
                 Case ButtonType.Cancel
                     Me.Text = "Cancel"
                     Me.Name = "btnCancel"

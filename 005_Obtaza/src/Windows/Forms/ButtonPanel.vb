@@ -19,17 +19,17 @@ Namespace Windows.Forms
             CloseButton.Type = ButtonType.Close : CloseButton.Name = "btnClose"
             CloseButton.Text = "Close" : CloseButton.Size = New System.Drawing.Size(75, 23)
             ' Anchor is assigned after Type because setting Type resets Anchor to Top-Left.
-            CloseButton.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+            CloseButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right
             CloseButton.CausesValidation = False
             SaveButton.Type = ButtonType.Save : SaveButton.Name = "btnSave"
             SaveButton.Text = "Save" : SaveButton.Size = New System.Drawing.Size(75, 23)
             SaveButton.Location = New System.Drawing.Point(7, 6)
-            SaveButton.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left, System.Windows.Forms.AnchorStyles)
+            SaveButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left
             ' Setting Type names this button "btnOK"; the next statement renames it "btnOk".
             OKButton.Type = ButtonType.Ok : OKButton.Name = "btnOk"
             OKButton.Text = "Ok" : OKButton.Size = New System.Drawing.Size(75, 23)
-            OKButton.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or _
-                                    System.Windows.Forms.AnchorStyles.Left, System.Windows.Forms.AnchorStyles)
+            OKButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or _
+                                    System.Windows.Forms.AnchorStyles.Left
             CancelButton.Type = ButtonType.Cancel : CancelButton.Name = "btnCancel"
             CancelButton.Text = "Cancel" : CancelButton.Size = New System.Drawing.Size(75, 23)
             CancelButton.CausesValidation = False
@@ -60,11 +60,11 @@ Namespace Windows.Forms
             Me.Controls.Clear()
             SaveButton.Visible = False : CloseButton.Visible = False
             CancelButton.Visible = False : OKButton.Visible = False
-            CancelButton.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom, System.Windows.Forms.AnchorStyles)
+            CancelButton.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom
             If _layoutType = ButtonPanelLayoutType.OkCancel Then
                 OKButton.Visible = True : CancelButton.Visible = True
-                CancelButton.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or _
-                                            System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+                CancelButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or _
+                                            System.Windows.Forms.AnchorStyles.Right
                 ' Cancel takes Close's current slot at the right edge, while Close itself is not
                 ' added in this layout.
                 CancelButton.Location = CloseButton.Location
@@ -75,11 +75,11 @@ Namespace Windows.Forms
             ElseIf _layoutType = ButtonPanelLayoutType.SaveCancelClose Then
                 SaveButton.Visible = True : CloseButton.Visible = True : CancelButton.Visible = True
                 Me.Controls.Add(SaveButton) : Me.Controls.Add(CancelButton) : Me.Controls.Add(CloseButton)
-            End If : ControlPanel_SizeChanged(Me, New EventArgs)
+            End If : ButtonPanel_SizeChanged(Me, New EventArgs)
         End Sub
 
         ' ** Event Handler to Arrange the Layout When the Size Changes
-        Private Sub ControlPanel_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
+        Private Sub ButtonPanel_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
             If _layoutType = ButtonPanelLayoutType.OkCancel Then
                 ' OK is placed 5 px left of Close's slot using Close's position before it moves;
                 ' at width 608, Close sits at 608 - 75 - 5 = 528 and OK at 448.

@@ -32,17 +32,17 @@ Public Class ContentBaseControl
 
     Public Overridable Overloads Function InitializeContent(ByVal args As Object, ByVal controlName As String) As Boolean
         Me._controlName = controlName
-        Dim str As String = String.Empty
+        Dim themeColor As String = String.Empty
         Try
             ' Only a missing ThemeColor key is tolerated here; any other failure of the lookup
             ' reaches the caller.
-            str = Obtaza.CodeBase.MyConfigFile.AppSettings.GetValue("ThemeColor")
+            themeColor = Obtaza.CodeBase.MyConfigFile.AppSettings.GetValue("ThemeColor")
         Catch ex As Obtaza.CodeBase.AvAppsettingsKeyNotFoundException
         End Try
 
         Try
             ' Any failure applying the colour is swallowed, leaving the background unchanged.
-            Me.BackColor = System.Drawing.Color.FromName(str)
+            Me.BackColor = System.Drawing.Color.FromName(themeColor)
         Catch ex As Exception
         End Try
     End Function

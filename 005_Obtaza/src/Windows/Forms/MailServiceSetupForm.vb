@@ -34,10 +34,10 @@ Public Class MailServiceSetupForm
     Private Sub btnTestEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestEmail.Click
         Try
             Me.Cursor = Cursors.WaitCursor
-            Dim MailServerTestForm As New MailServerTestForm()
-            MailServerTestForm.InitializeForm(_mailService)
+            Dim testForm As New MailServerTestForm()
+            testForm.InitializeForm(_mailService)
 
-            If MailServerTestForm.ShowDialog() = DialogResult.OK Then
+            If testForm.ShowDialog() = DialogResult.OK Then
                 ' Edits made in the test dialog go to the same record, so OK keeps them and any
                 ' other result rolls them back.
                 _mailService.EndEdit()
@@ -45,7 +45,7 @@ Public Class MailServiceSetupForm
                 _mailService.CancelEdit()
             End If
 
-            MailServerTestForm.Close()
+            testForm.Close()
 
         Catch ex As Exception
             Me.HandleError(ex)

@@ -213,13 +213,13 @@ Namespace Windows.Forms
 
         Protected Overridable Sub ValidateField()
 
-            Dim ex As System.Collections.Generic.List(Of Obtaza.Data.Core.AvDataException)
+            Dim exceptions As System.Collections.Generic.List(Of Obtaza.Data.Core.AvDataException)
             Dim bExceptionFound As Boolean = False
             Dim field As Obtaza.Data.Core.DataField
 
             'Collect all exceptions - don't throw exception until all field
             'are tested. (Don't want to put user in loop of Fix Field Value-Try Again-Error-Fix Field-Try Again...)
-            ex = New System.Collections.Generic.List(Of Obtaza.Data.Core.AvDataException)
+            exceptions = New System.Collections.Generic.List(Of Obtaza.Data.Core.AvDataException)
             For Each field In _fields
                 ' Only String and DateTime fields are checked for presence. Non-nullable Int32 and
                 ' Int64 fields pass with any value, including 0.
@@ -228,12 +228,12 @@ Namespace Windows.Forms
                         ' The value is trimmed first, so an all-blank string counts as missing.
                         If field.CurrentValue.ToString.Trim = String.Empty Then
                             bExceptionFound = True
-                            ex.Add(New Obtaza.Data.Core.AvMissingDataException(field))
+                            exceptions.Add(New Obtaza.Data.Core.AvMissingDataException(field))
                         End If
                     ElseIf field.DataType Is GetType(DateTime) Then
                         If Obtaza.CodeBase.MyDateTime.IsMinValue(CDate(field.CurrentValue)) Then
                             bExceptionFound = True
-                            ex.Add(New Obtaza.Data.Core.AvInvalidDataException(field))
+                            exceptions.Add(New Obtaza.Data.Core.AvInvalidDataException(field))
                         End If
                     End If
                 End If
@@ -241,13 +241,13 @@ Namespace Windows.Forms
                 ' For example, a 31-character FieldName fails against its MaxLength of 30.
                 If field.DataType Is GetType(String) AndAlso field.CurrentValue.ToString.Length > field.MaxLength Then
                     bExceptionFound = True
-                    ex.Add(New Obtaza.Data.Core.AvDataOverflowException(field))
+                    exceptions.Add(New Obtaza.Data.Core.AvDataOverflowException(field))
                 End If
             Next
             If bExceptionFound Then
                 ' One exception carries every collected failure, and "Update" is passed for both
                 ' insert and update.
-                Throw New Obtaza.Data.Core.AvValidationException("Update", TABLE_NAME, ex)
+                Throw New Obtaza.Data.Core.AvValidationException("Update", TABLE_NAME, exceptions)
             End If
 
         End Sub

@@ -26,7 +26,7 @@ Public Class PersistentSysProgramCollection(Of T)
         Else
             ' Use Text SQL
             Dim Command As SqlCommand = PrepareTextCommand(String.Format("Select * From {0} {1}", _tableName, _defaultOrderBy))
-            Reader = CType(Command, SqlCommand).ExecuteReader
+            Reader = Command.ExecuteReader
         End If
 
         ' This calls ProcessReader directly, so an empty result returns False even when
@@ -56,8 +56,8 @@ Public Class PersistentSysProgramCollection(Of T)
 
         Command = PrepareSpCommand("sysprogram_SelectByDbKey")
         Command.Parameters.Add("SysProgramID", SqlDbType.Int)
-        CType(Command, SqlCommand).Parameters("SysProgramID").Value = sysProgramID
-        Return ProcessDataReader(CType(Command, SqlCommand).ExecuteReader)
+        Command.Parameters("SysProgramID").Value = sysProgramID
+        Return ProcessDataReader(Command.ExecuteReader)
     End Function
 
     ' Delete With Where Clause, Used For Primary Key With One Value
@@ -67,8 +67,8 @@ Public Class PersistentSysProgramCollection(Of T)
 
         Command = PrepareSpCommand("sysprogram_DeleteByDbKey")
         Command.Parameters.Add("SysProgramID", SqlDbType.Int)
-        CType(Command, SqlCommand).Parameters("SysProgramID").Value = sysProgramID
-        Result = CType(Command, SqlCommand).ExecuteNonQuery()
+        Command.Parameters("SysProgramID").Value = sysProgramID
+        Result = Command.ExecuteNonQuery()
     End Sub
 
 #End Region

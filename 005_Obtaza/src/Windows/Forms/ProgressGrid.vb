@@ -100,13 +100,13 @@ Public Class ProgressGrid
     End Sub
 
     Private Sub UpdateElapsedTime()
-        Dim dt As DateTime = DateTime.Now
+        Dim currentTime As DateTime = DateTime.Now
         ' The start time is a time of day, so the span is built from two TimeOfDay values. For
         ' example, 10:00:00 to 11:02:05 gives 01:02:05.
-        Dim dur As TimeSpan = dt.TimeOfDay - _processStartTime
+        Dim elapsed As TimeSpan = currentTime.TimeOfDay - _processStartTime
         ' Wrapping the span in a DateTime lets the "HH:mm:ss" format apply.
-        Dim dt2 As New DateTime(dur.Ticks)
-        lblElapsedTime.Text = dt2.ToString("HH:mm:ss")
+        Dim elapsedAsTime As New DateTime(elapsed.Ticks)
+        lblElapsedTime.Text = elapsedAsTime.ToString("HH:mm:ss")
     End Sub
 
 
@@ -459,12 +459,12 @@ Public Class ProgressGrid
             .HideColumn("Message")
 
             .AddImageColumn(0).Width = 20
-            Dim c As Xceed.Grid.Column = .AddColumn("Link", GetType(String), 4, 80, "Messages")
+            Dim linkColumn As Xceed.Grid.Column = .AddColumn("Link", GetType(String), 4, 80, "Messages")
 
-            .AttachLinkLabelColumn(c, "Messages...")
+            .AttachLinkLabelColumn(linkColumn, "Messages...")
 
-            Dim cellEditor As Xceed.Grid.Editors.CellEditorManager = c.CellEditorManager
-            Dim cellViewer As Xceed.Grid.Viewers.CellViewerManager = c.CellViewerManager
+            Dim cellEditor As Xceed.Grid.Editors.CellEditorManager = linkColumn.CellEditorManager
+            Dim cellViewer As Xceed.Grid.Viewers.CellViewerManager = linkColumn.CellViewerManager
 
             ' The editor control is handed out on activation and taken back on deactivation.
             ' Adding and removing the handler in pairs keeps one LinkClicked handler per

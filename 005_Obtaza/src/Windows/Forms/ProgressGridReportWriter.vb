@@ -11,7 +11,7 @@ Friend Class ProgressGridReportWriter
     End Sub
     Public Sub WriteHeader(ByVal processName As String, ByVal totalCount As Integer, ByVal errorCount As Integer, ByVal successCount As Integer, ByVal warningCount As Integer)
         Me._writer.WriteLine(processName)
-        Me._writer.WriteLine(String.Format("Date:{0}", Now.ToString("dd/MM/yyyy HH:mm").ToString))
+        Me._writer.WriteLine(String.Format("Date:{0}", Now.ToString("dd/MM/yyyy HH:mm")))
         Me._writer.WriteLine(String.Format("Total:{0}", totalCount.ToString))
         Me._writer.WriteLine(String.Format("Error:{0}", errorCount.ToString))
         Me._writer.WriteLine(String.Format("Success:{0}", successCount.ToString))

@@ -204,10 +204,10 @@ Public Class QueryBuilder
     Private Sub cboOperator_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboOperator.SelectedIndexChanged
         Me.Cursor = Cursors.WaitCursor
         Try
-            Dim selectedQueryfield As QueryField = CType(cboOperator.SelectedItem, QueryField)
-            If selectedQueryfield Is Nothing Then Return
+            Dim selectedOperator As QueryField = CType(cboOperator.SelectedItem, QueryField)
+            If selectedOperator Is Nothing Then Return
             panelBetween.Visible = False
-            If selectedQueryfield.FieldName = "BETWEEN" Then
+            If selectedOperator.FieldName = "BETWEEN" Then
                 panelBetween.Visible = True
             End If
         Catch ex As ApplicationException

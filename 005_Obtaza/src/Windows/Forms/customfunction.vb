@@ -94,7 +94,7 @@ Public Class NumericTextBox : Inherits TextBox
 
 
 
-	Private Sub NumTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
+	Private Sub NumericTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
 		MyBase.Select(0, Me.Text.Length)
 	End Sub
 

@@ -1138,15 +1138,15 @@ Public Class XGridControl
         ' order unchanged. Only the focus call below runs.
         If index > 0 Then
 
-            Dim rowAtIndexPlus1 As Xceed.Grid.DataRow = rowlist.Item(index - 1)
+            Dim rowAbove As Xceed.Grid.DataRow = rowlist.Item(index - 1)
             ' The sort is dropped before the two sort values are written and added back
             ' afterwards. The new order is then applied once, after both values have changed.
             SortedColumns.Clear()
             ' Swapping the two sort values trades the rows' places. Example: sort values 0, 1, 2
             ' with the current row at index 2 (value 2). The row above gets 2 and the current row
             ' gets 1, so after the re-sort the current row sits at index 1.
-            Dim tempval As Integer = CInt(rowAtIndexPlus1.Cells(SortColumnName).Value)
-            rowAtIndexPlus1.Cells(SortColumnName).Value = row.Cells(SortColumnName).Value
+            Dim tempval As Integer = CInt(rowAbove.Cells(SortColumnName).Value)
+            rowAbove.Cells(SortColumnName).Value = row.Cells(SortColumnName).Value
             row.Cells(SortColumnName).Value = tempval
             ' Re-adding the hidden column re-sorts the rows. CurrentRow, the selection and the
             ' scroll position are then set again so they follow the moved row.
