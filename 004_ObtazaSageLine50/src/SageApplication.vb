@@ -11,7 +11,7 @@ Public Class SageApplication
 
 #Region " Fields "
     '' Sage WorkSpace
-    Private _sageApplication As SageDataObject250.WorkSpace
+    Private _workspace As SageDataObject250.WorkSpace
     Private _sageEngine As SageDataObject250.SDOEngine
     '' Sage User Name and Password
     Private _sageUserPassword As String
@@ -53,9 +53,9 @@ Public Class SageApplication
 
     '' Disconnect from Sage
     Public Function Disconnect() As Boolean Implements ISageApplication.Disconnect
-        If Not Me._sageApplication Is Nothing Then
-            Me._sageApplication.Disconnect()
-            Me._sageApplication = Nothing
+        If Not Me._workspace Is Nothing Then
+            Me._workspace.Disconnect()
+            Me._workspace = Nothing
             ' Clears the engine's workspace list only after the workspace has disconnected.
             ' Connect sets the engine before the workspace, so after a Connect both are
             ' present here.
@@ -94,16 +94,16 @@ Public Class SageApplication
         Try
             ' Only one workspace is kept, so an existing one is closed before a new engine is
             ' made.
-            If Not Me._sageApplication Is Nothing Then
+            If Not Me._workspace Is Nothing Then
                 Me.Disconnect()
             End If
 
             Me._sageEngine = New SageDataObject250.SDOEngine()
-            Me._sageApplication = Me._sageEngine.Workspaces.Add(Environment.MachineName)
+            Me._workspace = Me._sageEngine.Workspaces.Add(Environment.MachineName)
 
-            Me._sageApplication.UI = False
+            Me._workspace.UI = False
 
-            Me._sageApplication.Connect(companyPath, logonName, password, Environment.MachineName)
+            Me._workspace.Connect(companyPath, logonName, password, Environment.MachineName)
             ' Credentials are stored only after the workspace Connect succeeds. A failed
             ' attempt keeps the previous ones for the parameterless Connect.
             Me._sageUserName = logonName
@@ -123,10 +123,10 @@ Public Class SageApplication
     '' Running Instance (WorkSpace)
     Public Property RunningInstance() As Object Implements ISageApplication.RunningInstance
         Get
-            Return Me._sageApplication
+            Return Me._workspace
         End Get
         Set(ByVal value As Object)
-            Me._sageApplication = value
+            Me._workspace = value
         End Set
     End Property
 

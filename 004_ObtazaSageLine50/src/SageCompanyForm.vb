@@ -25,25 +25,25 @@ Public Class SageCompanyForm
 
         '' lstCompany
         Me.lstCompany.HideSelection = False
-        Dim comp As Companies = MySage.SageApplication.Line50SDOEngine.GetCompanies(path)
+        Dim companies As Companies = MySage.SageApplication.Line50SDOEngine.GetCompanies(path)
 
-        Dim temp As Company = comp.MoveFirst
+        Dim sageCompany As Company = companies.MoveFirst
 
-        Do While Not temp Is Nothing
+        Do While Not sageCompany Is Nothing
             ' Entries with this name, ignoring case and surrounding spaces, are left out so
             ' they cannot be chosen.
-            If temp.Name.Trim.ToLower <> "cannot open setup.dta" Then
-                Dim item As New ListViewItem(temp.Name.Trim)
-                item.Text = temp.Name
+            If sageCompany.Name.Trim.ToLower <> "cannot open setup.dta" Then
+                Dim item As New ListViewItem(sageCompany.Name.Trim)
+                item.Text = sageCompany.Name
                 ' The trimmed path in the second column is the key. It is matched against the
                 ' remembered file and passed to login as the company path.
-                item.SubItems.Add(temp.Path.Trim)
-                item.Tag = comp
+                item.SubItems.Add(sageCompany.Path.Trim)
+                item.Tag = companies
 
                 lstCompany.Items.Add(item)
             End If
             ' The loop ends when MoveNext returns Nothing.
-            temp = comp.MoveNext
+            sageCompany = companies.MoveNext
         Loop
 
         '' Now try to find the last selected company

@@ -5,7 +5,7 @@ Public Class SageLoginForm
     Inherits BaseForm
 
     '' Company Name
-    Private _companyName As String
+    Private _companyPath As String
     '' Sage Application
     Private _sageApplication As SageApplication
 
@@ -25,7 +25,7 @@ Public Class SageLoginForm
     Public Sub InitializeForm(ByVal sageApp As SageApplication, ByVal companyName As String)
         ' The value passed here is the company path from the list, and it goes to Connect as the
         ' path.
-        Me._companyName = companyName
+        Me._companyPath = companyName
         Me._sageApplication = sageApp
     End Sub
 
@@ -33,7 +33,7 @@ Public Class SageLoginForm
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Try
             '' Test Connection
-            Me._sageApplication.Connect(Me.txtUserName.Text, Me.txtPassword.Text, Me._companyName)
+            Me._sageApplication.Connect(Me.txtUserName.Text, Me.txtPassword.Text, Me._companyPath)
 
             '' Set DialogResult to Ok
             Me.DialogResult = System.Windows.Forms.DialogResult.OK

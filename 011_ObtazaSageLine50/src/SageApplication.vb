@@ -45,7 +45,7 @@ Public Class SageApplication
     'USER_NAME    char    Transaction Record: User Name  X X X X X X X 
 
 #Region " Public Properties "
-    Private _sageApplication As SDO.WorkSpace
+    Private _workspace As SDO.WorkSpace
     Private _sageEngine As SDO.SDOEngine
     Private _sageUserPassword As String
     Private _sageUserName As String
@@ -80,9 +80,9 @@ Public Class SageApplication
     Public Function Disconnect() As Boolean Implements SageLink.ISageApplication.Disconnect
         ' Does nothing when not connected. The workspace is disconnected before the engine's
         ' workspaces are cleared. Stored credentials are kept, so Connect() can reconnect later.
-        If Not _sageApplication Is Nothing Then
-            _sageApplication.Disconnect()
-            _sageApplication = Nothing
+        If Not _workspace Is Nothing Then
+            _workspace.Disconnect()
+            _workspace = Nothing
             _sageEngine.Workspaces.Clear()
             _sageEngine = Nothing
         End If
@@ -123,12 +123,12 @@ Public Class SageApplication
     Public Function Connect(ByVal logonName As String, ByVal password As String, ByVal companyPath As String) As Boolean Implements SageLink.ISageApplication.Connect
         Try
             ' Any existing connection is closed first, so one instance never holds two workspaces.
-            If Not _sageApplication Is Nothing Then Me.Disconnect()
+            If Not _workspace Is Nothing Then Me.Disconnect()
             _sageEngine = New SDO.SDOEngine
-            _sageApplication = _sageEngine.Workspaces.Add(Environment.MachineName)
+            _workspace = _sageEngine.Workspaces.Add(Environment.MachineName)
             ' Switched off before Connect so the login runs without the Sage user interface.
-            _sageApplication.UI = False
-            _sageApplication.Connect(companyPath, logonName, password, Environment.MachineName)
+            _workspace.UI = False
+            _workspace.Connect(companyPath, logonName, password, Environment.MachineName)
             ' Stored only after the workspace Connect returns, so a failed login never replaces
             ' the last good credentials.
             _sageUserName = logonName
@@ -146,10 +146,10 @@ Public Class SageApplication
 
     Public Property RunningInstance() As Object Implements SageLink.ISageApplication.RunningInstance
         Get
-            Return _sageApplication
+            Return _workspace
         End Get
         Set(ByVal value As Object)
-            _sageApplication = value
+            _workspace = value
         End Set
     End Property
 

@@ -83,11 +83,11 @@ Public Class SageCompanyForm
             Dim FullName As String = GetSelectedCompanyFileName()
             ' The file holds a company path. A missing or unreadable file throws and falls back to
             ' the first item.
-            Dim compName As String = File.ReadAllText(FullName).Trim()
+            Dim companyPath As String = File.ReadAllText(FullName).Trim()
 
             For Each it As ListViewItem In lstCompany.Items
                 ' The match is exact and case-sensitive.
-                If it.SubItems(1).Text = compName Then
+                If it.SubItems(1).Text = companyPath Then
                     it.Selected = True
                     Exit Sub
                 End If
@@ -107,8 +107,8 @@ Public Class SageCompanyForm
         Try
             Dim FullName As String = GetSelectedCompanyFileName()
             If lstCompany.SelectedItems.Count > 0 Then
-                Dim name As String = lstCompany.SelectedItems(0).SubItems(1).Text
-                File.WriteAllText(FullName, name)
+                Dim companyPath As String = lstCompany.SelectedItems(0).SubItems(1).Text
+                File.WriteAllText(FullName, companyPath)
             End If
         Catch ex As Exception
         End Try

@@ -5,7 +5,7 @@ Public Class SageLoginForm
     Inherits Obtaza.Windows.Forms.BaseForm
 
 #Region " private variables "
-    Private _companyName As String
+    Private _companyPath As String
     Private _sageApplication As SageApplication
 #End Region
 
@@ -25,7 +25,7 @@ Public Class SageLoginForm
     Public Sub InitializeForm( _
       ByVal sageApp As SageApplication, _
       ByVal companyName As String)
-        _companyName = companyName
+        _companyPath = companyName
         _sageApplication = sageApp
     End Sub
 #End Region
@@ -35,7 +35,7 @@ Public Class SageLoginForm
         Try
             _sageApplication.Connect( _
               txtUserName.Text, txtPassword.Text, _
-              _companyName)
+              _companyPath)
             ' Reached only when Connect does not throw. On failure the error is shown and the form
             ' stays open to retry.
             Me.DialogResult = System.Windows.Forms.DialogResult.OK

@@ -1,4 +1,4 @@
-'LPM001 - New module to contain special Sage Line 50 product code functions
+'New module to contain special Sage Line 50 product code functions
 
 Public Class SpecialProductCodes
 

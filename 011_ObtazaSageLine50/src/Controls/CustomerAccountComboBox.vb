@@ -146,11 +146,11 @@ Namespace Controls
             End Try
 
         End Sub
-        Private Function FiletrIn(ByVal t As String) As Boolean
+        Private Function FiletrIn(ByVal accountRef As String) As Boolean
             ' A blank reference always passes the filter. Other references pass when they start
             ' with the typed text, ignoring case.
-            If t.Trim = String.Empty Then Return True
-            Return t.StartsWith(Me.Text, StringComparison.CurrentCultureIgnoreCase)
+            If accountRef.Trim = String.Empty Then Return True
+            Return accountRef.StartsWith(Me.Text, StringComparison.CurrentCultureIgnoreCase)
         End Function
         Private Sub ListView_Click(ByVal sender As Object, ByVal e As EventArgs) Handles _list.Click
             SelectItem()
@@ -228,7 +228,7 @@ Namespace Controls
                 _frm.Close()
             End If
         End Sub
-        Private Sub _frm_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _frm.KeyDown
+        Private Sub _frm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _frm.KeyDown
             If e.KeyCode = Keys.Escape Then
                 If _frm Is Nothing = False Then
                     _frm.Hide()

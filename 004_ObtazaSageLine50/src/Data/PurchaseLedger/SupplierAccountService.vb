@@ -72,14 +72,14 @@ Public Class SupplierAccountService
 
                     RaiseBeforeDataProcessingEvent(New Obtaza.SageLink.BeforeDataProcessingEventArgs(dataRecord))
 
-                    Dim newSupplier As SageDataObject250.PurchaseRecord = Nothing
+                    Dim supplier As SageDataObject250.PurchaseRecord = Nothing
 
 
                     Try
 
                         ' Any failure in this lookup counts as "not found", so a new account is
                         ' then created.
-                        newSupplier = MySage.GetSupplierAccount(dataRecord.SupplierAccountNumber)
+                        supplier = MySage.GetSupplierAccount(dataRecord.SupplierAccountNumber)
 
 
                     Catch ex As Exception
@@ -89,8 +89,8 @@ Public Class SupplierAccountService
 
                     End Try
 
-                    If newSupplier Is Nothing Then
-                        newSupplier = CreateNewAccountInSage(dataRecord)
+                    If supplier Is Nothing Then
+                        supplier = CreateNewAccountInSage(dataRecord)
 
                     Else
 
@@ -117,12 +117,12 @@ Public Class SupplierAccountService
 
                         Else
 
-                            CreateEditMemo(newSupplier, dataRecord)
+                            CreateEditMemo(supplier, dataRecord)
 
 
                             ' Overwrites every field EditAccount sets on the existing account,
                             ' including TERMS.
-                            EditAccount(newSupplier, dataRecord)
+                            EditAccount(supplier, dataRecord)
 
                         End If
 

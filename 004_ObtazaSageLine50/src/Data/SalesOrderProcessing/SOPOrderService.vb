@@ -233,20 +233,20 @@ Namespace Data.SalesOrderProcessing
             header.TotalGrossValue = 0
 
             ' Define a Header Record
-            Dim oInvPostHeader As SageDataObject250.InvoicePost = Nothing
-            oInvPostHeader = MySage.SageApplication.Line50.CreateObject("InvoicePost")
+            Dim oInvoicePost As SageDataObject250.InvoicePost = Nothing
+            oInvoicePost = MySage.SageApplication.Line50.CreateObject("InvoicePost")
 
             'Create a Customer Record
             Dim oInvCustomer As SageDataObject250.SalesRecord = MySage.SageApplication.Line50.CreateObject("SalesRecord")
             oInvCustomer = MySage.GetCustomerAccount(header.CustomerAccountNumber)
 
             ' Define the type of record to be created
-            oInvPostHeader.Type = CType(261, SageDataObject250.InvoiceType)
+            oInvoicePost.Type = CType(261, SageDataObject250.InvoiceType)
 
             'Get the goods...
             If header.OrderNumber = String.Empty Then
                 ' Used only when the incoming order has no number of its own.
-                header.ReturnedInvoiceNumber = oInvPostHeader.GetNextNumber() 'NB!!: This will just get next sales invoice... it has to be called BEFORE fields have been populated...
+                header.ReturnedInvoiceNumber = oInvoicePost.GetNextNumber() 'NB!!: This will just get next sales invoice... it has to be called BEFORE fields have been populated...
             Else
                 ' A supplied order number becomes the invoice number as it stands, so it must pass
                 ' the numeric check below.
@@ -264,40 +264,40 @@ Namespace Data.SalesOrderProcessing
                 Throw New Exception("Invalid Invoice Number, must be a number inclued between 1 and 9999999")
             End Try
 
-            oInvPostHeader.Header.Fields.Item("INVOICE_NUMBER").Value = invoiceNumber '  Now using the system number
-            oInvPostHeader.Header.Fields.Item("ACCOUNT_REF").Value = CStr(oInvCustomer.Fields.Item("ACCOUNT_REF").Value)
-            oInvPostHeader.Header.Fields.Item("NAME").Value = CStr(oInvCustomer.Fields.Item("NAME").Value)
+            oInvoicePost.Header.Fields.Item("INVOICE_NUMBER").Value = invoiceNumber '  Now using the system number
+            oInvoicePost.Header.Fields.Item("ACCOUNT_REF").Value = CStr(oInvCustomer.Fields.Item("ACCOUNT_REF").Value)
+            oInvoicePost.Header.Fields.Item("NAME").Value = CStr(oInvCustomer.Fields.Item("NAME").Value)
 
             ' The address
-            oInvPostHeader.Header.Fields.Item("ADDRESS_1").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_1").Value)
-            oInvPostHeader.Header.Fields.Item("ADDRESS_2").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_2").Value)
-            oInvPostHeader.Header.Fields.Item("ADDRESS_3").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_3").Value)
-            oInvPostHeader.Header.Fields.Item("ADDRESS_4").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_4").Value)
-            oInvPostHeader.Header.Fields.Item("ADDRESS_5").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_5").Value)
+            oInvoicePost.Header.Fields.Item("ADDRESS_1").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_1").Value)
+            oInvoicePost.Header.Fields.Item("ADDRESS_2").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_2").Value)
+            oInvoicePost.Header.Fields.Item("ADDRESS_3").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_3").Value)
+            oInvoicePost.Header.Fields.Item("ADDRESS_4").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_4").Value)
+            oInvoicePost.Header.Fields.Item("ADDRESS_5").Value = CStr(oInvCustomer.Fields.Item("ADDRESS_5").Value)
 
             ' Contact
-            oInvPostHeader.Header.Fields.Item("CUST_TEL_NUMBER").Value = CStr(oInvCustomer.Fields.Item("TELEPHONE").Value)
-            oInvPostHeader.Header.Fields.Item("CONTACT_NAME").Value = CStr(oInvCustomer.Fields.Item("CONTACT_NAME").Value)
+            oInvoicePost.Header.Fields.Item("CUST_TEL_NUMBER").Value = CStr(oInvCustomer.Fields.Item("TELEPHONE").Value)
+            oInvoicePost.Header.Fields.Item("CONTACT_NAME").Value = CStr(oInvCustomer.Fields.Item("CONTACT_NAME").Value)
 
             ' The default Tax Rate
-            oInvPostHeader.Header.Fields.Item("GLOBAL_TAX_CODE").Value = CInt(oInvCustomer.Fields.Item("DEF_TAX_CODE").Value)
+            oInvoicePost.Header.Fields.Item("GLOBAL_TAX_CODE").Value = CInt(oInvCustomer.Fields.Item("DEF_TAX_CODE").Value)
 
-            oInvPostHeader.Header.Fields.Item("INVOICE_DATE").Value = header.OrderDate
-            oInvPostHeader.Header.Fields.Item("NOTES_1").Value = "Auto Generated Order"
-            oInvPostHeader.Header.Fields.Item("NOTES_2").Value = "(by Obtaza Solution)"
-            oInvPostHeader.Header.Fields.Item("CUST_ORDER_NUMBER").Value = header.CustomerDocumentNo
+            oInvoicePost.Header.Fields.Item("INVOICE_DATE").Value = header.OrderDate
+            oInvoicePost.Header.Fields.Item("NOTES_1").Value = "Auto Generated Order"
+            oInvoicePost.Header.Fields.Item("NOTES_2").Value = "(by Obtaza Solution)"
+            oInvoicePost.Header.Fields.Item("CUST_ORDER_NUMBER").Value = header.CustomerDocumentNo
 
-            oInvPostHeader.Header.Fields.Item("GLOBAL_NOM_CODE").Value = ""
-            oInvPostHeader.Header.Fields.Item("GLOBAL_DETAILS").Value = ""
+            oInvoicePost.Header.Fields.Item("GLOBAL_NOM_CODE").Value = ""
+            oInvoicePost.Header.Fields.Item("GLOBAL_DETAILS").Value = ""
 
             ' Set Defaults
-            oInvPostHeader.Header.Fields.Item("ITEMS_NET").Value = Convert.ToDouble(header.TotalNetValue)
-            oInvPostHeader.Header.Fields.Item("ITEMS_TAX").Value = Convert.ToDouble(header.TotalTaxValue)
+            oInvoicePost.Header.Fields.Item("ITEMS_NET").Value = Convert.ToDouble(header.TotalNetValue)
+            oInvoicePost.Header.Fields.Item("ITEMS_TAX").Value = Convert.ToDouble(header.TotalTaxValue)
 
             'Set it as Order
-            oInvPostHeader.Header.Fields.Item("STATUS").value = CType(0, SageDataObject250.OrderStatusType)
+            oInvoicePost.Header.Fields.Item("STATUS").value = CType(0, SageDataObject250.OrderStatusType)
 
-            Return oInvPostHeader
+            Return oInvoicePost
         End Function
 
         ''' <summary>Create the lines/rows for an invoice record</summary>
@@ -396,9 +396,9 @@ Namespace Data.SalesOrderProcessing
 
             If detailRow.UnitSellingPrice = 0 Then
                 Dim oCustomer As SageDataObject250.SalesRecord = MySage.SageApplication.Line50.CreateObject("SalesRecord")
-                Dim sp As Decimal = MySage.GetCustomerSpecialPrice(MySage.GetCustomerAccount(header.CustomerAccountNumber), detailRow.ItemCode)
+                Dim specialPrice As Decimal = MySage.GetCustomerSpecialPrice(MySage.GetCustomerAccount(header.CustomerAccountNumber), detailRow.ItemCode)
 
-                If sp = 0 Then
+                If specialPrice = 0 Then
                     ' Unit Price is zero... Get the selling price
 
                     oInvoiceDetail.Fields.Item("UNIT_PRICE").Value = CDbl(oProduct.Fields.Item("SALES_PRICE").Value)
@@ -409,9 +409,9 @@ Namespace Data.SalesOrderProcessing
                     oInvoiceDetail.Fields.Item("TAX_AMOUNT").Value = CDbl(oInvoiceDetail.Fields.Item("FULL_NET_AMOUNT").Value * oInvoiceDetail.Fields.Item("TAX_RATE").Value / 100)
                 Else
                     'If a special price exists for a customer... we actually want to use it instead of the product price
-                    oInvoiceDetail.Fields.Item("UNIT_PRICE").Value = Convert.ToDouble(sp)
-                    oInvoiceDetail.Fields.Item("NET_AMOUNT").Value = Convert.ToDouble(detailRow.LineQuantity * sp)
-                    oInvoiceDetail.Fields.Item("FULL_NET_AMOUNT").Value = Convert.ToDouble(detailRow.LineQuantity * sp)
+                    oInvoiceDetail.Fields.Item("UNIT_PRICE").Value = Convert.ToDouble(specialPrice)
+                    oInvoiceDetail.Fields.Item("NET_AMOUNT").Value = Convert.ToDouble(detailRow.LineQuantity * specialPrice)
+                    oInvoiceDetail.Fields.Item("FULL_NET_AMOUNT").Value = Convert.ToDouble(detailRow.LineQuantity * specialPrice)
                     oInvoiceDetail.Fields.Item("TAX_AMOUNT").Value = CDbl(oInvoiceDetail.Fields.Item("FULL_NET_AMOUNT").Value * oInvoiceDetail.Fields.Item("TAX_RATE").Value / 100)
                 End If
             Else

@@ -182,7 +182,7 @@ Public Class BankTransferService
         ' is used as the nominal code.
         _splitData.Fields("TYPE").Value = _transactionPost.Header("TYPE").Value
         _splitData.Fields("NOMINAL_CODE").Value = _transactionPost.Header("BANK_CODE").Value.ToString
-        _splitData.Fields("TAX_CODE").Value = Convert.ToInt16(9)
+        _splitData.Fields("TAX_CODE").Value = MySage.Constants.TaxCode.NotApplicable
         _splitData.Fields("NET_AMOUNT").Value = dataRecord.TransferValue
         ' With zero tax, the net amount is the whole transfer value.
         _splitData.Fields("TAX_AMOUNT").Value = 0D

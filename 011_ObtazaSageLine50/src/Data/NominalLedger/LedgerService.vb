@@ -163,7 +163,7 @@ Namespace Data.NominalLedger
             _splitData.Fields("TYPE").Value = _transactionPost.Header("TYPE").Value
             _splitData.Fields("NOMINAL_CODE").Value = dataRecord.NominalAccount.ToUpper()
             _splitData.Fields("DEPT_NUMBER").Value = dataRecord.CostCentre.ToUpper()
-            _splitData.Fields("TAX_CODE").Value = Convert.ToInt16(9)
+            _splitData.Fields("TAX_CODE").Value = MySage.Constants.TaxCode.NotApplicable
             _splitData.Fields("NET_AMOUNT").Value = Math.Abs(dataRecord.GoodsValue)
             _splitData.Fields("TAX_AMOUNT").Value = 0D
             _splitData.Fields("DATE").Value = Me.BatchDate

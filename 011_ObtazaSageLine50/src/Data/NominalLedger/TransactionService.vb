@@ -32,7 +32,7 @@ Namespace Data.NominalLedger
 				Dim hasError As Boolean = False
 				For Each record As TransactionRecord In dataRecords
 					record.Exceptions.Clear()
-					Dim transactionResult As String = String.Empty
+					Dim message As String = String.Empty
 
 					Try
 						'verify bank exists
@@ -59,8 +59,8 @@ Namespace Data.NominalLedger
 						hasError = True
 						' The message includes type, bank reference and cheque number so the
 						' logged error points to the record.
-						transactionResult = String.Format("Type: {0}, A/C Ref: {1}, Reference: {2}, Error: {3}", record.TransactionType.ToString(), record.BankReference, record.ChequeNumber, ex.Message)
-						record.Exceptions.Add(New Exception(transactionResult, ex))
+						message = String.Format("Type: {0}, A/C Ref: {1}, Reference: {2}, Error: {3}", record.TransactionType.ToString(), record.BankReference, record.ChequeNumber, ex.Message)
+						record.Exceptions.Add(New Exception(message, ex))
 					End Try
 				Next
 				Return Not hasError
@@ -161,7 +161,7 @@ Namespace Data.NominalLedger
 			Dim oSplit As SDO.SplitData
 
 			For Each oAnalysis As NominalPaymentReceiptAnalysisRecord In dataRecord.NominalAnalysis
-				oSplit = CType(_transactionPost.Items.Add(), SDO.SplitData)
+				oSplit = _transactionPost.Items.Add()
 
 				MySage.GetNominalCode(oAnalysis.NominalAccount)
 
@@ -174,7 +174,7 @@ Namespace Data.NominalLedger
 				oSplit.Fields("TYPE").Value = _transactionPost.Header("TYPE").Value
 				oSplit.Fields("NOMINAL_CODE").Value = oAnalysis.NominalAccount.ToUpper()
 				oSplit.Fields("DEPT_NUMBER").Value = oAnalysis.CostCentre.ToUpper()
-				oSplit.Fields("TAX_CODE").Value = Convert.ToInt16(9) 'NPL
+				oSplit.Fields("TAX_CODE").Value = MySage.Constants.TaxCode.NotApplicable 'NPL
 				' The gross value is posted as net with zero tax, so the split totals the gross,
 				' e.g. gross 120.00 gives net 120.00 and tax 0.00.
 				oSplit.Fields("NET_AMOUNT").Value = oAnalysis.GrossValue

@@ -95,7 +95,7 @@ Namespace Data.PurchaseLedger
 
 							' The duplicate warning is logged in both cases, whether the record
 							' ends with a warning or an error.
-							WriteLog(record, (CType(New Obtaza.SageLink.Warnings.DuplicateAccountWarning(record.SupplierAccountNumber), Warning)).Message, EventLogEntryType.Warning)
+							WriteLog(record, New DuplicateAccountWarning(record.SupplierAccountNumber).Message, EventLogEntryType.Warning)
 
 							' IgnoreDuplicateAccount decides whether the duplicate leaves the
 							' record warning-only or marks it failed; nothing is written to Sage

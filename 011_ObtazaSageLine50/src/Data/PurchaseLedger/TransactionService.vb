@@ -452,10 +452,10 @@ Namespace Data.PurchaseLedger
             splitData = Me._transactionPost.Items.Add()
 
             ' Set the tax rate according to sage
-            taxRate = MySage.GetTaxRate(CStr(9))
+            taxRate = MySage.GetTaxRate(CStr(MySage.Constants.TaxCode.NotApplicable))
 
             ' Set the split data and split analysis detail
-            splitData.Fields("TAX_CODE").Value = CShort(9)
+            splitData.Fields("TAX_CODE").Value = MySage.Constants.TaxCode.NotApplicable
             splitData.Fields("TYPE").Value = Me._transactionPost.Header("TYPE").Value
 
             ' A payment or receipt always posts exactly one split, and its amount has the sign

@@ -36,7 +36,7 @@ Public Class SOPOrderService
 	Public Function ValidateDataCollection(ByVal dataRecords As OrderCollection) As Boolean
 
 		Try
-			Dim returnValue As Boolean = False
+			Dim hasErrors As Boolean = False
 			For Each header As OrderReturnHeaderRecordBase In dataRecords
 
 				' Remove all previous errors (if any)
@@ -91,7 +91,7 @@ Public Class SOPOrderService
 					' This flag means at least one order failed, and the function returns its
 					' negation. One bad order makes the call return False, but every remaining
 					' order is still checked.
-					returnValue = True
+					hasErrors = True
 					Dim msg As String = "Order No: {0}, A/C Ref: {1}, Error: {2}"
 					msg = String.Format(msg, header.OrderNumber, header.CustomerAccountNumber, ex.Message)
 
@@ -105,7 +105,7 @@ Public Class SOPOrderService
 			_dataValidated = True
 
 			' return result
-			Return (Not returnValue)
+			Return (Not hasErrors)
 
 		Catch ex As Exception
 			' Throw Exceptions
