@@ -66,11 +66,11 @@ namespace dbsrv
 
             // Appending a seconds-resolution timestamp gives each run its own backup name;
             // File.Copy throws if that name already exists.
-            var newDbpath = string.Format("{0}_{1}",
+            var backupPath = string.Format("{0}_{1}",
                 dbPath,
                 DateTime.Now.ToString("yyyy.MM.dd_HH.mm.ss"));
 
-            File.Copy(dbPath, newDbpath);
+            File.Copy(dbPath, backupPath);
         }
 
         static void CompactAndRepair(string dbPath)

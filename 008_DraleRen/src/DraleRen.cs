@@ -98,7 +98,7 @@ namespace DraleRen
                 // Emails.Count of zero makes the decimal division throw DivideByZeroException.
                 // Example: 3 of 8 processed gives 0.375 * 100 = 37.5, which Convert.ToInt32 rounds
                 // to 38 (to even on .5).
-                return Convert.ToInt32(Convert.ToDecimal((Convert.ToDecimal(this._emailsProcessed) / Convert.ToDecimal(Emails.Count)) * 100));
+                return Convert.ToInt32((Convert.ToDecimal(this._emailsProcessed) / Convert.ToDecimal(Emails.Count)) * 100);
             }
         }
 
@@ -170,7 +170,7 @@ namespace DraleRen
                     OnEmailProcessStarted();
                     foreach(Email email in this.Emails)
                     {
-                        CancelEventArgs terminateFunction = new CancelEventArgs();
+                        CancelEventArgs cancelArgs = new CancelEventArgs();
                         // The counter is raised before sending, so ProgressPercent read inside
                         // EmailSent or EmailErrorOccurred already counts the current email, failed
                         // or not.
@@ -178,18 +178,18 @@ namespace DraleRen
                         try
                         {
                             email.Send();
-                            OnEmailSent(terminateFunction);
+                            OnEmailSent(cancelArgs);
                         }
                         catch (Exception)
                         {
                             // A failing send is reported but not rethrown, so the batch goes on to
                             // the next email unless a handler cancels.
-                            OnErrorOccurred(terminateFunction);
+                            OnErrorOccurred(cancelArgs);
                         }
                         // One CancelEventArgs is shared by the sent and error events of a single
                         // email, so any handler setting Cancel stops the loop after the current
                         // email; later emails are left untouched.
-                        if (terminateFunction.Cancel)break;
+                        if (cancelArgs.Cancel)break;
                     }
                 }
                 catch (Exception)
@@ -213,11 +213,11 @@ namespace DraleRen
                 }
                 else
                 {
-                    EmailProcessingForm js = new EmailProcessingForm();
+                    EmailProcessingForm processingForm = new EmailProcessingForm();
                     // The flag is passed to the form, which decides whether to close itself once
                     // all emails succeed.
-                    js.Initilize(this.Emails, CloseProcessingFormOnSucces);
-                    js.ShowDialog();
+                    processingForm.Initilize(this.Emails, CloseProcessingFormOnSucces);
+                    processingForm.ShowDialog();
                 }
             }
             

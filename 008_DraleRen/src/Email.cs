@@ -471,8 +471,7 @@ namespace DraleRen
 				{
 					foreach (string oAttachment in this.Attachments)
 					{
-						Attachment attachment = new Attachment(oAttachment, "");
-						message.Attachments.Add(attachment);
+						message.Attachments.Add(new Attachment(oAttachment, ""));
 					}
 				}
 

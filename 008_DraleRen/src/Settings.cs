@@ -45,23 +45,23 @@ namespace DraleRen
         public static void LoadSettings()
         {
             if (!HasSettingsFile) return;
-            XElement file = XElement.Load(SettingsFileName);
-            foreach (PropertyInfo value in Values)
+            XElement root = XElement.Load(SettingsFileName);
+            foreach (PropertyInfo property in Values)
             {
-                XElement element = file.Element(value.Name);
+                XElement element = root.Element(property.Name);
                 if (element == null) continue;
-                value.SetValue(null, value.PropertyType.IsEnum ? Enum.Parse(value.PropertyType, element.Value) : Convert.ChangeType(element.Value, value.PropertyType), null);
+                property.SetValue(null, property.PropertyType.IsEnum ? Enum.Parse(property.PropertyType, element.Value) : Convert.ChangeType(element.Value, property.PropertyType), null);
             }
         }
 
         public static void SaveSettings()
         {
-            XElement file = new XElement("Settings");
-            foreach (PropertyInfo value in Values)
+            XElement root = new XElement("Settings");
+            foreach (PropertyInfo property in Values)
             {
-                file.Add(new XElement(value.Name, value.GetValue(null, null)));
+                root.Add(new XElement(property.Name, property.GetValue(null, null)));
             }
-            file.Save(SettingsFileName);
+            root.Save(SettingsFileName);
         }
     }
 }

@@ -583,10 +583,10 @@ namespace DraleRen
             _writer = XmlWriter.Create(_fileName, settings);
 
             _writer.WriteStartDocument();
-            string spreadSheetVersionNumber = "progid=\"Excel.Sheet\"";
+            string excelProgId = "progid=\"Excel.Sheet\"";
             // This processing instruction tells Windows to open the .xml file with the spreadsheet
             // application instead of treating it as plain XML.
-            _writer.WriteProcessingInstruction("mso-application", spreadSheetVersionNumber);
+            _writer.WriteProcessingInstruction("mso-application", excelProgId);
             _writer.WriteStartElement("Workbook", "urn:schemas-microsoft-com:office:spreadsheet");
             _writer.WriteAttributeString("xmlns", "o", null, "urn:schemas-microsoft-com:office:office");
             _writer.WriteAttributeString("xmlns", "x", null, "urn:schemas-microsoft-com:office:excel");
@@ -730,8 +730,7 @@ namespace DraleRen
         /// </summary>
         private void WriteGroupRows(Group theGroup)
         {
-            ReadOnlyDataRowList dataRows = theGroup.GetSortedDataRows(false);
-            this.WriteDataRows(dataRows);
+            this.WriteDataRows(theGroup.GetSortedDataRows(false));
 
             // write child groups
             foreach (Group childGroup in theGroup.Groups)
