@@ -439,13 +439,13 @@ namespace SageL50Shell.Core
         private static bool SageLine50Login(string path)
         {
             //Initialize Sage Line 50 Connection
-            SageCompanyForm f = new SageCompanyForm();
-            f.Icon = Properties.Resources.obderix_logo;
+            SageCompanyForm companyForm = new SageCompanyForm();
+            companyForm.Icon = Properties.Resources.obderix_logo;
 
-            f.InitializeForm(path);
-            if (f.ShowDialog() == DialogResult.OK)
+            companyForm.InitializeForm(path);
+            if (companyForm.ShowDialog() == DialogResult.OK)
             {
-                MySage.SageApplication.RunningInstance = f.SageApplication.Line50;
+                MySage.SageApplication.RunningInstance = companyForm.SageApplication.Line50;
                 return true;
             }
             return false;

@@ -571,13 +571,13 @@ namespace SageL50Shell.Core
 
         private static bool SageLine50Login(string path)
         {
-            SageCompanyForm lastCompaniesFrm = new SageCompanyForm();
-            lastCompaniesFrm.Icon = Properties.Resources.obderix_logo;
-            lastCompaniesFrm.InitializeForm(path);
+            SageCompanyForm companyForm = new SageCompanyForm();
+            companyForm.Icon = Properties.Resources.obderix_logo;
+            companyForm.InitializeForm(path);
 
-            if (lastCompaniesFrm.ShowDialog()== System.Windows.Forms.DialogResult.OK)
+            if (companyForm.ShowDialog()== System.Windows.Forms.DialogResult.OK)
             {
-                MySage.SageApplication.RunningInstance = lastCompaniesFrm.SageApplication.Line50;
+                MySage.SageApplication.RunningInstance = companyForm.SageApplication.Line50;
                 return true;
             }
             else
@@ -617,8 +617,7 @@ namespace SageL50Shell.Core
         {
             if (!System.IO.File.Exists(DatabasePath))
             {
-                DBNotFoundEventArgs dbArgs = new DBNotFoundEventArgs(DatabasePath);
-                OnDBNotFound(dbArgs);
+                OnDBNotFound(new DBNotFoundEventArgs(DatabasePath));
 
                 if (!System.IO.File.Exists(DatabasePath))
                 {
@@ -821,8 +820,7 @@ namespace SageL50Shell.Core
 
         private static void SaveErrorLogFile(string baseFileName, string fileContent)
         {
-            string filename = GetUniqueFileName(String.Format("{0}_{1}", DateTime.Now.ToString("yyyy.MM.dd_HH.mm"), baseFileName));
-            System.IO.File.WriteAllText(filename, fileContent);
+            System.IO.File.WriteAllText(GetUniqueFileName(String.Format("{0}_{1}", DateTime.Now.ToString("yyyy.MM.dd_HH.mm"), baseFileName)), fileContent);
         }
 
         /// <summary>

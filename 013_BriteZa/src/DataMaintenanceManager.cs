@@ -118,12 +118,12 @@ namespace BriteZa
             {
                 if (commLineArgs.Length > 0)
                 {
-                    string[] items1 = commLineArgs[0].Split('|');
-                    string[] items2 = items1[0].Split('=');
+                    string[] argumentParts = commLineArgs[0].Split('|');
+                    string[] resultKeyValue = argumentParts[0].Split('=');
 
-                    if (items2[0] == "compactAndRepair")
+                    if (resultKeyValue[0] == "compactAndRepair")
                     {
-                        if (items2[1] == "1")
+                        if (resultKeyValue[1] == "1")
                         {
                             MyMessageBox.Show(string.Format("Database compact and repair completed successfully!"));
                         }
@@ -131,9 +131,9 @@ namespace BriteZa
                         {
                             string message = string.Empty;
 
-                            if (items1.Length > 1)
+                            if (argumentParts.Length > 1)
                             {
-                                message = items1[1];
+                                message = argumentParts[1];
                                 message = message.Replace("#NL#", Environment.NewLine);
                             }
                             

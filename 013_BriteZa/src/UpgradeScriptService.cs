@@ -115,15 +115,15 @@ namespace BriteZa
         {
             SageL50Shell.Core.UpgradeManager.UpgradeScript script = null;
 
-            foreach (string scriptLine in SplitMultiScripts(sql))
+            foreach (string scriptPart in SplitMultiScripts(sql))
             {
                 if (script == null)
                 {
-                    script = new SageL50Shell.Core.UpgradeManager.UpgradeScript(vFrom, vTo, scriptLine.Trim());
+                    script = new SageL50Shell.Core.UpgradeManager.UpgradeScript(vFrom, vTo, scriptPart.Trim());
                 }
                 else
                 {
-                    script.Scripts.Add(scriptLine.Trim());
+                    script.Scripts.Add(scriptPart.Trim());
                 }
             }
 
@@ -224,8 +224,7 @@ namespace BriteZa
         {
             try
             {
-                int sageVersion = Component.SageLine50VersionYear;
-                return sageVersion.ToString();
+                return Component.SageLine50VersionYear.ToString();
             }
             catch (Exception exp)
             {

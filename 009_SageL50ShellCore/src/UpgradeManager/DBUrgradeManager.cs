@@ -61,16 +61,16 @@ namespace SageL50Shell.Core.UpgradeManager
                 OpenExclusiveConnection();
                 Component.DataServer.BeginTransaction();
 
-                foreach (UpgradeScript subScript in _scripts)
+                foreach (UpgradeScript script in _scripts)
                 {
-                    _progressForm.Progress(string.Format("Upgrading from Version: [{0}] to Version: {1}", subScript.FromVersion, subScript.ToVersion));
+                    _progressForm.Progress(string.Format("Upgrading from Version: [{0}] to Version: {1}", script.FromVersion, script.ToVersion));
                     // Scripts that do not start at the current version are skipped. Because the
                     // list is sequential, scripts before the current version are passed over and
                     // each later one chains from the previous.
-                    if (_currentDBVersion == subScript.FromVersion)
+                    if (_currentDBVersion == script.FromVersion)
                     {
-                        UpgradeDatabase(subScript);
-                        _currentDBVersion = subScript.ToVersion;
+                        UpgradeDatabase(script);
+                        _currentDBVersion = script.ToVersion;
                     }
                 }
 

@@ -291,13 +291,13 @@ namespace BriteZa.Forms
                     throw new Exception(Obtaza.McConnect.Resources.ErrorMessages.Grid_NoItemSelected("Invoice"));
                 }
 
-                PurgeTransactionConfirmForm deleteSaleConfirmForm = new PurgeTransactionConfirmForm();
-                deleteSaleConfirmForm.InitializeForm(string.Format("Supplier Invoice: {0} - {1}",
+                PurgeTransactionConfirmForm confirmForm = new PurgeTransactionConfirmForm();
+                confirmForm.InitializeForm(string.Format("Supplier Invoice: {0} - {1}",
                     this.fcSupplierInvoiceGrid1.CurrentDocument.DocumentNumber,
                     this.fcSupplierInvoiceGrid1.CurrentDocument.DocumentDate)
                     );
                 // Anything other than OK cancels and leaves the data untouched.
-                if (deleteSaleConfirmForm.ShowDialog() != DialogResult.OK)
+                if (confirmForm.ShowDialog() != DialogResult.OK)
                 {
                     return;
                 }
@@ -552,9 +552,9 @@ namespace BriteZa.Forms
 
                 string details = "The age of transactions to be purged can be adjusted on the 'Restaurant Settings' screen.";
 
-                PurgeTransactionConfirmForm deleteSaleConfirmForm = new PurgeTransactionConfirmForm();
-                deleteSaleConfirmForm.InitializeForm(display, details);
-                if (deleteSaleConfirmForm.ShowDialog() != DialogResult.OK)
+                PurgeTransactionConfirmForm confirmForm = new PurgeTransactionConfirmForm();
+                confirmForm.InitializeForm(display, details);
+                if (confirmForm.ShowDialog() != DialogResult.OK)
                 {
                     return;
                 }
@@ -584,7 +584,7 @@ namespace BriteZa.Forms
             // UI thread.
             Application.DoEvents();
 
-            DateTime firstPostedDate;
+            DateTime purgeDate;
             int deletedDates = 0;
             int deleteErrors = 0;
 
@@ -593,7 +593,7 @@ namespace BriteZa.Forms
             {
                 try
                 {
-                    firstPostedDate = Convert.ToDateTime(
+                    purgeDate = Convert.ToDateTime(
                         TransactionManager.GetMinMaxPostedDates(shop.ShopID).Rows[0][0]);
                 }
                 catch (System.Exception)
@@ -601,31 +601,31 @@ namespace BriteZa.Forms
                     // If the earliest posted date can't be read (no rows, a null value or a query
                     // error), today is used. For any cutoff in the past, the while loop then does
                     // nothing and the shop is skipped.
-                    firstPostedDate = DateTime.Today;
+                    purgeDate = DateTime.Today;
                 }
 
                 // Walks one day at a time from the shop's earliest posted date up to, but not
                 // including, the cutoff. A failed day is still stepped past, so the loop always
                 // ends. Example: a first posted date of 1 Jan with a cutoff of 4 Jan purges 1, 2
                 // and 3 Jan.
-                while (firstPostedDate < olderThan)
+                while (purgeDate < olderThan)
                 {
                     try
                     {
                         // Each day is purged in its own database transaction, so a failure rolls
                         // back only that shop and day, and the loop carries on with the next day.
-                        this.RCPurgeTransactions(shop, firstPostedDate);
+                        this.RCPurgeTransactions(shop, purgeDate);
                         deletedDates++;
-                        firstPostedDate = firstPostedDate.AddDays(1);
+                        purgeDate = purgeDate.AddDays(1);
                     }
                     catch (System.Exception err)
                     {
                         deleteErrors++;
                         sbMessages.AppendLine(string.Format("Shop: {0} - Date: {1} - Error: {2}",
                             shop.ShopCode,
-                            firstPostedDate.ToString("dd/MM/yy"),
+                            purgeDate.ToString("dd/MM/yy"),
                             err.Message));
-                        firstPostedDate = firstPostedDate.AddDays(1);
+                        purgeDate = purgeDate.AddDays(1);
                     }
                 }
             }
@@ -667,7 +667,7 @@ namespace BriteZa.Forms
             this.CursorBusy();
             Application.DoEvents();
 
-            int deletedDates = 0;
+            int purgedInvoiceCount = 0;
             int deleteErrors = 0;
 
             System.Text.StringBuilder sbMessages = new System.Text.StringBuilder();
@@ -683,7 +683,7 @@ namespace BriteZa.Forms
                     // Each invoice is purged in its own transaction. A failure is counted and
                     // recorded, then the loop moves on to the next invoice.
                     this.FCPurgeTransactions(invoice);
-                    deletedDates++;
+                    purgedInvoiceCount++;
                 }
                 catch (System.Exception err)
                 {
@@ -694,12 +694,12 @@ namespace BriteZa.Forms
                 }
             }
 
-            if (deletedDates > 0)
+            if (purgedInvoiceCount > 0)
             {
                 // The shop count is the total number of configured shops, not the number of shops
                 // whose invoices were purged.
                 string successMessage = string.Format("{0} Purchase Invoices ({1} shops) where deleted",
-                    deletedDates,
+                    purgedInvoiceCount,
                     Obtaza.McConnect.ComponentManager.Shops.Count);
 
                 if (deleteErrors > 0)

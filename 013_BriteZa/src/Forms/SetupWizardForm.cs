@@ -131,7 +131,7 @@ namespace BriteZa.Forms
             manageTaxMappingControl1.LoadDefaults();
 
             // page events 
-            shopSettingsPage.AfterDisplay += new System.EventHandler(shopSettingsPage_BeforeDisplay);
+            shopSettingsPage.AfterDisplay += new System.EventHandler(shopSettingsPage_AfterDisplay);
             shopSettingsPage.BeforeMoveNext += new Divelements.WizardFramework.WizardPageEventHandler(shopSettingsPage_BeforeMoveNext);
             retailSageSettingsPage.AfterDisplay += new System.EventHandler(retailSageSettingsPage_AfterDisplay);
             retailSageSettingsPage.BeforeMoveNext += new Divelements.WizardFramework.WizardPageEventHandler(retailSageSettingsPage_BeforeMoveNext);
@@ -174,7 +174,7 @@ namespace BriteZa.Forms
  
         #region PAGE: Shop Settings
 
-        private void shopSettingsPage_BeforeDisplay(object sender, EventArgs e)
+        private void shopSettingsPage_AfterDisplay(object sender, EventArgs e)
         {
             manageShopControl1.ResizeControl();
         }

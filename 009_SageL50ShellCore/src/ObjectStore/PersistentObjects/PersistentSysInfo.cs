@@ -30,7 +30,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
                 {
                     base.DataStateChanged(DataRowState.Modified, FIELD_SYSID);
                 }
-                _sysID.CurrentValue = Convert.ToString(value);
+                _sysID.CurrentValue = value;
                 _sysID.IsDirty = true;
             }
         }
@@ -44,7 +44,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
                 {
                     base.DataStateChanged(DataRowState.Modified, FIELD_DESCRIPTION);
                 }
-                _description.CurrentValue = Convert.ToString(value);
+                _description.CurrentValue = value;
                 _description.IsDirty = true;
             }
         }
@@ -58,7 +58,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
                 {
                     base.DataStateChanged(DataRowState.Modified, FIELD_VERSION);
                 }
-                _version.CurrentValue = Convert.ToString(value);
+                _version.CurrentValue = value;
                 _version.IsDirty = true;
             }
         }
@@ -200,19 +200,19 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
         {
             // All three fields start as empty strings rather than null, which keeps the ToString
             // calls in validation and command building from failing on a new row.
-            this._sysID.CurrentValue = Convert.ToString(string.Empty);
+            this._sysID.CurrentValue = string.Empty;
             this._sysID.OriginalValue = this._sysID.CurrentValue;
             // SysID and Version are required, so a new row must have both set before Update
             // succeeds.
             this._sysID.Nullable = false;
             this._sysID.IsIdentity = false;
             
-            this._description.CurrentValue = Convert.ToString(string.Empty);
+            this._description.CurrentValue = string.Empty;
             this._description.OriginalValue = this._description.CurrentValue;
             this._description.Nullable = true;
             this._description.IsIdentity = false;
             
-            this._version.CurrentValue = Convert.ToString(string.Empty);
+            this._version.CurrentValue = string.Empty;
             this._version.OriginalValue = this._version.CurrentValue;
             this._version.Nullable = false;
             this._version.IsIdentity = false;

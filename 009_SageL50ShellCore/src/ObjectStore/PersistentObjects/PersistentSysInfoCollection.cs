@@ -30,7 +30,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
                     return default(T);
                 }
 
-                return (T)this.Items[0];
+                return this.Items[0];
             }
         }
         #endregion

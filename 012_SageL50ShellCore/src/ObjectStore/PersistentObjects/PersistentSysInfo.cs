@@ -58,7 +58,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
 				{
 					DataStateChanged(DataRowState.Modified,FIELD_SYSID);
 				}
-                _sysID.CurrentValue = Convert.ToString(value);
+                _sysID.CurrentValue = value;
 				_sysID.IsDirty = true;
 			}
 		}
@@ -72,7 +72,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
 				{
 					DataStateChanged(DataRowState.Modified,FIELD_DESCRIPTION);
 				}
-                _description.CurrentValue = Convert.ToString(value);
+                _description.CurrentValue = value;
 				_description.IsDirty = true;
 			}
 		}
@@ -86,7 +86,7 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
 				{
 					DataStateChanged(DataRowState.Modified,FIELD_VERSION);
 				}
-                _version.CurrentValue = Convert.ToString(value);
+                _version.CurrentValue = value;
 				_version.IsDirty = true;
 			}
 		}
@@ -228,15 +228,15 @@ namespace SageL50Shell.Core.ObjectStore.PersistentObjects
 		private void SetDefaults()
 		{
 			// Description is nullable and optional; SysID and Version must be non-blank to save.
-			_sysID.CurrentValue = Convert.ToString(string.Empty);
+			_sysID.CurrentValue = string.Empty;
 			_sysID.OriginalValue = _sysID.CurrentValue;
 			_sysID.Nullable = false;
 			_sysID.IsIdentity = false;
-			_description.CurrentValue = Convert.ToString(string.Empty);
+			_description.CurrentValue = string.Empty;
 			_description.OriginalValue = _description.CurrentValue;
 			_description.Nullable = true;
 			_description.IsIdentity = false;
-			_version.CurrentValue = Convert.ToString(string.Empty);
+			_version.CurrentValue = string.Empty;
 			_version.OriginalValue = _version.CurrentValue;
 			_version.Nullable = false;
 			_version.IsIdentity = false;
