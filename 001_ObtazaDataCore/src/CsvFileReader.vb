@@ -26,7 +26,7 @@ Public Class CsvDataAdapter
             Dim sqlStr As String = String.Empty
 
             If fleName.Trim().Contains(" ") Then
-                tmpFile = String.Format("{0}\{1}", dirPath, Path.GetFileName(Path.GetTempFileName()))
+                tmpFile = String.Format("{0}\{1}", dirPath, Path.ChangeExtension(Path.GetRandomFileName(), Path.GetExtension(fleName)))
                 File.Copy(_fileName, tmpFile)
                 sqlStr = String.Format("SELECT * FROM {0}", Path.GetFileName(tmpFile))
             Else
@@ -97,7 +97,7 @@ Public Class CsvFileReader
         Dim dt As New DataTable
         Try
             Dim isNameColumnSet As Boolean = True
-            Dim streamReader As StreamReader = File.OpenText(_fileName)
+            Using streamReader As StreamReader = File.OpenText(_fileName)
             Dim lineNum As Integer = 0
             Do While Not streamReader.EndOfStream
                 Dim line As String = streamReader.ReadLine()
@@ -130,6 +130,7 @@ Public Class CsvFileReader
                 End Try
 
             Loop
+            End Using
 
             Return dt
 
