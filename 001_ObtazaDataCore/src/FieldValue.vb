@@ -30,7 +30,7 @@ Public Class FieldValue
         End Set
     End Property
 
-    Public Function ToString()
+    Public Overrides Function ToString() As String
         Return _valueAsText
     End Function
 End Class
