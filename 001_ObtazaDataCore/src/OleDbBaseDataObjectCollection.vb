@@ -198,9 +198,9 @@ Public MustInherit Class OleDbBaseDataObjectCollection(Of T)
         aryParameters = New ArrayList
 
         For i As Integer = 0 To aryFilters.Count - 1
-            Dim oFilters As Filters = CType(aryFilters(0), Filters)
-            strSearch = Me.ProcessFilters(oFilters)
-            strSearch = String.Format("({0})", strSearch)
+            Dim oFilters As Filters = CType(aryFilters(i), Filters)
+            If strSearch <> String.Empty Then strSearch = String.Format("{0} {1} ", strSearch, [Enum].GetName(GetType(LogicalOperator), oQuery.Filters.LogicalOperator))
+            strSearch = String.Format("{0}({1})", strSearch, Me.ProcessFilters(oFilters))
         Next
 
         strSQL = String.Format("{0} {1}", strSQL, strSearch)
@@ -367,6 +367,8 @@ Public MustInherit Class OleDbBaseDataObjectCollection(Of T)
             Return hasRows
         Catch ex As Exception
             Throw ex
+        Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
         End Try
     End Function
 
