@@ -10,9 +10,9 @@ Public Class SqlStringBuilder
     End Function
 
     Public Shared Function FormatDate(ByVal inputDate As Date, ByVal sqldateformat As Integer) As Object
-        ' Returns SQL text, not a value. The date is written in the current culture's short date
-        ' format, so the text varies by machine locale.
-        Return String.Format("CONVERT(VARCHAR(10),{0},{1})", inputDate.ToShortDateString, sqldateformat)
+        ' Returns SQL text, not a value. The date is written as yyyyMMdd, which the server reads
+        ' alike under every language setting, and CONVERT then applies the style.
+        Return String.Format("CONVERT(VARCHAR(10),CAST('{0}' AS DATETIME),{1})", inputDate.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), sqldateformat)
     End Function
 
     ''' <summary>
