@@ -188,8 +188,8 @@ Public Class SQLServerInstance
                     sqlDb = New SQLDatabase
                     sqlDb.ActiveConnections = db.ActiveConnections
                     sqlDb.Name = db.Name
-                    ' CStr on the State enum gives its numeric value, not its name.
-                    sqlDb.Status = CStr(db.State)
+                    ' CStr on the Status enum gives its numeric value, not its name.
+                    sqlDb.Status = CStr(db.Status)
                     databaseList.Add(sqlDb)
                 End If
 
