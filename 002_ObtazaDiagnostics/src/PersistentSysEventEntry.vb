@@ -340,9 +340,12 @@ Public Class PersistentSysEventEntry
             Return _screenState.CurrentValue
         End Get
         Set(ByVal newVal As Object)
-            ' Unlike the other setters, this one never calls DataStateChanged. Changing only the
-            ' screen capture therefore leaves the row state as it was, and if that state is
-            ' Unchanged, Update returns without writing the new capture.
+            ' Like the other setters, a changed screen capture is reported through
+            ' DataStateChanged, so Update writes the new capture even when nothing else changed.
+            If Not Object.Equals(_screenState.CurrentValue, newVal) Then
+                DataStateChanged(DataRowState.Modified, PersistentSysEventEntry.FIELD_SCREENSTATE)
+            End If
+
             _screenState.CurrentValue = newVal
             _screenState.IsDirty = True
         End Set
@@ -464,8 +467,7 @@ Public Class PersistentSysEventEntry
 
     Public Overrides Sub Update()
 
-        ' Nothing is sent when no change was recorded. This includes a record whose only change
-        ' was made through ScreenState.
+        ' Nothing is sent when no change was recorded.
         If _dataRowState = DataRowState.Unchanged Then Return
 
         Dim cmd As SqlCommand = New SqlCommand()
@@ -692,7 +694,7 @@ Public Class PersistentSysEventEntry
 
         ' The default timestamp is the construction time. InitAddParameters sends a fresh time
         ' instead, and updates do not send this field.
-        _recordTimeStamp.CurrentValue = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")
+        _recordTimeStamp.CurrentValue = DateTime.Now
         _recordTimeStamp.OriginalValue = _recordTimeStamp.CurrentValue
         _recordTimeStamp.Nullable = False
     End Sub
@@ -746,7 +748,7 @@ Public Class PersistentSysEventEntry
         cmd.Parameters.Add(FIELD_RECORDTIMESTAMP, SqlDbType.DateTime)
         ' The insert always sends the current time here, so whatever the RecordTimeStamp property
         ' holds is never written on insert.
-        cmd.Parameters(FIELD_RECORDTIMESTAMP).Value = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss")
+        cmd.Parameters(FIELD_RECORDTIMESTAMP).Value = DateTime.Now
         ' Direction ReturnValue captures the stored procedure's RETURN result; Update reads it as
         ' the new SysEventID.
         cmd.Parameters.Add("ReturnValue", SqlDbType.Int)
