@@ -29,8 +29,8 @@ Public Class BankTransferService
                     ' Check if account exists
                     MySage.GetBank(rec.PaymentBankReference)
                     MySage.GetBank(rec.ReceiptBankReference)
-                    ' Only an exact zero is rejected here.
-                    If rec.TransferValue = 0.0D Then Throw New Exception("Transfer value must be grater than zero!")
+                    ' Zero and negative values are rejected here.
+                    If rec.TransferValue <= 0.0D Then Throw New Exception("Transfer value must be grater than zero!")
                 Catch ex As Exception
                     hasError = True
                     ' For example, refs 1200 and 1210 with value 1500 give "Payment Bank Ref:
