@@ -172,7 +172,7 @@ Public Class TransactionService
                                 End If
 
                                 If String.IsNullOrEmpty(dataRecord.TaxCode) = False Then
-                                    Throw New Exception("VAT code must be provided!")
+                                    MySage.GetTaxRate(dataRecord.TaxCode)
                                 End If
                             End If
 
@@ -193,7 +193,7 @@ Public Class TransactionService
                 Catch ex As Exception
                     hasErrors = True
                     Dim msg As String = "Tran ID: {0}, Type: {1}, A/C Ref: {2}, Error: {3}"
-                    msg = String.Format(msg, dataRecord.TransactionType, dataRecord.TransactionType.ToString(), dataRecord.CustomerAccountNumber, ex.Message)
+                    msg = String.Format(msg, dataRecord.RecordNumber, dataRecord.TransactionType.ToString(), dataRecord.CustomerAccountNumber, ex.Message)
                     dataRecord.Exceptions.Add(New Exception(msg, ex))
                 End Try
             Next
