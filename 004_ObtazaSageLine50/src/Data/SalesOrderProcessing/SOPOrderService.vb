@@ -16,6 +16,7 @@ Namespace Data.SalesOrderProcessing
         'When processing, it will first check if ValidateData has been called...
         'there's always fears of somebody trying to push things on without calling validate...
         Private _dataValidated As Boolean = False
+        Private _validatedRecords As OrderCollection = Nothing
 
 #End Region
 
@@ -120,6 +121,7 @@ Namespace Data.SalesOrderProcessing
                 ' ProcessInvoices then relies on dataRecords.HasErrors to refuse a collection
                 ' holding any failed order.
                 _dataValidated = True
+                _validatedRecords = dataRecords
                 Return Not errorFlag
 
             Catch ex As Exception
@@ -158,7 +160,7 @@ Namespace Data.SalesOrderProcessing
         ''' releasing any manual locks created in your code.</remarks>
         Public Function ProcessInvoices(ByVal dataRecords As OrderCollection) As Boolean
             'First off, let's make sure that the data has been validated before trying to put it in...
-            If Not _dataValidated Then
+            If Not _dataValidated OrElse _validatedRecords IsNot dataRecords Then
                 'Run the Data Validation...
                 If Not Me.ValidateDataCollection(dataRecords) Then Return False
             End If
@@ -186,6 +188,8 @@ Namespace Data.SalesOrderProcessing
 
                         ' Create the Transaction Lines
                         CreateInvoiceLine(oInvoicePost, header)
+                        oInvoicePost.Header.Fields.Item("ITEMS_NET").Value = Convert.ToDouble(header.TotalNetValue)
+                        oInvoicePost.Header.Fields.Item("ITEMS_TAX").Value = Convert.ToDouble(header.TotalTaxValue)
 
                         ' Now Update the Invoices
                         If Not header.HasErrors Then
@@ -255,10 +259,10 @@ Namespace Data.SalesOrderProcessing
 
             Dim invoiceNumber As Int64 = 0
             Try
-                ' The number must parse as Int64 and must not exceed 9999999. Example: "12345"
+                ' The number must parse as Int64 and lie between 1 and 9999999. Example: "12345"
                 ' gives 12345, while "A100" or "10000000" fail with the message below.
                 invoiceNumber = Convert.ToInt64(header.ReturnedInvoiceNumber)
-                If invoiceNumber > 9999999 Then Throw New Exception
+                If invoiceNumber < 1 Or invoiceNumber > 9999999 Then Throw New Exception
 
             Catch ex As Exception
                 Throw New Exception("Invalid Invoice Number, must be a number inclued between 1 and 9999999")
@@ -388,7 +392,7 @@ Namespace Data.SalesOrderProcessing
             End If
 
             ' Get the Tax rate from the code
-            oInvoiceDetail.Fields.Item("TAX_RATE").Value = MySage.GetTaxRate(oProduct.Fields.Item("TAX_CODE").Value)
+            oInvoiceDetail.Fields.Item("TAX_RATE").Value = MySage.GetTaxRate(oInvoiceDetail.Fields.Item("TAX_CODE").Value)
 
             'Set the Quantities.. Note, Allocation will be done separately
             oInvoiceDetail.Fields.Item("QTY_ORDER").Value = Convert.ToDouble(detailRow.LineQuantity)
@@ -457,12 +461,14 @@ Namespace Data.SalesOrderProcessing
 
             oInvoiceDetail.Fields.Item("STOCK_CODE").Value = detailRow.ItemCode.ToUpper()
             oInvoiceDetail.Fields.Item("TEXT").Value = detailRow.ItemDescription
-            ' The nominal code is written straight from the order line; a free-text line has no
-            ' product record to fall back on.
-            oInvoiceDetail.Fields.Item("NOMINAL_CODE").Value = detailRow.NominalCode.ToUpper
+            ' The nominal code, when supplied, is written straight from the order line; a free-text
+            ' line has no product record to fall back on.
+            If Not String.IsNullOrEmpty(detailRow.NominalCode) Then
+                oInvoiceDetail.Fields.Item("NOMINAL_CODE").Value = detailRow.NominalCode.ToUpper
+            End If
 
             oInvoiceDetail.Fields.Item("TAX_CODE").Value = detailRow.TaxCode
-            ' Unlike stock lines, the rate here comes from the line's own tax code.
+            ' As for stock lines, the rate here comes from the line's tax code.
             oInvoiceDetail.Fields.Item("TAX_RATE").Value = MySage.GetTaxRate(detailRow.TaxCode)
 
             'This must be in tandem with the code above for ValidateDataCollection method
