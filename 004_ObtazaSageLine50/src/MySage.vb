@@ -144,9 +144,8 @@ Public Class MySage
             If (CInt(taxCode) < 0 Or CInt(taxCode) > 99) Then Throw New Exception("Invalid Tax Code")
             Dim cData As SageDataObject250.ControlData = CType(SageApplication.RunningInstance.CreateObject("ControlData"), SageDataObject250.ControlData)
             cData.Read(1)
-            ' The field name is built from the text left after removal, not from the parsed
-            ' number, so "T01" looks up "T01_RATE" rather than "T1_RATE".
-            Return cData.Fields(String.Format("T{0}_RATE", taxCode)).Value
+            ' The field name is built from the parsed number, so "T01" looks up "T1_RATE".
+            Return cData.Fields(String.Format("T{0}_RATE", CInt(taxCode))).Value
         Catch ex As Exception
             Throw ex
         End Try
@@ -273,6 +272,7 @@ Public Class MySage
     ''' <remarks>Returns the nominal icontrol account reference.</remarks>
     Public Shared Function GetNominalControlAccount(ByVal type As SageDataObject250.ControlAccounts) As String
         Dim ctlData As SageDataObject250.ControlData = CType(SageApplication.Line50.CreateObject("ControlData"), SageDataObject250.ControlData)
+        ctlData.Read(1)
         Dim nomData As SageDataObject250.NominalRecord = CType(SageApplication.Line50.CreateObject("NominalRecord"), SageDataObject250.NominalRecord)
         nomData.Move(ctlData.Fields(type).Value)
         ' The reference is taken by field position 1, not by field name.
