@@ -59,9 +59,12 @@ Public Class SageApplication
             ' Clears the engine's workspace list only after the workspace has disconnected.
             ' Connect sets the engine before the workspace, so after a Connect both are
             ' present here.
-            Me._sageEngine.Workspaces.Clear()
+            If Not Me._sageEngine Is Nothing Then
+                Me._sageEngine.Workspaces.Clear()
+            End If
             Me._sageEngine = Nothing
         End If
+        Return True
     End Function
 
     '' Test Connection
