@@ -121,15 +121,16 @@ Public Class SageCompanyForm
             If Me.lstCompany.SelectedItems.Count = 0 Then
                 Return
             End If
-            Dim login As New SageLoginForm
-            login.InitializeForm(MySage.SageApplication, Me.lstCompany.SelectedItems(0).SubItems(1).Text)
-            If login.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                '' Set Company Name
-                MySage.SageApplication.CompanyName = Me.lstCompany.SelectedItems(0).Text
+            Using login As New SageLoginForm
+                login.InitializeForm(MySage.SageApplication, Me.lstCompany.SelectedItems(0).SubItems(1).Text)
+                If login.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    '' Set Company Name
+                    MySage.SageApplication.CompanyName = Me.lstCompany.SelectedItems(0).Text
 
-                '' Set Result as Ok
-                Me.DialogResult = System.Windows.Forms.DialogResult.OK
-            End If
+                    '' Set Result as Ok
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                End If
+            End Using
         Catch ex As Exception
             Me.HandleError(ex)
         Finally
