@@ -21,12 +21,13 @@ Namespace CodeBase
         Protected MustOverride Function GetItemKey(ByVal e As Object) As String
 
         Protected Overrides Sub OnAddingNew(ByVal e As System.ComponentModel.AddingNewEventArgs)
+            MyBase.OnAddingNew(e)
+            If e.NewObject Is Nothing Then Return
             Try
                 _allKeys.Add(GetItemKey(e.NewObject), e.NewObject)
             Catch ex As Exception
                 Throw ex
             End Try
-            MyBase.OnAddingNew(e)
         End Sub
 
         ''' <summary>
