@@ -11,7 +11,7 @@ Namespace CodeBase
         End Sub
 #End Region
 
-        Public ReadOnly Property Message() As String
+        Public Overrides ReadOnly Property Message() As String
             Get
                 ' The resource string is a format pattern. Its {0} receives the column name given
                 ' at construction.
