@@ -14,8 +14,10 @@ Namespace CodeBase
                 .StartInfo.WindowStyle = ProcessWindowStyle.Normal
                 '' Shows a standard error dialog if there is one.
                 .StartInfo.ErrorDialog = True
+                .StartInfo.UseShellExecute = True
+                .StartInfo.FileName = fileName
+                .Start()
             End With
-            Process.Start(fileName)
         End Sub
 
         ''' <summary>
