@@ -5,7 +5,7 @@ Namespace CodeBase
         Public Shared ddMMyy As String = "ddMMyy"
         Public Shared ddMMyyyy As String = "ddMMyyyy"
         Public Shared yyMMdd As String = "yyMMdd"
-        Public Shared ddMMyyyyhhmm24 As String = "yyMMddmm HH:mm"
+        Public Shared ddMMyyyyhhmm24 As String = "ddMMyyyy HH:mm"
     End Class
 
     ''' <summary>
@@ -18,7 +18,7 @@ Namespace CodeBase
             Public Shared ddMMyy As String = "ddMMyy"
             Public Shared ddMMyyyy As String = "ddMMyyyy"
             Public Shared yyMMdd As String = "yyMMdd"
-            Public Shared ddMMyyyyhhmm24 As String = "yyMMddmm HH:mm"
+            Public Shared ddMMyyyyhhmm24 As String = "ddMMyyyy HH:mm"
             Public Shared JulianFormat As String = "yyddd"
         End Class
 
