@@ -6,6 +6,10 @@ Namespace CodeBase
         Private Shared Function SHGetFileInfo(ByVal pszPath As String, ByVal dwFileAttributes As UInt32, ByRef psfi As SHFILEINFO, ByVal cbSizeFileInfo As UInt32, ByVal uFlags As UInt32) As IntPtr
         End Function
 
+        <System.Runtime.InteropServices.DllImport("user32.dll", SetLastError:=True)> _
+        Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+        End Function
+
         ''' <summary>
         ''' Win32 shell flags for uFlags, combined with Or. SHGFI_LARGEICON is zero, so a large icon
         ''' is what you get whenever SHGFI_SMALLICON is left out.
@@ -32,7 +36,11 @@ Namespace CodeBase
             ' large one.
             SHGetFileInfo(fileName, 0, sh, CUInt(Runtime.InteropServices.Marshal.SizeOf(sh)), SHGFI_ICON Or SHGFI_SMALLICON)
 
-            Return System.Drawing.Icon.FromHandle(sh.hIcon)
+            Using tmp As Drawing.Icon = System.Drawing.Icon.FromHandle(sh.hIcon)
+                Dim result As Drawing.Icon = CType(tmp.Clone(), Drawing.Icon)
+                DestroyIcon(sh.hIcon)
+                Return result
+            End Using
         End Function
 
         Public Shared Function Join(ByVal dirPath As String, ByVal fileName As String) As String
@@ -109,7 +117,7 @@ Namespace CodeBase
         ''' </summary>
         Public Shared Function AppendNow(ByVal fileName As String) As String
             Dim filenameNoExt As String = Path.GetFileNameWithoutExtension(fileName)
-            Dim name As String = String.Format("{0}_{1}", filenameNoExt, Date.Now.ToString("ddMMMyyyyhhMMss"))
+            Dim name As String = String.Format("{0}_{1}", filenameNoExt, Date.Now.ToString("ddMMMyyyyHHmmss"))
             Dim extension As String = Path.GetExtension(fileName)
             Return String.Format("{0}{1}", name, extension)
         End Function
