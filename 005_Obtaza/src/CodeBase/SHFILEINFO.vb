@@ -8,7 +8,7 @@ Namespace CodeBase
     Public Structure SHFILEINFO
 
         Public hIcon As IntPtr            ' : handle to the icon that represents the file
-        Public iIcon As IntPtr           ' : index of the icon
+        Public iIcon As Integer          ' : index of the icon
         Public dwAttributes As UInteger ' : SFGAO_ flags
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)> Public szDisplayName As String
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)> Public szTypeName As String
