@@ -213,10 +213,11 @@ Namespace Data.Core
             Dim strWhereClause As String = String.Empty
             Dim OrClauses As New ArrayList
             For filterCount As Integer = 0 To oFilterGroups.Count - 1
-                Dim FG As Filters = CType(oFilterGroups(0), Filters)
+                Dim FG As Filters = CType(oFilterGroups(filterCount), Filters)
                 strWhereClause = ProcessFilters(FG)
-                strWhereClause = String.Format("({0})", strWhereClause)
+                OrClauses.Add(String.Format("({0})", strWhereClause))
             Next
+            strWhereClause = String.Join(" OR ", CType(OrClauses.ToArray(GetType(String)), String()))
             selectCmdText = String.Format("{0} {1}", selectCmdText, strWhereClause)
             Dim selectCmd As SqlCommand = CType(PrepareTextCommand(selectCmdText), SqlCommand)
             Return ProcessReader(selectCmd.ExecuteReader)
@@ -364,6 +365,7 @@ Namespace Data.Core
                 OnProcessReaderComplete()
                 Return recordsAvailable
             Catch ex As Exception
+                If Not reader.IsClosed Then reader.Close()
                 Throw ex
             End Try
         End Function
