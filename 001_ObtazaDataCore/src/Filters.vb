@@ -44,10 +44,12 @@ Imports Obtaza.CodeBase
         ''' </summary>
         Public Overloads Overrides Function Add(ByVal value As Object) As Integer
             MyBase.Insert(MyBase.Count, value)
+            Return MyBase.Count - 1
         End Function
 
         Public Overloads Function Add(ByVal filter As Filter) As Integer
             MyBase.Insert(MyBase.Count, filter)
+            Return MyBase.Count - 1
         End Function
 
         ''' <summary>
@@ -57,6 +59,7 @@ Imports Obtaza.CodeBase
         Public Overloads Function Add(ByVal filters As Filters) As Integer
             Dim pos As Integer = MyBase.Count
             MyBase.Insert(MyBase.Count, filters)
+            Return pos
         End Function
 
 #End Region
