@@ -26,6 +26,7 @@
 
         Public Sub New(ByVal fieldName As String, ByVal dataType As Type, Optional ByVal fieldIsKey As Boolean = False)
             MyBase.New(fieldName, fieldName)
+            _brokenRules = New BrokenRuleCollection
             _fieldName = fieldName
             _fieldDataType = dataType
             _fieldIsKey = fieldIsKey
@@ -35,6 +36,7 @@
                 _fieldIsInPrimaryKey = True
             End If
             SetDefaultValue()
+            _fieldIsPopulated = False
         End Sub
         Protected Overridable Sub SetDefaultValue()
             'Set data
@@ -217,6 +219,11 @@
             oDataField._fieldIsKey = Me._fieldIsKey
             oDataField._fieldIsPopulated = Me._fieldIsPopulated
             oDataField._fieldOriginalValue = Me._fieldOriginalValue
+            oDataField._length = Me._length
+            oDataField._defaultValue = Me._defaultValue
+            oDataField._fieldIsIdentity = Me._fieldIsIdentity
+            oDataField._fieldIsDirty = Me._fieldIsDirty
+            oDataField._fieldIsInPrimaryKey = Me._fieldIsInPrimaryKey
             oDataField.BrokenRules = Me._brokenRules
             Return oDataField
         End Function
