@@ -504,10 +504,11 @@ Namespace Data.Core
             Dim colFilterString As New ArrayList
             Dim i As Integer
             For i = 0 To oFilterColl.Count - 1
-                Dim oFilters As Filters = CType(oFilterColl(0), Filters)
+                Dim oFilters As Filters = CType(oFilterColl(i), Filters)
                 strWhere = Me.ProcessFilters(oFilters)
-                strWhere = String.Format("({0})", strWhere)
+                colFilterString.Add(String.Format("({0})", strWhere))
             Next
+            strWhere = String.Join(String.Format(" {0} ", [Enum].GetName(GetType(LogicalOperator), oQuery.Filters.LogicalOperator)), CType(colFilterString.ToArray(GetType(String)), String()))
             strSql = String.Format("{0} {1}", strSql, strWhere)
 
             '********************************************************************
@@ -708,8 +709,10 @@ Namespace Data.Core
                 '********************************************************************
                 ' Bubble exception to calling procedure if any problem was encountered
                 '********************************************************************
-                Throw ex
+                Throw
 
+            Finally
+                reader.Close()
             End Try
         End Function
 
