@@ -150,9 +150,9 @@ Namespace Data.Core
             End Try
 
             If _createZipOutPut = True Then
-                ' The zip name is the backup file name with its extension changed to zip, so
-                ' Sales_x.bak becomes Sales_x.zip.
-                _zipFileName = System.IO.Path.ChangeExtension(Me.BackupFileName, "zip")
+                ' The zip path is the output file path with its extension changed to zip, so
+                ' Sales_x.bak becomes Sales_x.zip in the same folder.
+                _zipFileName = System.IO.Path.ChangeExtension(Me.OutputFileName, "zip")
                 CreateZipFile(Me.OutputFileName, Me.ZipFileName)
 
                 If Me.DeleteOriginalFileIfZipped = True Then
