@@ -14,7 +14,7 @@ Namespace Data.Core
         End Function
 
         Public Shared Function FormatDate(ByVal inputDate As DateTime, ByVal sqldateformat As Integer) As Object
-            Return String.Format("CONVERT(VARCHAR(10),{0},{1})", inputDate.ToShortDateString, sqldateformat)
+            Return String.Format("CONVERT(VARCHAR(10),CAST('{0}' AS DATETIME),{1})", inputDate.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture), sqldateformat)
         End Function
 
         ''' <summary>
