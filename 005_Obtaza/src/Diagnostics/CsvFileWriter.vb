@@ -27,6 +27,9 @@ Public Class CsvFileWriter
 
     Public Sub WriteValue(ByVal fieldValue As String, ByVal terminateLine As Boolean)
 
+        If fieldValue IsNot Nothing AndAlso fieldValue.IndexOfAny(New Char() {","c, """"c, ChrW(13), ChrW(10)}) >= 0 Then
+            fieldValue = """" & fieldValue.Replace("""", """""") & """"
+        End If
         _writer.Write(fieldValue)
         If terminateLine Then
 
