@@ -38,11 +38,11 @@ Public Class LogFileWriter
     End Sub
 
     Public Sub WriteStartTime()
-        WriteEntry(String.Format("Process started at {0}", Date.Now.ToString("hh:mm:ss")), System.Diagnostics.EventLogEntryType.Information)
+        WriteEntry(String.Format("Process started at {0}", Date.Now.ToString("HH:mm:ss")), System.Diagnostics.EventLogEntryType.Information)
     End Sub
 
     Public Sub WriteEndTime()
-        WriteEntry(String.Format("Process ended at {0}", Date.Now.ToString("hh:mm:ss")), System.Diagnostics.EventLogEntryType.Information)
+        WriteEntry(String.Format("Process ended at {0}", Date.Now.ToString("HH:mm:ss")), System.Diagnostics.EventLogEntryType.Information)
     End Sub
 
     Public Sub WriteEntry(ByVal message As String, ByVal type As EventLogEntryType) Implements ILogger.WriteEntry
