@@ -322,8 +322,10 @@ Public Class PersistentSysEventEntry
             Return _screenState.CurrentValue
         End Get
         Set(ByVal Value As Object)
-            ' Unlike the other setters, this one raises no DataStateChanged. Assigning ScreenState
-            ' alone leaves the row state as it was, so Update may exit without sending it.
+            ' The value is an Object, so it is compared with Object.Equals rather than <>.
+            If Not Object.Equals(_screenState.CurrentValue, Value) Then
+                Me.DataStateChanged(DataRowState.Modified, FIELD_SCREENSTATE)
+            End If
             _screenState.CurrentValue = Value
             _screenState.IsDirty = True
         End Set
