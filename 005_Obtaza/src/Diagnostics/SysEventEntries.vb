@@ -39,8 +39,7 @@ Public Class SysEventEntries
 
         cmd.Parameters("@Date").Value = eventDate
 
-        Load(cmd)
-        Return True
+        Return Load(cmd)
 
     End Function
 
