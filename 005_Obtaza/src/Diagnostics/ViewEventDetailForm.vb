@@ -27,9 +27,11 @@ Public Class ViewEventDetailForm
     Public Sub InitializeForm(ByVal entries As SysEventEntries)
         If _formBindingSource Is Nothing Then
             _formBindingSource = New BindingSource()
+            _formBindingSource.DataSource = entries
+            BindControls(_formBindingSource)
+        Else
+            _formBindingSource.DataSource = entries
         End If
-        _formBindingSource.DataSource = entries
-        BindControls(_formBindingSource)
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
@@ -75,6 +77,10 @@ Public Class ViewEventDetailForm
 
     Private Sub formBindingSource_PositionChanged(ByVal sender As Object, ByVal e As EventArgs)
         Me.Text = String.Format("Event Detail: '{0}'", Me.Tag)
+    End Sub
+
+    Private Sub ViewEventDetailForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler _formBindingSource.PositionChanged, AddressOf formBindingSource_PositionChanged
     End Sub
 End Class
 End Namespace
