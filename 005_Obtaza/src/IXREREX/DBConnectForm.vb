@@ -8,6 +8,9 @@ Public Class DBConnectForm
         MyBase.New()
 
         Me.InitializeComponent()
+
+        ' The browse handler is attached once here, so every InitializeForm overload gets it.
+        AddHandler databasePathButtonEdit.ButtonClick, AddressOf Me.databasePathButtonEdit_ButtonClick
     End Sub
 
     ''' <summary>
@@ -15,10 +18,6 @@ Public Class DBConnectForm
     ''' </summary>
     Public Sub InitializeForm()
         Me.InitializeForm(String.Empty)
-
-        ' The browse handler is attached only here, not by the overload taking a path, and each
-        ' call adds one more.
-        AddHandler databasePathButtonEdit.ButtonClick, AddressOf Me.databasePathButtonEdit_ButtonClick
     End Sub
 
 #Region " Event Handling "
@@ -27,12 +26,13 @@ Public Class DBConnectForm
         Try
             Me.CursorBusy()
 
-            Dim openFileDialog As OpenFileDialog = New OpenFileDialog()
-            openFileDialog.Filter = "Access Database (*.accdb)|*.accdb"
+            Using openFileDialog As OpenFileDialog = New OpenFileDialog()
+                openFileDialog.Filter = "Access Database (*.accdb)|*.accdb"
 
-            If openFileDialog.ShowDialog = DialogResult.OK Then
-                Me.databasePathButtonEdit.Text = openFileDialog.FileName
-            End If
+                If openFileDialog.ShowDialog = DialogResult.OK Then
+                    Me.databasePathButtonEdit.Text = openFileDialog.FileName
+                End If
+            End Using
         Catch ex As Exception
             Me.HandleError(ex)
         Finally
@@ -54,8 +54,10 @@ Public Class DBConnectForm
             Me.CursorBusy()
 
             Dim dbc As New Obtaza.Data.Core.OleDbServerConnection
-            Dim connString As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Jet OLEDB:Database Password={1};"
-            connString = String.Format(connString, Me.databasePathButtonEdit.Text, Me.passwordTextEdit.Text)
+            Dim connBuilder As New System.Data.OleDb.OleDbConnectionStringBuilder("Provider=Microsoft.ACE.OLEDB.12.0;")
+            connBuilder.DataSource = Me.databasePathButtonEdit.Text
+            connBuilder("Jet OLEDB:Database Password") = Me.passwordTextEdit.Text
+            Dim connString As String = connBuilder.ConnectionString
 
             dbc.ConnectionString = connString
             ' Test-opens the database first; if this throws, the application is never connected
