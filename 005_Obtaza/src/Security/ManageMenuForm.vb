@@ -40,8 +40,8 @@ Public Class ManageMenuForm
         Next menuGroup
     End Sub
     Private Function IsNodeExists(ByVal nodeName As String) As Boolean
-        ' The search covers every level, so group and item keys are looked up together.
-        Dim searchResult As System.Windows.Forms.TreeNode() = tvSelected.Nodes.Find(nodeName, True)
+        ' Only top-level nodes are searched, so this looks up group keys.
+        Dim searchResult As System.Windows.Forms.TreeNode() = tvSelected.Nodes.Find(nodeName, False)
         If searchResult.Length = 0 Then
             Return False
         Else
@@ -62,7 +62,7 @@ Public Class ManageMenuForm
             Else
                 destNode = tvSelected.Nodes(sourceNode.Name)
                 For Each s As System.Windows.Forms.TreeNode In sourceNode.Nodes
-                    If Not IsNodeExists(s.Name) Then
+                    If Not destNode.Nodes.ContainsKey(s.Name) Then
                         destNode.Nodes.Add(s.Name, s.Text, s.ImageIndex, s.SelectedImageIndex)
                     End If
                 Next
@@ -73,13 +73,11 @@ Public Class ManageMenuForm
             Dim parentNode As System.Windows.Forms.TreeNode = sourceNode.Parent
 
             If Not IsNodeExists(parentNode.Name) Then
-                If Not IsNodeExists(sourceNode.Name) Then
-                    destNode = tvSelected.Nodes.Add(parentNode.Name, parentNode.Text, parentNode.ImageIndex, parentNode.SelectedImageIndex)
-                    destNode.Nodes.Add(sourceNode.Name, sourceNode.Text, sourceNode.ImageIndex, sourceNode.SelectedImageIndex)
-                End If
+                destNode = tvSelected.Nodes.Add(parentNode.Name, parentNode.Text, parentNode.ImageIndex, parentNode.SelectedImageIndex)
+                destNode.Nodes.Add(sourceNode.Name, sourceNode.Text, sourceNode.ImageIndex, sourceNode.SelectedImageIndex)
             Else
                 destNode = tvSelected.Nodes(parentNode.Name)
-                If Not IsNodeExists(sourceNode.Name) Then
+                If Not destNode.Nodes.ContainsKey(sourceNode.Name) Then
                     destNode.Nodes.Add(sourceNode.Name, sourceNode.Text, sourceNode.ImageIndex, sourceNode.SelectedImageIndex)
                 End If
             End If
