@@ -135,9 +135,11 @@ Public Class ManageRolesForm
                 End If
 
 
-                Me._oRole.DateCreated = Date.Now
-                Me._oRole.Enabled = True
-                Me._oRole.CreatedBy = Obtaza.Security.SecurityManager.LoginName
+                If Me._oRole.RowState = DataRowState.Added Then
+                    Me._oRole.DateCreated = Date.Now
+                    Me._oRole.Enabled = True
+                    Me._oRole.CreatedBy = Obtaza.Security.SecurityManager.LoginName
+                End If
                 'update the database
                 Me._oRole.Update()
             End If
