@@ -84,6 +84,9 @@ Public Class ManageSecurityForm
    Private Sub LoadControl(ByVal control As UserControl)
       ' Only one panel is shown at a time. The previous one is removed before the new one is
       ' added.
+      For i As Integer = containerPanel.Controls.Count - 1 To 0 Step -1
+         containerPanel.Controls(i).Dispose()
+      Next
       containerPanel.Controls.Clear()
       containerPanel.Controls.Add(control)
       control.Dock = DockStyle.Fill
