@@ -181,7 +181,7 @@ Namespace Security
                 If Not field.Nullable Then
                     If field.DataType Is GetType(System.String) Then
                         ' Whitespace counts as missing, so "  " fails a required string.
-                        If field.CurrentValue.ToString.Trim = String.Empty Then
+                        If Convert.ToString(field.CurrentValue).Trim = String.Empty Then
                             errorDetected = True
                             dataExceptions.Add(New AvMissingDataException(field))
                         End If
@@ -198,7 +198,7 @@ Namespace Security
                 ' The length check also applies to nullable strings. Untrimmed length is used, so
                 ' 28 characters plus 3 trailing spaces fails a 30 limit.
                 If field.DataType Is GetType(System.String) Then
-                    If field.CurrentValue.ToString.Length > field.MaxLength Then
+                    If Convert.ToString(field.CurrentValue).Length > field.MaxLength Then
                         errorDetected = True
                         dataExceptions.Add(New AvDataOverflowException(field))
                     End If
