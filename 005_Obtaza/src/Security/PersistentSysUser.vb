@@ -545,7 +545,7 @@ Public Class PersistentSysUser
 		If _dataRowState = DataRowState.Unchanged Then
 			Return
 		End If
-		Dim cmd As SqlCommand = New SqlCommand
+		Using cmd As SqlCommand = New SqlCommand
 
 		' The command runs on the shared connection and inside its active transaction, if there is
 		' one, so this save commits or rolls back with the rest of that unit of work.
@@ -582,6 +582,7 @@ Public Class PersistentSysUser
 		' Reached only when ExecuteNonQuery did not throw. If the procedure fails, the state stays
 		' Added, Modified or Deleted, so a later Update sends the same command again.
 		_dataRowState = DataRowState.Unchanged
+		End Using
 	End Sub
 
 #End Region
@@ -643,7 +644,7 @@ Public Class PersistentSysUser
 				If f.DataType Is GetType(String) Then
                     ' A required string counts as missing when it is empty after trimming, so a
                     ' Username of "   " is rejected even though its length is 3.
-                    If f.CurrentValue.ToString().Trim() = String.Empty Then
+                    If Convert.ToString(f.CurrentValue).Trim() = String.Empty Then
                         hasError = True
                         errorList.Add(New AvMissingDataException(f))
                     End If
@@ -662,7 +663,7 @@ Public Class PersistentSysUser
 			' value, so a 31-character Username fails against MaxLength 30 even if it ends in
 			' spaces.
 			If (f.DataType Is GetType(String)) Then
-                If (f.CurrentValue.ToString().Length > f.MaxLength) Then
+                If (Convert.ToString(f.CurrentValue).Length > f.MaxLength) Then
                     hasError = True
                     errorList.Add(New AvDataOverflowException(f))
                 End If
