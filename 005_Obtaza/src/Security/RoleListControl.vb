@@ -40,12 +40,13 @@ Public Class RoleListControl
 
                 Dim row As Xceed.Grid.DataRow = xgrid.CurrentRow
 
-                Dim frm As New ManageRolesForm
-                frm.InitializeForm(xgrid.GetCellValue("SysRoleID"))
-                ' The list is reloaded only on OK, so a cancelled edit leaves the grid unchanged.
-                If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                    RefreshData()
-                End If
+                Using frm As New ManageRolesForm
+                    frm.InitializeForm(xgrid.GetCellValue("SysRoleID"))
+                    ' The list is reloaded only on OK, so a cancelled edit leaves the grid unchanged.
+                    If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                        RefreshData()
+                    End If
+                End Using
             End If
 
         Catch ex As Exception
@@ -77,11 +78,12 @@ Public Class RoleListControl
         Me.Cursor = Cursors.WaitCursor
 
         Try
-            Dim frm As New ManageRolesForm()
-            frm.InitializeForm()
-            If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                RefreshData()
-            End If
+            Using frm As New ManageRolesForm()
+                frm.InitializeForm()
+                If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    RefreshData()
+                End If
+            End Using
 
 
         Catch ex As Exception
@@ -98,9 +100,10 @@ Public Class RoleListControl
 
         Try
 
-            Dim frm As New ManageMenuForm()
-            frm.InitializeForm(xgrid.GetCellValue("SysRoleID"))
-            frm.ShowDialog()
+            Using frm As New ManageMenuForm()
+                frm.InitializeForm(xgrid.GetCellValue("SysRoleID"))
+                frm.ShowDialog()
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message)
