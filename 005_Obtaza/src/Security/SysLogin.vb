@@ -165,7 +165,7 @@ Public Class SysLogin
             Throw ex
 
         Finally
-            Connection.Close()
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
 
     End Function
@@ -202,7 +202,7 @@ Public Class SysLogin
             Throw ex
 
         Finally
-            Connection.Close()
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
 
 
