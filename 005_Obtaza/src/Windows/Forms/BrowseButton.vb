@@ -277,10 +277,12 @@ Namespace Windows.Forms
             'Set the title of the dialog
             If _dialogTitle.Trim <> String.Empty Then dlg.Title = _dialogTitle
             'Set the initial directory
-            dlg.InitialDirectory = CStr(GetStartValue())
+            Dim startPath As String = CStr(GetStartValue())
+            If System.IO.File.Exists(startPath) Then startPath = System.IO.Path.GetDirectoryName(startPath)
+            dlg.InitialDirectory = startPath
             dlg.AddExtension = True
             'Set the Filter string based on the selected type.
-            dlg.Filter = GetFileFilterString()
+            If _filterType = FilterTypeEnum.CustomString Then dlg.Filter = _customFilter Else dlg.Filter = GetFileFilterString()
 
             Dim args As New BrowseButtonEventArgs()
             If dlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
@@ -293,7 +295,7 @@ Namespace Windows.Forms
                 End If
             Else
                 args.IsCancelled = True
-            End If : Return args
+            End If : dlg.Dispose() : Return args
         End Function
 
         Private Function BrowseFolder() As BrowseButtonEventArgs
@@ -348,7 +350,7 @@ Namespace Windows.Forms
                         End If
                 End Select
             Else : args.IsCancelled = True
-            End If : Return args
+            End If : dlg.Dispose() : Return args
         End Function
 
         Private Function GetBuddyText() As String
@@ -363,25 +365,28 @@ Namespace Windows.Forms
             If _buddyControl Is Nothing Then Return Me.ForeColor Else Return _buddyControl.ForeColor
         End Function
 
+        Private Function GetBuddyBackColor() As System.Drawing.Color
+            If _buddyControl Is Nothing Then Return Me.ForeColor Else Return _buddyControl.BackColor
+        End Function
+
         ''' <summary>
-        ''' Custom mode returns the Initial* properties, otherwise the buddy's values; SaveFile is
-        ''' matched by neither branch, so it always gets Nothing. In buddy mode a Color browse
-        ''' starts from the buddy's ForeColor.
+        ''' Custom mode returns the Initial* properties, otherwise the buddy's values. In buddy
+        ''' mode a Color browse starts from the buddy's BackColor.
         ''' </summary>
         Private Function GetStartValue() As Object
             If InitialValue = InitialValueEnum.None Then Return Nothing
 
             If InitialValue = InitialValueEnum.Custom Then
-                If BrowseType = BrowseTypeEnum.OpenFile Or BrowseType = BrowseTypeEnum.Folder Then
+                If BrowseType = BrowseTypeEnum.OpenFile Or BrowseType = BrowseTypeEnum.SaveFile Or BrowseType = BrowseTypeEnum.Folder Then
                     Return _initialPath
                 ElseIf BrowseType = BrowseTypeEnum.Font Then : Return _initialFont
                 ElseIf BrowseType = BrowseTypeEnum.Color Then : Return _initialColor
                 End If
             Else
-                If BrowseType = BrowseTypeEnum.OpenFile Or BrowseType = BrowseTypeEnum.Folder Then
+                If BrowseType = BrowseTypeEnum.OpenFile Or BrowseType = BrowseTypeEnum.SaveFile Or BrowseType = BrowseTypeEnum.Folder Then
                     Return GetBuddyText()
                 ElseIf BrowseType = BrowseTypeEnum.Font Then : Return GetBuddyFont()
-                ElseIf BrowseType = BrowseTypeEnum.Color Then : Return GetBuddyFontColor()
+                ElseIf BrowseType = BrowseTypeEnum.Color Then : Return GetBuddyBackColor()
                 End If
             End If : Return Nothing
         End Function
@@ -539,7 +544,7 @@ Namespace Windows.Forms
                     Me.TextAlign = Drawing.ContentAlignment.MiddleCenter
                     Me.Width = CInt(measureGraphics.MeasureString(Me.Text, Me.Font).Width + 22)
                     Me.Height = CInt(measureGraphics.MeasureString(Me.Text, Me.Font).Height + 10)
-            End Select : MoveWithBuddy()
+            End Select : measureGraphics.Dispose() : MoveWithBuddy()
         End Sub
 
         ' ** Description : Set the Icon for the button according the browse type
