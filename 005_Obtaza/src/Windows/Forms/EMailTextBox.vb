@@ -37,7 +37,7 @@ Namespace Windows.Forms
                 Dim pos As Integer = Text.IndexOf("@")
                 If pos > 0 Then
                     Dim dotPos As Integer = Text.LastIndexOf(".")
-                    If dotPos > pos AndAlso Text.Length - dotPos < 5 Then Exit Sub
+                    If dotPos > pos AndAlso dotPos < Text.Length - 1 Then Exit Sub
                 End If
                 RaiseEvent OnValidatingError(New InvalidEMailAddressException())
                 ' Cancelling validation keeps focus in the box until the address is corrected or
