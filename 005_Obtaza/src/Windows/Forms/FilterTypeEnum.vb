@@ -10,7 +10,7 @@ Namespace Windows.Forms
         AllFiles = 1
         Images = 2
         Programs = 4
-        CommaSeparted = 6
+        CommaSeparted = 16
         CustomString = 8
     End Enum
 End Namespace
