@@ -114,7 +114,7 @@ Public Class ListSelectionUserControl
 
         Try
             ' The body runs once even when the list is empty; the inner catch absorbs whatever
-            ' that pass raises, and the count check then ends the loop.
+            ' that pass raises and ends the loop.
             Do
                 Try
                     Dim li As ListItem = _availableList(0)
@@ -123,6 +123,7 @@ Public Class ListSelectionUserControl
                     _availableList.Remove(li)
 
                 Catch ex As Exception
+                    Exit Do
                 End Try
             Loop Until _availableList.Count <= 0
 
@@ -149,6 +150,7 @@ Public Class ListSelectionUserControl
                     _selectedList.Remove(li)
 
                 Catch ex As Exception
+                    Exit Do
                 End Try
             Loop Until _selectedList.Count <= 0
 
