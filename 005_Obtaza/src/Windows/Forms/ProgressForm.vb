@@ -47,7 +47,8 @@ Public Class ProgressForm
             Me.DialogResult = OpenedEventArgs.ReturnedDialogResult
             If Me.DialogResult = System.Windows.Forms.DialogResult.None Then Me.DialogResult = System.Windows.Forms.DialogResult.No
         Catch ex As Exception
-            ' Any exception from the positioning or from the handlers is discarded here.
+            ' Any exception from the positioning or from the handlers closes the form with Abort.
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
             Exit Sub
         End Try
 
