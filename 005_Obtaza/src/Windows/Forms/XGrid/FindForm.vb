@@ -128,6 +128,7 @@ Public Class FindForm
   Private Sub btnFindNext_Click(ByVal sender As Object, ByVal e As System.EventArgs)
     Try
       lblMessage.Text = "No further entries found"
+      _selectedColumnIndex = _theGrid.GetColumn(cboColumns.Text).Index
       FindValues(btnFind.Tag + 1)
     Catch ex As Exception
       MyMessageBox.Show(ex.Message)
