@@ -49,7 +49,7 @@ Namespace Windows.Forms.XGrid
             ' This function must set the content of the control based on
             ' the cell.
 
-            If ((Not cell.Value Is Nothing) And (Not cell.Value Is DBNull.Value) And (cell.Value <> cell.NullValue)) Then
+            If ((Not cell.Value Is Nothing) AndAlso (Not cell.Value Is DBNull.Value) AndAlso (cell.Value <> cell.NullValue)) Then
                 ' Nothing, DBNull and the cell's NullValue all display as an empty link.
                 CType(control, LinkLabel).Text = cell.Value.ToString()
             Else
@@ -59,8 +59,8 @@ Namespace Windows.Forms.XGrid
 
         ''' <summary>
         ''' The label text goes back through Convert.ChangeType. An empty label therefore returns an
-        ''' empty string for String columns. For numeric columns the same empty text throws a
-        ''' FormatException instead of producing a null.
+        ''' empty string for String columns. For other columns the same empty text returns the
+        ''' cell's NullValue.
         ''' </summary>
         Protected Overrides Function GetControlValueCore(ByVal control As System.Windows.Forms.Control, ByVal cell As Xceed.Grid.Cell, ByVal returnDataType As System.Type) As Object
             ' This function must return the control content information based on
@@ -69,6 +69,10 @@ Namespace Windows.Forms.XGrid
             ' Note: To support invalid (or incomplete?) data, you should return
             '		cell.InvalidValue.
             '
+
+            If CType(control, LinkLabel).Text.Length = 0 AndAlso Not returnDataType Is GetType(String) Then
+                Return cell.NullValue
+            End If
 
             Return Convert.ChangeType(CType(control, LinkLabel).Text, returnDataType)
         End Function
