@@ -302,16 +302,14 @@ Public Class XGridControl
     Public Sub SubscribeToCellEnteringEditEvent(ByVal handler As CellEnteringEditEventHandler)
         _cellEnteringEditHandler = handler
 
-        ' Without an InsertionRow set through the property, this returns before the data row
-        ' template cells are wired as well.
-        If _insertionRowInstance Is Nothing Then
-            Exit Sub
+        ' Without an InsertionRow set through the property, only the data row template cells are
+        ' wired.
+        If _insertionRowInstance IsNot Nothing Then
+            For Each c As Xceed.Grid.Cell In _insertionRowInstance.Cells
+                RemoveHandler c.EnteringEdit, AddressOf xgridCell_EnteringEdit
+                AddHandler c.EnteringEdit, AddressOf xgridCell_EnteringEdit
+            Next
         End If
-
-        For Each c As Xceed.Grid.Cell In _insertionRowInstance.Cells
-            RemoveHandler c.EnteringEdit, AddressOf xgridCell_EnteringEdit
-            AddHandler c.EnteringEdit, AddressOf xgridCell_EnteringEdit
-        Next
 
         If DataRowTemplate Is Nothing Then
             Exit Sub
@@ -916,7 +914,7 @@ Public Class XGridControl
     End Function
 
     Private Sub xgrid_DeleteRow(ByVal sender As Object, ByVal e As DeleteRowEventArgs)
-        ' Leaving Handled False makes the Delete key path remove the row through RemoveCurrentRow.
+        ' Leaving Handled False makes the Delete key path remove the selected row.
         e.Handled = False
     End Sub
 
@@ -1115,7 +1113,7 @@ Public Class XGridControl
 
         ' Requires a current row whose exact type is DataRow. Group headers, insertion rows and
         ' other row kinds get the message instead.
-        If Not CurrentRow.GetType Is GetType(Xceed.Grid.DataRow) Then
+        If Not IsCurrentRowDataRow() Then
             MyMessageBox.Show("You do not have any rows selected to perform this operation")
             Exit Sub
         End If
@@ -1161,7 +1159,7 @@ Public Class XGridControl
 
     Public Sub MoveRowsDown()
 
-        If Not CurrentRow.GetType Is GetType(Xceed.Grid.DataRow) Then
+        If Not IsCurrentRowDataRow() Then
             MyMessageBox.Show("You do not have any rows selected to perform this operation")
             Exit Sub
         End If
@@ -1494,14 +1492,15 @@ Public Class XGridControl
 
                         ' Only the first selected row is passed to the handler, even when several
                         ' are selected.
-                        Dim args As New DeleteRowEventArgs(CType(SelectedRows.Item(0), Xceed.Grid.DataRow))
+                        Dim selRow As Xceed.Grid.DataRow = CType(SelectedRows.Item(0), Xceed.Grid.DataRow)
+                        Dim args As New DeleteRowEventArgs(selRow)
                         ' _deleteRowHandler is set whenever this key handler is subscribed.
                         ' SubscribeToRowDeleteEvent and DefaultRowDeletionHandling assign it
                         ' before adding the handler, and clear both together.
                         _deleteRowHandler.Invoke(Me, args)
                         ' A handler that leaves Handled False lets the grid remove the row itself.
                         If Not args.Handled Then
-                            RemoveCurrentRow()
+                            DataRows.RemoveAt(selRow.Index)
                         End If
                     End If
                 Else
@@ -1723,7 +1722,9 @@ Public Class XGridControl
                 If dlgprint.ShowDialog() = DialogResult.OK Then
 
                     docPrint.PrinterSettings = dlgprint.PrinterSettings
-                    docPrint.Grid.PrintPreview()
+                    Dim dlgPreview As New PrintPreviewDialog
+                    dlgPreview.Document = docPrint
+                    dlgPreview.ShowDialog()
 
                 End If
             End If
@@ -1958,12 +1959,13 @@ Public Class XGridControl
             If Me.CurrentCell.GetType() Is GetType(Xceed.Grid.DataCell) Then
                 Me._mnuXGridThisColumn.Enabled = True
                 Me._mnuXGridThisColumn.Text = Me.CurrentCell.ParentColumn.Title.ToString
+                Me._mnuXGridThisColumn.Tag = Me.CurrentCell.ParentColumn.FieldName
                 Me._mnuXGridAddRemoveThisColumnToGroup.Text = "Add to group"
                 Me._mnuXGridAddRemoveThisColumnToGroup.Tag = "Add"
                 For Each grp As Xceed.Grid.Group In Me.GroupTemplates
-                    ' Group templates are matched against the column Title. Only columns whose
-                    ' Title equals the grouping field show "Remove from group".
-                    If grp.GroupBy = Me.CurrentCell.ParentColumn.Title.ToString Then
+                    ' Group templates are matched against the column FieldName. Only the column
+                    ' being grouped on shows "Remove from group".
+                    If grp.GroupBy = Me.CurrentCell.ParentColumn.FieldName Then
                         Me._mnuXGridAddRemoveThisColumnToGroup.Text = "Remove from group"
                         Me._mnuXGridAddRemoveThisColumnToGroup.Tag = "Remove"
                     End If
@@ -2047,14 +2049,13 @@ Public Class XGridControl
             ' An empty Tag counts as "Add". This is the state left behind by "Reset groups".
             If Me._mnuXGridAddRemoveThisColumnToGroup.Tag.ToString = "Add" _
                 OrElse Me._mnuXGridAddRemoveThisColumnToGroup.Tag.ToString = String.Empty Then
-                ' The group is built from the owner item's text, which is the column Title.
-                ' Grouping therefore relies on Title and FieldName being the same.
-                Dim g As New Xceed.Grid.Group(_mnuXGridAddRemoveThisColumnToGroup.OwnerItem.Text)
+                ' The group is built from the owner item's Tag, which holds the column FieldName.
+                Dim g As New Xceed.Grid.Group(_mnuXGridAddRemoveThisColumnToGroup.OwnerItem.Tag.ToString)
                 Me.GroupTemplates.Add(g)
             Else
                 Dim g As Xceed.Grid.Group = Nothing
                 For Each grp As Xceed.Grid.Group In Me.GroupTemplates
-                    If grp.GroupBy = _mnuXGridAddRemoveThisColumnToGroup.OwnerItem.Text Then
+                    If grp.GroupBy = _mnuXGridAddRemoveThisColumnToGroup.OwnerItem.Tag.ToString Then
                         g = grp
                         Exit For
                     End If
@@ -2069,12 +2070,10 @@ Public Class XGridControl
 
     Private Sub mnuXGridThisColumnMoveRight_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            ' OwnerItem.Text holds the column Title, but GetColumn looks columns up by field name.
-            ' This works only for columns whose Title equals their FieldName; otherwise GetColumn
-            ' throws and the error is shown in a message box.
-            Dim index As Integer = GetColumn(Me._mnuXGridThisColumnMoveRight.OwnerItem.Text).VisibleIndex
+            ' OwnerItem.Tag holds the column FieldName, which GetColumn uses for the lookup.
+            Dim index As Integer = GetColumn(Me._mnuXGridThisColumnMoveRight.OwnerItem.Tag.ToString).VisibleIndex
             index = index + 1
-            GetColumn(Me._mnuXGridThisColumnMoveRight.OwnerItem.Text).VisibleIndex = index
+            GetColumn(Me._mnuXGridThisColumnMoveRight.OwnerItem.Tag.ToString).VisibleIndex = index
         Catch ex As Exception
             MyMessageBox.ErrorBox(ex.Message)
         End Try
@@ -2084,14 +2083,14 @@ Public Class XGridControl
         Try
             ' The move-right item is read here on purpose. Both move items are children of
             ' _mnuXGridThisColumn, so their OwnerItem is the same and carries the same column
-            ' title.
-            Dim index As Integer = GetColumn(Me._mnuXGridThisColumnMoveRight.OwnerItem.Text).VisibleIndex
+            ' field name.
+            Dim index As Integer = GetColumn(Me._mnuXGridThisColumnMoveRight.OwnerItem.Tag.ToString).VisibleIndex
             ' A column already at visible index 0 stays where it is.
             If index <= 0 Then
                 Exit Sub
             End If
             index = index - 1
-            GetColumn(Me._mnuXGridThisColumnMoveRight.OwnerItem.Text).VisibleIndex = index
+            GetColumn(Me._mnuXGridThisColumnMoveRight.OwnerItem.Tag.ToString).VisibleIndex = index
         Catch ex As Exception
             MyMessageBox.ErrorBox(ex.Message)
         End Try
@@ -2100,7 +2099,7 @@ Public Class XGridControl
     Private Sub mnuGroupByColumn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             ' Group-by menu items carry the column FieldName in Tag, so this path groups by field
-            ' name, unlike the "This column" items.
+            ' name.
             Dim g As New Xceed.Grid.Group(CType(sender, System.Windows.Forms.ToolStripDropDownItem).Tag.ToString())
             Me.GroupTemplates.Add(g)
             Me.UpdateGrouping()
