@@ -21,6 +21,7 @@ Public Class NumericTextBox : Inherits TextBox
 	Dim _numValue As Double
 
 	Sub New()
+		_decimalDigits = 2
 		Me.Text = "0"
 		MyBase.TextAlign = HorizontalAlignment.Right
 
