@@ -44,13 +44,14 @@ Public MustInherit Class CollectionBase(Of T)
     Private _allKeys As Hashtable
 
     Protected Overloads Overrides Sub OnAddingNew(ByVal e As System.ComponentModel.AddingNewEventArgs)
+        MyBase.OnAddingNew(e)
+        If e.NewObject Is Nothing Then Return
         Try
-            ' Hashtable.Add throws on a duplicate key. The base event is then never raised.
+            ' Hashtable.Add throws on a duplicate key.
             _allKeys.Add(GetItemKey(e.NewObject), e.NewObject)
         Catch exp As Exception
             Throw exp
         End Try
-        MyBase.OnAddingNew(e)
     End Sub
 
     Protected MustOverride Function GetItemKey(ByVal e As Object) As String
