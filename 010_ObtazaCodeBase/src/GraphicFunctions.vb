@@ -9,7 +9,7 @@ Imports System.Drawing.Imaging
     ''' file. The caller must delete the file.
     ''' </summary>
     Public Shared Function GetCurrentScreenAsFile() As String
-        Dim bit As Bitmap
+        Dim bit As Bitmap = Nothing
         Dim grap As Graphics = Nothing
 
         Try
@@ -22,6 +22,7 @@ Imports System.Drawing.Imaging
             Return tempFile
         Finally
             grap.Dispose()
+            If bit IsNot Nothing Then bit.Dispose()
         End Try
 
     End Function
@@ -32,7 +33,7 @@ Imports System.Drawing.Imaging
     Public Shared Function GetCurrentScreenAsByte() As Byte()
         Dim byteFigure() As Byte
         Dim grap As Graphics = Nothing
-        Dim bit As Bitmap
+        Dim bit As Bitmap = Nothing
         Try
             Dim rect As Rectangle = System.Windows.Forms.Screen.PrimaryScreen.Bounds
             bit = New Bitmap(rect.Width, System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
@@ -49,6 +50,7 @@ Imports System.Drawing.Imaging
             Return byteFigure
         Finally
             grap.Dispose()
+            If bit IsNot Nothing Then bit.Dispose()
         End Try
 
     End Function
