@@ -1,21 +1,25 @@
 Public Class MyApplication
 
     Public Shared Sub StartExternalAppForFile(ByVal fileName As String)
-        Dim proc As New Process
-        proc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-        proc.StartInfo.ErrorDialog = True
-        ' The shared Process.Start opens the file with its associated program.
-        Process.Start(fileName)
+        Using proc As New Process
+            proc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+            proc.StartInfo.ErrorDialog = True
+            proc.StartInfo.UseShellExecute = True
+            ' Shell execution opens the file with its associated program.
+            proc.StartInfo.FileName = fileName
+            proc.Start()
+        End Using
     End Sub
 
     Public Shared Sub StartExternalApplication(ByVal applicationFullPath As String, ByVal arguments As String)
-        Dim proc As New Process
-        proc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-        ' ErrorDialog shows the Windows error dialog when the program cannot be started.
-        proc.StartInfo.ErrorDialog = True
-        proc.StartInfo.FileName = applicationFullPath
-        proc.StartInfo.Arguments = arguments
-        proc.Start()
+        Using proc As New Process
+            proc.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+            ' ErrorDialog shows the Windows error dialog when the program cannot be started.
+            proc.StartInfo.ErrorDialog = True
+            proc.StartInfo.FileName = applicationFullPath
+            proc.StartInfo.Arguments = arguments
+            proc.Start()
+        End Using
     End Sub
 
     ''' <summary>
