@@ -123,12 +123,12 @@ Imports System.Globalization
             Dim inputDateString As String = String.Format("{0}/{1}/20{2}", dateString.Substring(0, 2), _
             dateString.Substring(2, 2), _
             dateString.Substring(4, 2))
-            Return Date.Parse(inputDateString)
+            Return Date.ParseExact(inputDateString, "dd/MM/yyyy", CultureInfo.InvariantCulture)
         ElseIf inputFormat = "yyMMdd" Then
             Dim inputDateString As String = String.Format("{0}/{1}/20{2}", dateString.Substring(4, 2), _
             dateString.Substring(2, 2), _
             dateString.Substring(0, 2))
-            Return Date.Parse(inputDateString)
+            Return Date.ParseExact(inputDateString, "dd/MM/yyyy", CultureInfo.InvariantCulture)
         Else
             Throw New ApplicationException("Input format is currently not supported")
         End If
