@@ -4,9 +4,9 @@ Public Class MyDateTimeFormat
     Public Shared ddMMyyyy As String = "ddMMyyyy"
     Public Shared yyMMdd As String = "yyMMdd"
     ''' <summary>
-    ''' Holds "yyMMddmm HH:mm", so output starts with a two-digit year.
+    ''' Holds "ddMMyyyy HH:mm", so output starts with a two-digit day.
     ''' </summary>
-    Public Shared ddMMyyyyhhmm24 As String = "yyMMddmm HH:mm"
+    Public Shared ddMMyyyyhhmm24 As String = "ddMMyyyy HH:mm"
 
 End Class
 
