@@ -10,7 +10,7 @@ Imports System.Drawing
 <StructLayout(LayoutKind.Sequential)> _
 Public Structure SHFILEINFO
     Public hIcon As IntPtr ' : icon 
-    Public iIcon As IntPtr ' : icoIndex
+    Public iIcon As Integer ' : icoIndex
     Public dwAttributes As UInt32 ' : SFGAO_ flags 
     <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)> Public szDisplayName As String
     <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)> Public szTypeName As String
@@ -43,7 +43,12 @@ Public Class MyFile
         Dim info As New SHFILEINFO()
         ' Without SHGFI_SMALLICON the call returns the large icon instead.
         SHGetFileInfo(fileName, 0, info, CUInt(Marshal.SizeOf(info)), SHGFI_ICON Or SHGFI_SMALLICON)
-        Return Icon.FromHandle(info.hIcon)
+        If info.hIcon = IntPtr.Zero Then
+            Return SystemIcons.Application
+        End If
+        Dim ico As Icon = DirectCast(Icon.FromHandle(info.hIcon).Clone(), Icon)
+        DestroyIcon(info.hIcon)
+        Return ico
     End Function
 
 
@@ -155,6 +160,10 @@ Public Class MyFile
     Private Shared Function SHGetFileInfo(ByVal pszPath As String, ByVal dwFileAttributes As UInt32, _
         ByRef psfi As SHFILEINFO, ByVal cbSizeFileInfo As UInt32, _
         ByVal uFlags As UInt32) As IntPtr
+    End Function
+
+    <DllImport("user32.dll")> _
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
     End Function
 
     ''' <summary>
