@@ -13,6 +13,7 @@ Public Class MyImage
             ' as long as the image is used.
             Dim msNew As New MemoryStream(bytes, 0, bytes.Length)
             msNew.Write(bytes, 0, bytes.Length)
+            msNew.Position = 0
             Return Image.FromStream(msNew, True)
         Catch ex As Exception
             Throw New Exception(String.Format("Unable to convert string to image. Error:{0}", ex.Message))
@@ -24,6 +25,7 @@ Public Class MyImage
             Dim figure As Image
             Dim msNew As New MemoryStream(bytes, 0, bytes.Length)
             msNew.Write(bytes, 0, bytes.Length)
+            msNew.Position = 0
             figure = Image.FromStream(msNew, True)
             ' Always saved as JPEG, whatever the file extension. The image is still returned, and
             ' the caller owns it.
@@ -40,6 +42,7 @@ Public Class MyImage
             Dim figure As Image
             Dim msNew As New MemoryStream(bytes, 0, bytes.Length)
             msNew.Write(bytes, 0, bytes.Length)
+            msNew.Position = 0
             figure = Image.FromStream(msNew, True)
             figure.Save(fileName, format)
             Return figure
