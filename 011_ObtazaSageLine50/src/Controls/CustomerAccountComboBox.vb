@@ -158,7 +158,7 @@ Namespace Controls
         Private Sub ListView_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _list.KeyDown
             If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Tab Then
                 SelectItem()
-                Me.RaiseKeyEvent(Keys.Enter, e)
+                Me.OnKeyDown(New KeyEventArgs(Keys.Enter))
             End If
         End Sub
         Private Sub ListView_ItemMouseHover(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemMouseHoverEventArgs) Handles _list.ItemMouseHover
