@@ -69,7 +69,7 @@ Public Class BankTransferService
                     MySage.GetBank(_bankTransfer.ReceiptBankReference)
 
                     'Transfer Value
-                    If (_bankTransfer.TransferValue = 0) Then Throw New Exception("Transfer value must be grater than zero!")
+                    If (_bankTransfer.TransferValue <= 0) Then Throw New Exception("Transfer value must be grater than zero!")
 
                 Catch ex As Exception
                     _hasErrorOccured = True
