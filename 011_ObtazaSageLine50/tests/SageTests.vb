@@ -120,12 +120,12 @@ Public Class SageTests
     End Sub
 
     <Fact>
-    Public Sub PurchaseInvoiceWithoutAnalysisIsRefusedByTheLedger()
+    Public Sub PurchaseCreditWithoutAnalysisIsPostedFromItsOwnFields()
         Dim c As New Company
-        Dim invoice As New PurchaseLedger.TransactionRecord With {.SupplierAccountNumber = "S001", .TransactionType = TransactionTypeEnum.CreditOrCredit_Imported_to_Ledger, .NominalCode = "5000", .TaxCode = "T1", .GoodsValue = 10D}
-        Assert.False(New Data.PurchaseLedger.TransactionService(Nothing).ImportTransactions(Batch(invoice)))
-        Assert.Equal("Invoice/Credit Note Posting failed for the following reason: A transaction needs at least one split", invoice.Exceptions.Single().Message)
-        Assert.Equal(0L, invoice.ReturnedURN)
+        Dim credit As New PurchaseLedger.TransactionRecord With {.SupplierAccountNumber = "S001", .TransactionType = TransactionTypeEnum.CreditOrCredit_Imported_to_Ledger, .NominalCode = "5000", .TaxCode = "T1", .GoodsValue = 10D}
+        Assert.True(New Data.PurchaseLedger.TransactionService(Nothing).ImportTransactions(Batch(credit)))
+        Assert.Equal(1L, credit.ReturnedURN)
+        Assert.Equal("7|5000|10|2|1", String.Join("|", c.Rows("SplitData").Select(Function(r) r("TYPE") & "|" & r("NOMINAL_CODE") & "|" & r("NET_AMOUNT") & "|" & r("TAX_AMOUNT") & "|" & r("TAX_CODE"))))
     End Sub
 
     ' Sales invoice, opening balance (defaults written back) and receipt.

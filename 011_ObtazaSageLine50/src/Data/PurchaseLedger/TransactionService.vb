@@ -184,8 +184,8 @@ Namespace Data.PurchaseLedger
                                         MySage.GetNominalCode(lineAnalysis.NominalAccount)
 
                                         ' Ensure the Department Code is valid
-                                        If lineAnalysis.Department.Trim() <> String.Empty Then
-                                            MySage.GetDepartment(lineAnalysis.Department)
+                                        If lineAnalysis.CostCentre <> String.Empty Then
+                                            MySage.GetDepartment(lineAnalysis.CostCentre)
                                         End If
                                         If lineAnalysis.TaxCode.Trim() = String.Empty Then
                                             Throw New Exception("VAT code must be provided for each tax analysis item!")
@@ -215,7 +215,7 @@ Namespace Data.PurchaseLedger
                     Catch ex As Exception
                         blnErrors = True
                         Dim exceptionMessage As String = "Tran ID: {0}, Type: {1}, A/C Ref: {2}, Error: {3}"
-                        exceptionMessage = String.Format(exceptionMessage, lineData.TransactionType, lineData.TransactionType.ToString(), lineData.SupplierAccountNumber, ex.Message)
+                        exceptionMessage = String.Format(exceptionMessage, lineData.TransactionReference, lineData.TransactionType.ToString(), lineData.SupplierAccountNumber, ex.Message)
                         ' The original exception is kept as the inner exception.
                         lineData.Exceptions.Add(New Exception(exceptionMessage, ex))
                     End Try
@@ -315,6 +315,22 @@ Namespace Data.PurchaseLedger
             Dim splitData As SplitData
             Dim taxRate As Decimal
 
+            ' With no nominal analysis, post a single split from the header-level fields
+            If lineData.NominalAnalysis.Count = 0 Then
+                splitData = Me._transactionPost.Items.Add()
+                taxRate = MySage.GetTaxRate(lineData.TaxCode)
+                splitData.Fields("TYPE").Value = Me._transactionPost.Header("TYPE").Value
+                splitData.Fields("NOMINAL_CODE").Value = lineData.NominalCode.Trim().ToUpper()
+                splitData.Fields("DEPT_NUMBER").Value = lineData.Department.Trim().ToUpper()
+                splitData.Fields("TAX_CODE").Value = Convert.ToInt16(lineData.TaxCode.Replace("T", ""))
+                splitData.Fields("NET_AMOUNT").Value = Math.Abs(lineData.GoodsValue)
+                splitData.Fields("FOREIGN_NET_AMOUNT").Value = Math.Abs(lineData.GoodsValue)
+                splitData.Fields("TAX_AMOUNT").Value = Math.Abs(lineData.GoodsValue * taxRate / 100)
+                splitData.Fields("FOREIGN_TAX_AMOUNT").Value = Math.Abs(lineData.GoodsValue * taxRate / 100)
+                splitData.Fields("DATE").Value = lineData.TransactionDate
+                splitData.Fields("INTERNAL_REF").Value = lineData.TransactionReference
+            End If
+
             ' Enumerate through the nominal analysis splits
             For Each lineAnalysis As NominalAnalysisRecord In lineData.NominalAnalysis
 
@@ -355,10 +371,10 @@ Namespace Data.PurchaseLedger
                     splitData.Fields("FOREIGN_NET_AMOUNT").Value = Math.Abs(lineAnalysis.GoodsValue)
 
                     If Me._forceTaxValue = True Then
-                        ' The supplied tax value is stored as given, sign included, and Sage does
-                        ' not calculate tax.
-                        splitData.Fields("TAX_AMOUNT").Value = lineAnalysis.TaxValue
-                        splitData.Fields("FOREIGN_TAX_AMOUNT").Value = lineAnalysis.TaxValue
+                        ' The supplied tax value is stored with its sign dropped, like the net
+                        ' amount, and Sage does not calculate tax.
+                        splitData.Fields("TAX_AMOUNT").Value = Math.Abs(lineAnalysis.TaxValue)
+                        splitData.Fields("FOREIGN_TAX_AMOUNT").Value = Math.Abs(lineAnalysis.TaxValue)
                     Else
                         ' Tax is worked out from Sage's rate for the code, e.g. goods -100 at rate
                         ' 20 gives 20.
