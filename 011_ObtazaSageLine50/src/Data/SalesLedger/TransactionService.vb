@@ -157,7 +157,7 @@ Namespace Data.SalesLedger
                                 End If
 
                                 If String.IsNullOrEmpty(record.TaxCode) = False Then
-                                    Throw New Exception("VAT code must be provided!")
+                                    MySage.GetTaxRate(record.TaxCode)
                                 End If
                             Case TransactionTypeEnum.ReceiptPayment, TransactionTypeEnum.SettlementDiscount
                                 If record.GoodsValue = 0 Then
@@ -175,7 +175,7 @@ Namespace Data.SalesLedger
                     Catch ex As Exception
                         validationErrors = True
                         Dim message As String = "Tran ID: {0}, Type: {1}, A/C Ref: {2}, Error: {3}"
-                        message = String.Format(message, record.TransactionType, record.TransactionType.ToString, record.CustomerAccountNumber, ex.Message)
+                        message = String.Format(message, record.RecordNumber, record.TransactionType.ToString, record.CustomerAccountNumber, ex.Message)
                         record.Exceptions.Add(New Exception(message, ex))
                     End Try
                 Next
@@ -272,7 +272,7 @@ Namespace Data.SalesLedger
             splitData.Fields.Item("TYPE").Value = _transactionPost.Header("TYPE").Value
 
             splitData.Fields.Item("NOMINAL_CODE").Value = dataRecord.NominalCode.ToUpper
-            splitData.Fields.Item("DEPT_NUMBER").Value = dataRecord.CostCentre.ToUpper
+            splitData.Fields.Item("DEPT_NUMBER").Value = If(dataRecord.CostCentre, String.Empty).ToUpper
             splitData.Fields.Item("TAX_CODE").Value = dataRecord.TaxCode
             ' The amount is always posted as a positive number. The header type, not the sign,
             ' decides invoice or credit. For example, -100 posts as net 100.
@@ -309,7 +309,7 @@ Namespace Data.SalesLedger
                 splitData.Fields.Item("TYPE").Value = _transactionPost.Header("TYPE").Value
 
                 splitData.Fields.Item("NOMINAL_CODE").Value = nominalRecord.NominalAccount.ToUpper
-                splitData.Fields.Item("DEPT_NUMBER").Value = nominalRecord.CostCentre.ToUpper
+                splitData.Fields.Item("DEPT_NUMBER").Value = If(nominalRecord.CostCentre, String.Empty).ToUpper
                 splitData.Fields.Item("TAX_CODE").Value = nominalRecord.TaxCode
                 splitData.Fields.Item("NET_AMOUNT").Value = Math.Abs(nominalRecord.GoodsValue)
                 If _forceTaxValue Then
