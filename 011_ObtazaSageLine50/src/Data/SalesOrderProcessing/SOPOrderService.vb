@@ -25,6 +25,11 @@ Public Class SOPOrderService
 	''' Set after any collection has been validated and never reset.
 	''' </summary>
 	Private _dataValidated As Boolean
+
+	''' <summary>
+	''' The collection most recently passed to ValidateDataCollection.
+	''' </summary>
+	Private _validatedRecords As OrderCollection
 #End Region
 
 #Region "Public Functions"
@@ -103,6 +108,7 @@ Public Class SOPOrderService
 
 			' Data is validated
 			_dataValidated = True
+			_validatedRecords = dataRecords
 
 			' return result
 			Return (Not hasErrors)
@@ -127,13 +133,13 @@ Public Class SOPOrderService
 	End Sub
 
 	''' <summary>
-	''' _dataValidated belongs to the instance, not the collection. Once any collection has been
-	''' validated, later calls skip ValidateDataCollection and rely on HasErrors alone.
+	''' Only the collection last validated on this instance skips ValidateDataCollection and relies
+	''' on HasErrors alone; any other collection is validated first.
 	''' </summary>
 	Public Function ProcessInvoices(ByVal dataRecords As OrderCollection) As Boolean
 
 		' Validate Data if not yet validated
-		If Not _dataValidated AndAlso Not ValidateDataCollection(dataRecords) Then Return False
+		If Not (_dataValidated AndAlso dataRecords Is _validatedRecords) AndAlso Not ValidateDataCollection(dataRecords) Then Return False
 
 		' Abort if validation has failed
 		If dataRecords.HasErrors Then Return False
@@ -158,6 +164,10 @@ Public Class SOPOrderService
 
 					'Create Invoice Lines
 					CreateInvoiceLine(oInvoicePost, header)
+
+					' Set header totals from the lines just added
+					oInvoicePost.Header.Fields.Item("ITEMS_NET").Value = CDbl(header.TotalNetValue)
+					oInvoicePost.Header.Fields.Item("ITEMS_TAX").Value = CDbl(header.TotalTaxValue)
 
 					' No Errors? Then update
 					If Not header.HasErrors Then oInvoicePost.Update()
@@ -214,11 +224,11 @@ Public Class SOPOrderService
 		'Check Invoice Number validity (must be a number)
 		Dim invoiceNumber As Int64 = 0
 		Try
-			' Non-numeric text makes Convert.ToInt64 throw, so that case and the upper bound give
+			' Non-numeric text makes Convert.ToInt64 throw, so that case and the bounds give
 			' the same message. For example, "10045" becomes 10045, while "SO-1" and "12345678"
 			' fail.
 			invoiceNumber = Convert.ToInt64(header.ReturnedInvoiceNumber)
-			If invoiceNumber > 9999999 Then Throw New Exception
+			If invoiceNumber < 1 OrElse invoiceNumber > 9999999 Then Throw New Exception
 		Catch ex As Exception
 			Throw New Exception("Invalid Invoice Number, must be a number inclued between 1 and 9999999")
 		End Try
@@ -368,7 +378,7 @@ Public Class SOPOrderService
 		End If
 
 		' Set VAT rate
-		item.Fields.Item("TAX_RATE").Value = MySage.GetTaxRate(stockProduct.Fields.Item("TAX_CODE").Value)
+		item.Fields.Item("TAX_RATE").Value = MySage.GetTaxRate(item.Fields.Item("TAX_CODE").Value)
 
 		' Set Line Quantity
 		item.Fields.Item("QTY_ORDER").Value = CDbl(detailRow.LineQuantity)
