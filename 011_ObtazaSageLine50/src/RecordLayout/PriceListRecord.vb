@@ -26,6 +26,6 @@ Public Class PriceListRecord
 	''' other values.This field is not affected by the existence of “nil” price lines within a
 	'''price list, so it should not be used for testing for their existence.
 	''' </summary>
-	Public Const FILED_HAS_STATIC_PROCES As String = "HAS_STATIC_PROCES"
+	Public Const FILED_HAS_STATIC_PROCES As String = "HAS_STATIC_PRICES"
 End Class
 End Namespace
