@@ -83,11 +83,12 @@ Public Class SageApplication
         If Not _workspace Is Nothing Then
             _workspace.Disconnect()
             _workspace = Nothing
-            _sageEngine.Workspaces.Clear()
+            ' RunningInstance may have set the workspace without an engine.
+            If _sageEngine IsNot Nothing Then _sageEngine.Workspaces.Clear()
             _sageEngine = Nothing
+            Return True
         End If
-        ' Nothing converts to False, so this always returns False whether or not a connection was
-        ' closed.
+        ' Returns True when a connection was closed; Nothing converts to False when there was none.
         Return Nothing
     End Function
 
