@@ -36,6 +36,7 @@ Public Class SageCompanyForm
 
         'step 2.  Fill list box with sage companies on system
         lstCompany.HideSelection = False
+        lstCompany.Items.Clear()
         'fill data grid view with company information
         Dim companies As SageDataObject220.Companies = _
         MySage.SageApplication.Line50SDOEngine.GetCompanies(path)
@@ -129,15 +130,16 @@ Public Class SageCompanyForm
                 Return
             End If
             'login for specific company
-            Dim loginForm As New SageLoginForm()
-            loginForm.InitializeForm(MySage.SageApplication, _
-              lstCompany.SelectedItems(0).SubItems(1).Text)
-            ' If login is cancelled, this dialog stays open so another company can be picked.
-            If loginForm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                'login successful
-                MySage.SageApplication.CompanyName = lstCompany.SelectedItems(0).Text
-                DialogResult = System.Windows.Forms.DialogResult.OK
-            End If
+            Using loginForm As New SageLoginForm()
+                loginForm.InitializeForm(MySage.SageApplication, _
+                  lstCompany.SelectedItems(0).SubItems(1).Text)
+                ' If login is cancelled, this dialog stays open so another company can be picked.
+                If loginForm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    'login successful
+                    MySage.SageApplication.CompanyName = lstCompany.SelectedItems(0).Text
+                    DialogResult = System.Windows.Forms.DialogResult.OK
+                End If
+            End Using
         Catch ex As Exception
             HandleError(ex)
         Finally
