@@ -179,8 +179,8 @@ Public Class MySage
             'Tax rates are stored into the control record (record number 1)
             oControlData.Read(1)
 
-            ' For example, "T1" becomes "1" and reads field T1_RATE of control record 1.
-            Return CDec(oControlData.Fields.Item(String.Format("T{0}_RATE", taxCode)).Value)
+            ' For example, "T1" and "T01" both read field T1_RATE of control record 1.
+            Return CDec(oControlData.Fields.Item(String.Format("T{0}_RATE", CInt(taxCode))).Value)
         Catch ex As Exception
             Throw ex
         End Try
