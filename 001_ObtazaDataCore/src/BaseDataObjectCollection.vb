@@ -138,10 +138,11 @@ Public MustInherit Class BaseDataObjectCollection(Of T)
 
         Dim i As Integer
         For i = 0 To oQueryFilters.Count - 1
-            Dim flts As Filters = CType(oQueryFilters(0), Filters)
+            Dim flts As Filters = CType(oQueryFilters(i), Filters)
             searchCondition = ProcessFilters(flts)
-            searchCondition = String.Format("({0})", searchCondition)
+            clauses.Add(String.Format("({0})", searchCondition))
         Next
+        searchCondition = String.Join(String.Format(" {0} ", [Enum].GetName(GetType(LogicalOperator), oQuery.Filters.LogicalOperator)), CType(clauses.ToArray(GetType(String)), String()))
 
         sql = String.Format("{0} {1}", sql, searchCondition)
         Dim cmd As SqlCommand = PrepareTextCommand(sql)
@@ -272,6 +273,8 @@ Public MustInherit Class BaseDataObjectCollection(Of T)
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If Not reader.IsClosed Then reader.Close()
         End Try
     End Function
 

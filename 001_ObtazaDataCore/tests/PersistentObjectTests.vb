@@ -62,4 +62,19 @@ Public Class PersistentObjectTests
         found.ThrowNoDataException = True
         Assert.Throws(Of AvNoRecordsFoundException)(Sub() found.Load(999))
     End Sub
+
+    <Fact>
+    Public Sub ASearchFindsTheRowsOfEveryFilterGroup()
+        For Each name As String In {"Tellers", "Cashiers", "Porters"}
+            Dim role As PersistentSysRole = NewRole(name)
+            role.DateCreated = Date.Now
+            role.Update()
+        Next
+        Dim q As New Query()
+        q.Add(New Filter(New DataField("RoleName", GetType(String)), "Tellers"))
+        q.Add(New Filter(New DataField("RoleName", GetType(String)), "Cashiers"))
+        Dim found = Roles()
+        Assert.True(found.Search(q))
+        Assert.Equal({"Cashiers", "Tellers"}, found.Select(Function(r) r.RoleName).OrderBy(Function(n) n))
+    End Sub
 End Class
