@@ -131,7 +131,7 @@ Imports System.Data.OleDb
                 Dim fileNameOnly As String = IO.Path.GetFileName(csvFileFullPath)
                 Dim commandText As String = String.Empty
                 If fileNameOnly.Trim.Contains(" ") Then
-                    tempCopy = String.Format("{0}\{1}", folderPath, IO.Path.GetFileName(IO.Path.GetTempFileName))
+                    tempCopy = String.Format("{0}\{1}", folderPath, IO.Path.ChangeExtension(IO.Path.GetRandomFileName(), IO.Path.GetExtension(fileNameOnly)))
                     IO.File.Copy(csvFileFullPath, tempCopy)
                     commandText = String.Format("SELECT * FROM {0}", IO.Path.GetFileName(tempCopy))
                 Else

@@ -47,7 +47,7 @@ Namespace Data.Core
                 Dim fileNameOnly As String = IO.Path.GetFileName(_fileName)
                 Dim commandText As String = String.Empty
                 If fileNameOnly.Trim.Contains(" ") Then
-                    tempCopy = String.Format("{0}\{1}", folderPath, IO.Path.GetFileName(IO.Path.GetTempFileName))
+                    tempCopy = String.Format("{0}\{1}", folderPath, IO.Path.ChangeExtension(IO.Path.GetRandomFileName(), IO.Path.GetExtension(fileNameOnly)))
                     IO.File.Copy(_fileName, tempCopy)
                     commandText = String.Format("SELECT * FROM {0}", IO.Path.GetFileName(tempCopy))
                 Else

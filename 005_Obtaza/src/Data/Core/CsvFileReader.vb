@@ -21,7 +21,7 @@ Namespace Data.Core
 
             Try
                 Dim columnsPending As Boolean = True
-                Dim csvFile As IO.StreamReader = IO.File.OpenText(_fileName)
+                Using csvFile As IO.StreamReader = IO.File.OpenText(_fileName)
                 Dim linesRead As Integer = 0
                 While Not csvFile.EndOfStream
                     Dim currentLine As String = csvFile.ReadLine
@@ -39,6 +39,7 @@ Namespace Data.Core
                         Throw New Exception(String.Format("Error encountered while parsing the file. Some fields contain extra comma on Line '{0}'. Please remove extra commas and try again import again.", (linesRead + 1)))
                     End Try
                 End While
+                End Using
                 Return csvFileTable
             Catch ex As Exception
                 Throw ex
