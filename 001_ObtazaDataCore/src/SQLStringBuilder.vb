@@ -34,11 +34,11 @@ Public Class SqlStringBuilder
                 Return "<="
             Case filterOperator.IsNotEqualsTo
                 Return "<>"
-            Case filterOperator.IsNotLike
+            Case filterOperator.IsNotLike, filterOperator.DoesNotContain
                 Return "NOT LIKE"
             Case filterOperator.Between
                 Return "BETWEEN"
-            Case filterOperator.IsLike, filterOperator.Contains, filterOperator.DoesNotContain, _
+            Case filterOperator.IsLike, filterOperator.Contains, _
             filterOperator.StartWith, filterOperator.EndsWith
                 Return "LIKE"
 

@@ -38,7 +38,7 @@ Namespace Data.Core
                 Case Obtaza.Data.Core.FilterOperator.IsNotEqualsTo
                     Return "<>"
 
-                Case Obtaza.Data.Core.FilterOperator.IsNotLike
+                Case Obtaza.Data.Core.FilterOperator.IsNotLike, Obtaza.Data.Core.FilterOperator.DoesNotContain
                     Return "NOT LIKE"
 
                 Case Obtaza.Data.Core.FilterOperator.Between
@@ -46,7 +46,6 @@ Namespace Data.Core
 
                 Case Obtaza.Data.Core.FilterOperator.IsLike, _
                     Obtaza.Data.Core.FilterOperator.Contains, _
-                    Obtaza.Data.Core.FilterOperator.DoesNotContain, _
                     Obtaza.Data.Core.FilterOperator.StartWith, Obtaza.Data.Core.FilterOperator.EndsWith
                     Return "LIKE"
 
