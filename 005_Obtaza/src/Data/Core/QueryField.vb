@@ -33,7 +33,7 @@ Namespace Data.Core
             End Set
         End Property
 
-        Public Shadows Function ToString() As Object
+        Public Overrides Function ToString() As String
             Return Me._valueAsText
         End Function
 

@@ -256,7 +256,7 @@ Public Class SQLServerInstance
                         ' not follow later changes on the server.
                         sdb.ActiveConnections = dbase.ActiveConnections
                         sdb.Name = dbase.Name
-                        sdb.Status = dbase.State
+                        sdb.Status = dbase.Status
                         databaseList.Add(sdb)
                     End If
                 Next
