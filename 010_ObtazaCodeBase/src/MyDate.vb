@@ -147,7 +147,7 @@ Imports System.Globalization
         End Property
         Public Shared ReadOnly Property ddMMyyyyhhmm24() As String
             Get
-                Return DateTime.Now.ToString("yyMMddmm HH:mm")
+                Return DateTime.Now.ToString("ddMMyyyy HH:mm")
             End Get
         End Property
         ''' <summary>
@@ -165,6 +165,6 @@ Imports System.Globalization
         Public Const ddMMyy As String = "ddMMyy"
         Public Const ddMMyyyy As String = "ddMMyyyy"
         Public Const yyMMdd As String = "yyMMdd"
-        Public Const ddMMyyyyhhmm24 As String = "yyMMddmm HH:mm"
+        Public Const ddMMyyyyhhmm24 As String = "ddMMyyyy HH:mm"
     End Class
 End Class

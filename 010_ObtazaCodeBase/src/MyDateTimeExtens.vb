@@ -176,7 +176,7 @@ Public Class MyDateTime
         Public Shared ddMMyy As String = "ddMMyy"
         Public Shared ddMMyyyy As String = "ddMMyyyy"
         Public Shared yyMMdd As String = "yyMMdd"
-        Public Shared ddMMyyyyhhmm24 As String = "yyMMddmm HH:mm"
+        Public Shared ddMMyyyyhhmm24 As String = "ddMMyyyy HH:mm"
         Public Shared JulianFormat As String = "yyddd"
     End Class
     Public Shared Function ToYear(ByVal yearPart As String) As Integer
