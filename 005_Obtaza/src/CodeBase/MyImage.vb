@@ -23,6 +23,7 @@ Namespace CodeBase
                 ' image is in use.
                 Dim stream As New MemoryStream(bytes, 0, bytes.Length)
                 stream.Write(bytes, 0, bytes.Length)
+                stream.Position = 0
                 ' True turns on embedded colour management.
                 Return Drawing.Image.FromStream(stream, True)
             Catch ex As Exception
@@ -44,6 +45,7 @@ Namespace CodeBase
 
                 Dim stream As New System.IO.MemoryStream(bytes, 0, bytes.Length)
                 stream.Write(bytes, 0, bytes.Length)
+                stream.Position = 0
                 Dim image As Drawing.Image = Drawing.Image.FromStream(stream, True)
 
                 ' Always saved as JPEG, whatever the source format or fileName's extension. The
@@ -70,6 +72,7 @@ Namespace CodeBase
 
                 Dim stream As New System.IO.MemoryStream(bytes, 0, bytes.Length)
                 stream.Write(bytes, 0, bytes.Length)
+                stream.Position = 0
 
                 Dim image As Drawing.Image = Drawing.Image.FromStream(stream, True)
                 ' The caller chooses the format; fileName's extension plays no part in it.
