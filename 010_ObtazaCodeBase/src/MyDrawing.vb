@@ -11,8 +11,8 @@ Public Class MyDrawing
     ''' <remarks></remarks>
     Public Shared Function GetCurrentScreenAsFile() As String
         Dim graphicObject As Graphics = Nothing
+        Dim bitMapImage As Bitmap = Nothing
         Try
-            Dim bitMapImage As Bitmap
             ' Only the primary screen is captured, sized to its bounds. Other monitors are left
             ' out.
             bitMapImage = New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
@@ -25,14 +25,15 @@ Public Class MyDrawing
             Return fName
         Finally
             graphicObject.Dispose()
+            If bitMapImage IsNot Nothing Then bitMapImage.Dispose()
         End Try
 
     End Function
 
     Public Shared Function GetCurrentScreenAsByte() As Byte()
         Dim graphicObject As Graphics = Nothing
+        Dim bitMapImage As Bitmap = Nothing
         Try
-            Dim bitMapImage As Bitmap
             bitMapImage = New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
             graphicObject = Graphics.FromImage(bitMapImage)
             graphicObject.CopyFromScreen(0, 0, 0, 0, bitMapImage.Size)
@@ -51,6 +52,7 @@ Public Class MyDrawing
 
         Finally
             graphicObject.Dispose()
+            If bitMapImage IsNot Nothing Then bitMapImage.Dispose()
         End Try
 
     End Function

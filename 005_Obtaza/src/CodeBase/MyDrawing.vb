@@ -7,10 +7,11 @@ Namespace CodeBase
         ''' </summary>
         Public Shared Function GetCurrentScreenAsFile() As String
             Dim objGraphics As Drawing.Graphics = Nothing
+            Dim bmp As Drawing.Bitmap = Nothing
 
             Try
                 'Create Graphics Object to save the Screen 
-                Dim bmp As New Drawing.Bitmap(Windows.Forms.Screen.PrimaryScreen.Bounds.Width, Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
+                bmp = New Drawing.Bitmap(Windows.Forms.Screen.PrimaryScreen.Bounds.Width, Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
                 ' Drawing onto the bitmap through this Graphics object is what fills it with the
                 ' screen contents.
                 objGraphics = Drawing.Graphics.FromImage(bmp)
@@ -25,6 +26,7 @@ Namespace CodeBase
                 Return fileName
             Finally
                 objGraphics.Dispose()
+                If bmp IsNot Nothing Then bmp.Dispose()
             End Try
         End Function
 
@@ -34,10 +36,11 @@ Namespace CodeBase
         Public Shared Function GetCurrentScreenAsByte() As Byte()
 
             Dim objGraphics As Drawing.Graphics = Nothing
+            Dim bmp As Drawing.Bitmap = Nothing
             Try
 
                 'Create Graphics Object to save the Screen 
-                Dim bmp As New Drawing.Bitmap(Windows.Forms.Screen.PrimaryScreen.Bounds.Width, Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
+                bmp = New Drawing.Bitmap(Windows.Forms.Screen.PrimaryScreen.Bounds.Width, Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
                 objGraphics = Drawing.Graphics.FromImage(bmp)
 
                 'Copy Image.
@@ -57,6 +60,7 @@ Namespace CodeBase
                 Return bytes
             Finally
                 objGraphics.Dispose()
+                If bmp IsNot Nothing Then bmp.Dispose()
             End Try
         End Function
 
