@@ -113,11 +113,11 @@ Public Class MyFile
     End Sub
     ''' <summary>
     ''' Drops the directory: "C:\x\report.txt" becomes "report_" plus day, culture month
-    ''' abbreviation, year and 12-hour time to the second, then ".txt".
+    ''' abbreviation, year and 24-hour time to the second, then ".txt".
     ''' </summary>
     Public Shared Function AppendNow(ByVal fileName As String) As String
         Dim onlyFileName As String = Path.GetFileNameWithoutExtension(fileName)
-        Dim stampedFileName As String = String.Format("{0}_{1}", onlyFileName, DateTime.Now.ToString("ddMMMyyyyhhmmss"))
+        Dim stampedFileName As String = String.Format("{0}_{1}", onlyFileName, DateTime.Now.ToString("ddMMMyyyyHHmmss"))
         Dim extension As String = Path.GetExtension(fileName)
         Return String.Format("{0}{1}", stampedFileName, extension)
     End Function

@@ -23,7 +23,7 @@ Public Class LogFileWriter
 
         _writer.Flush()
         _writer.Close()
-        _logFileName = CodeBase.MyFile.Join(folderPath, String.Format("{0}_{1}.log", _appInfo.ProductName, Now.ToString("ddMMMyyhhmmss")))
+        _logFileName = CodeBase.MyFile.Join(folderPath, String.Format("{0}_{1}.log", _appInfo.ProductName, Now.ToString("ddMMMyyHHmmss")))
         File.Move(_tempFileName, _logFileName)
         Return _logFileName
 
@@ -105,7 +105,7 @@ Public Class LogFileWriter
             If overwrite Then
                 File.Delete(_logFileName)
             Else
-                _logFileName = CodeBase.MyFile.Join(folderPath, String.Format("{0}_{1}.log", fileName, Now.ToString("ddMMMyyhhmmss")))
+                _logFileName = CodeBase.MyFile.Join(folderPath, String.Format("{0}_{1}.log", fileName, Now.ToString("ddMMMyyHHmmss")))
             End If
         End If
 
@@ -133,7 +133,7 @@ Public Class LogFileWriter
 
         WriteEntry(String.Format("Application      :{0}", _appInfo.ProductName))
         WriteEntry(String.Format("Executing Path   :{0}", _appInfo.DirectoryPath))
-        WriteEntry(String.Format("Date Generated   :{0}", Date.Now.ToString("dd MMM yyyy hh:mm")))
+        WriteEntry(String.Format("Date Generated   :{0}", Date.Now.ToString("dd MMM yyyy HH:mm")))
         WriteEntry("************************************************************************************************************")
         WriteEntry()
 

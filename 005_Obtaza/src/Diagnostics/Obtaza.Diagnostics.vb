@@ -124,7 +124,7 @@ Public Class XmlLogWriter : Implements ILogger
     Public Function Save(ByVal folderPath As String) As String Implements Diagnostics.ILogger.Save
         ' hh is the 12-hour clock, so saves twelve hours apart can get the same name. Overwrite is
         ' on here.
-        Return Save(folderPath, String.Format("{0}_{1}", _appInfo.ProductName, Now.ToString("ddMMMyyhhmmss")), True)
+        Return Save(folderPath, String.Format("{0}_{1}", _appInfo.ProductName, Now.ToString("ddMMMyyHHmmss")), True)
     End Function
 
     Public Function Save(ByVal folderPath As String, ByVal fileName As String, ByVal overwrite As Boolean) As String Implements Diagnostics.ILogger.Save
@@ -134,7 +134,7 @@ Public Class XmlLogWriter : Implements ILogger
                 IO.File.Delete(_logFileName)
             Else
                 ' If this timestamped name also exists, File.Move throws.
-                _logFileName = CodeBase.MyFile.Join(folderPath, String.Format("{0}_{1}.xml", fileName, Now.ToString("ddMMMyyhhmmss")))
+                _logFileName = CodeBase.MyFile.Join(folderPath, String.Format("{0}_{1}.xml", fileName, Now.ToString("ddMMMyyHHmmss")))
             End If
         End If
         ' Close must already have run. FileName then lands inside the open ProcessInfo, and the
