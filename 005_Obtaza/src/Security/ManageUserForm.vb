@@ -318,7 +318,7 @@ Public Class ManageUserForm : Inherits BaseForm
 
             'update the User Details 
             _oUser.ModifiedBy = SecurityManager.LoginName
-            _oUser.DateCreated = DateTime.Now
+            If _oUser.RowState = DataRowState.Added Then _oUser.DateCreated = DateTime.Now
             _oUser.Update()
 
             ' The login is written only when it has pending changes. The user record above is
