@@ -109,8 +109,8 @@ Namespace Data.SalesLedger
                                     End If
                                     MySage.GetNominalCode(record.NominalCode)
 
-                                    If String.IsNullOrEmpty(record.Department) = False Then
-                                        MySage.GetDepartment(record.Department)
+                                    If String.IsNullOrEmpty(record.CostCentre) = False Then
+                                        MySage.GetDepartment(record.CostCentre)
                                     End If
 
                                     If String.IsNullOrEmpty(record.TaxCode) Then
@@ -129,8 +129,8 @@ Namespace Data.SalesLedger
                                         End If
                                         MySage.GetNominalCode(ni.NominalAccount)
 
-                                        If String.IsNullOrEmpty(ni.Department) = False Then
-                                            MySage.GetDepartment(ni.Department)
+                                        If String.IsNullOrEmpty(ni.CostCentre) = False Then
+                                            MySage.GetDepartment(ni.CostCentre)
                                         End If
 
                                         If String.IsNullOrEmpty(ni.TaxCode) Then
@@ -152,8 +152,8 @@ Namespace Data.SalesLedger
                                     MySage.GetNominalCode(record.NominalCode)
                                 End If
 
-                                If String.IsNullOrEmpty(record.Department) = False Then
-                                    MySage.GetDepartment(record.Department)
+                                If String.IsNullOrEmpty(record.CostCentre) = False Then
+                                    MySage.GetDepartment(record.CostCentre)
                                 End If
 
                                 If String.IsNullOrEmpty(record.TaxCode) = False Then
@@ -278,7 +278,7 @@ Namespace Data.SalesLedger
             ' decides invoice or credit. For example, -100 posts as net 100.
             splitData.Fields.Item("NET_AMOUNT").Value = Math.Abs(dataRecord.GoodsValue)
             If _forceTaxValue Then
-                splitData.Fields.Item("TAX_AMOUNT").Value = dataRecord.TaxValue
+                splitData.Fields.Item("TAX_AMOUNT").Value = Math.Abs(dataRecord.TaxValue)
             Else
                 ' Example: goods -100 at a rate of 20 gives 100 × 20 / 100 = 20 tax, made
                 ' positive.
@@ -313,7 +313,7 @@ Namespace Data.SalesLedger
                 splitData.Fields.Item("TAX_CODE").Value = nominalRecord.TaxCode
                 splitData.Fields.Item("NET_AMOUNT").Value = Math.Abs(nominalRecord.GoodsValue)
                 If _forceTaxValue Then
-                    splitData.Fields.Item("TAX_AMOUNT").Value = nominalRecord.TaxValue
+                    splitData.Fields.Item("TAX_AMOUNT").Value = Math.Abs(nominalRecord.TaxValue)
                 Else
                     splitData.Fields.Item("TAX_AMOUNT").Value = Math.Abs(nominalRecord.GoodsValue * rate / 100)
                 End If
