@@ -127,7 +127,7 @@ Namespace Data.PurchaseLedger
                                         If nominalAnalysis.GoodsValue = 0 Then Throw New Exception("Amount must be provided for each nominal analysis item!")
                                         If nominalAnalysis.NominalAccount = String.Empty Then Throw New Exception("Nominal account must be provided for each nominal analysis item!")
                                         MySage.GetNominalCode(nominalAnalysis.NominalAccount)
-                                        If nominalAnalysis.Department.Trim <> String.Empty Then MySage.GetDepartment(nominalAnalysis.Department)
+                                        If nominalAnalysis.CostCentre <> String.Empty Then MySage.GetDepartment(nominalAnalysis.CostCentre)
                                         If nominalAnalysis.TaxCode.Trim() = String.Empty Then Throw New Exception("VAT code must be provided for each tax analysis item!")
                                     Next
                                 End If
@@ -144,7 +144,7 @@ Namespace Data.PurchaseLedger
                         ' one pass rather than only the first.
                         hasErrors = True
                         Dim message As String = "Tran ID: {0}, Type: {1}, A/C Ref: {2}, Error: {3}"
-                        message = String.Format(message, transaction.TransactionType, transaction.TransactionType.ToString(), transaction.SupplierAccountNumber, ex.Message)
+                        message = String.Format(message, transaction.TransactionReference, transaction.TransactionType.ToString(), transaction.SupplierAccountNumber, ex.Message)
                         transaction.Exceptions.Add(New Exception(message, ex))
                     End Try
                 Next
@@ -222,8 +222,8 @@ Namespace Data.PurchaseLedger
 
                     ' Validate the nominal, department and tax codes
                     MySage.GetNominalCode(nominalAnalysis.NominalAccount)
-                    ' The split line uses CostCentre, while validation checked Department, so the
-                    ' code is looked up again here.
+                    ' The split line uses CostCentre, the code that validation checked, and looks it
+                    ' up again here.
                     If nominalAnalysis.CostCentre <> String.Empty Then MySage.GetDepartment(nominalAnalysis.CostCentre)
                     Dim taxRate As Decimal = MySage.GetTaxRate(nominalAnalysis.TaxCode)
 
@@ -239,12 +239,12 @@ Namespace Data.PurchaseLedger
                     ' amount.
                     splitRecord.Fields.Item("NET_AMOUNT").Value = Math.Abs(nominalAnalysis.GoodsValue)
                     splitRecord.Fields.Item("FOREIGN_NET_AMOUNT").Value = Math.Abs(nominalAnalysis.GoodsValue)
-                    ' When forced, the supplied TaxValue is posted as given, keeping its sign.
+                    ' When forced, the supplied TaxValue is posted with its sign dropped, like the net.
                     ' Otherwise tax is the positive net times the code's rate, and the foreign
                     ' amounts always equal the base amounts, whatever the exchange rate.
                     If Me._forceTaxValue = True Then
-                        splitRecord.Fields.Item("TAX_AMOUNT").Value = nominalAnalysis.TaxValue
-                        splitRecord.Fields.Item("FOREIGN_TAX_AMOUNT").Value = nominalAnalysis.TaxValue
+                        splitRecord.Fields.Item("TAX_AMOUNT").Value = Math.Abs(nominalAnalysis.TaxValue)
+                        splitRecord.Fields.Item("FOREIGN_TAX_AMOUNT").Value = Math.Abs(nominalAnalysis.TaxValue)
                     Else
                         ' A goods value of -150.00 at a rate of 20 gives a tax amount of 30.00.
                         splitRecord.Fields.Item("TAX_AMOUNT").Value = Math.Abs(nominalAnalysis.GoodsValue * taxRate / 100)

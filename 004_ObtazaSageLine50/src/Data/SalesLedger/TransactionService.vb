@@ -120,9 +120,9 @@ Public Class TransactionService
                                     'Check Nominal Code Exists
                                     Dim nominal As SageDataObject250.NominalRecord = MySage.GetNominalCode(dataRecord.NominalCode)
 
-                                    If String.IsNullOrEmpty(dataRecord.Department) = False Then
+                                    If String.IsNullOrEmpty(dataRecord.CostCentre) = False Then
                                         'Check Department Code Exists
-                                        Dim dept As SageDataObject250.DepartmentRecord = MySage.GetDepartment(dataRecord.Department)
+                                        Dim dept As SageDataObject250.DepartmentRecord = MySage.GetDepartment(dataRecord.CostCentre)
                                     End If
                                     If String.IsNullOrEmpty(dataRecord.TaxCode) Then
                                         Throw New Exception("VAT code must be provided for each nominal analysis item!")
@@ -142,9 +142,9 @@ Public Class TransactionService
                                     Else
                                         'Check Nominal Code Exists
                                         Dim nominal As SageDataObject250.NominalRecord = MySage.GetNominalCode(nominalAnalysis.NominalAccount)
-                                        If String.IsNullOrEmpty(nominalAnalysis.Department) = False Then
+                                        If String.IsNullOrEmpty(nominalAnalysis.CostCentre) = False Then
                                             'Check Department Code Exists
-                                            Dim dept As SageDataObject250.DepartmentRecord = MySage.GetDepartment(nominalAnalysis.Department)
+                                            Dim dept As SageDataObject250.DepartmentRecord = MySage.GetDepartment(nominalAnalysis.CostCentre)
                                         End If
                                         If String.IsNullOrEmpty(nominalAnalysis.TaxCode) Then
                                             Throw New Exception("VAT code must be provided for each nominal analysis item!")
@@ -167,8 +167,8 @@ Public Class TransactionService
                                     Dim nominal As SageDataObject250.NominalRecord = MySage.GetNominalCode(dataRecord.NominalCode)
                                 End If
 
-                                If String.IsNullOrEmpty(dataRecord.Department) = False Then
-                                    Dim dept As SageDataObject250.DepartmentRecord = MySage.GetDepartment(dataRecord.Department)
+                                If String.IsNullOrEmpty(dataRecord.CostCentre) = False Then
+                                    Dim dept As SageDataObject250.DepartmentRecord = MySage.GetDepartment(dataRecord.CostCentre)
                                 End If
 
                                 If String.IsNullOrEmpty(dataRecord.TaxCode) = False Then
@@ -282,14 +282,14 @@ Public Class TransactionService
         ' The split type is copied from the header so that every line matches the document type.
         splitData.Fields.Item("TYPE").Value = _transactionPost.Header("TYPE").Value
         splitData.Fields.Item("NOMINAL_CODE").Value = dataRecord.NominalCode.ToUpper
-        splitData.Fields.Item("DEPT_NUMBER").Value = dataRecord.CostCentre.ToUpper
+        splitData.Fields.Item("DEPT_NUMBER").Value = If(dataRecord.CostCentre, String.Empty).ToUpper
         splitData.Fields.Item("TAX_CODE").Value = dataRecord.TaxCode
         ' Net is always posted as a positive amount, so the sign of GoodsValue is dropped and the
         ' header TYPE alone decides the direction. For example, -50 posts a net of 50.
         splitData.Fields.Item("NET_AMOUNT").Value = Math.Abs(dataRecord.GoodsValue)
         If _forceTaxValue Then
-            ' A forced tax value is passed with its sign unchanged, unlike the net amount.
-            splitData.Fields.Item("TAX_AMOUNT").Value = dataRecord.TaxValue
+            ' A forced tax value is passed with its sign dropped, like the net amount.
+            splitData.Fields.Item("TAX_AMOUNT").Value = Math.Abs(dataRecord.TaxValue)
         Else
             ' Tax is computed from the net and the percentage rate. For example, goods of 100 or
             ' -100 at a rate of 20 both give a tax amount of 20.
@@ -317,12 +317,12 @@ Public Class TransactionService
 
             splitData.Fields.Item("TYPE").Value = _transactionPost.Header("TYPE").Value
             splitData.Fields.Item("NOMINAL_CODE").Value = nominalRecord.NominalAccount.ToUpper
-            splitData.Fields.Item("DEPT_NUMBER").Value = nominalRecord.CostCentre.ToUpper
+            splitData.Fields.Item("DEPT_NUMBER").Value = If(nominalRecord.CostCentre, String.Empty).ToUpper
             splitData.Fields.Item("TAX_CODE").Value = nominalRecord.TaxCode
             splitData.Fields.Item("NET_AMOUNT").Value = Math.Abs(nominalRecord.GoodsValue)
 
             If _forceTaxValue Then
-                splitData.Fields.Item("TAX_AMOUNT").Value = nominalRecord.TaxValue
+                splitData.Fields.Item("TAX_AMOUNT").Value = Math.Abs(nominalRecord.TaxValue)
             Else
                 splitData.Fields.Item("TAX_AMOUNT").Value = Math.Abs((nominalRecord.GoodsValue * vatRate) / 100)
             End If
