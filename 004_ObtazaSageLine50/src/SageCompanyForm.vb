@@ -25,6 +25,7 @@ Public Class SageCompanyForm
 
         '' lstCompany
         Me.lstCompany.HideSelection = False
+        Me.lstCompany.Items.Clear()
         Dim companies As Companies = MySage.SageApplication.Line50SDOEngine.GetCompanies(path)
 
         Dim sageCompany As Company = companies.MoveFirst
