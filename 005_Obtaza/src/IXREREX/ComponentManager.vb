@@ -39,9 +39,10 @@ Namespace Global.IXREREX
                 _dataServer.Close()
             End If
             _dataServer = New Obtaza.Data.Core.OleDbServerConnection()
-            Dim connStr As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Jet OLEDB:Database Password={1};"
-            connStr = String.Format(connStr, dbPath, password)
-            _dataServer.ConnectionString = connStr
+            Dim connBuilder As New OleDbConnectionStringBuilder("Provider=Microsoft.ACE.OLEDB.12.0;")
+            connBuilder.DataSource = dbPath
+            connBuilder("Jet OLEDB:Database Password") = password
+            _dataServer.ConnectionString = connBuilder.ConnectionString
             _dataServer.Open()
 
             _indexes = CType(_dataServer.ActiveConnection, OleDbConnection).GetSchema("Indexes")
