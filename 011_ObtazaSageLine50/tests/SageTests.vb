@@ -46,7 +46,7 @@ Public Class SageTests
         Assert.Equal("Widget", MySage.GetStockProduct("widget").Fields.Item("DESCRIPTION").Value)
         Assert.Equal("Sales", MySage.GetNominalCode("4000").Fields.Item("NAME").Value)
         Assert.Equal("North", MySage.GetDepartment("1").Fields.Item("NAME").Value)
-        Assert.Equal(20D, MySage.GetTaxRate("T1"))
+        Assert.Equal({20D, 20D}, {MySage.GetTaxRate("T1"), MySage.GetTaxRate("T01")})
         Assert.Equal(8.5D, MySage.GetCustomerSpecialPrice(alpha, "WIDGET"))
         Assert.Equal(0D, MySage.GetCustomerSpecialPrice(MySage.GetCustomerAccount("B002"), "WIDGET"))
         Assert.Equal("EUR", MySage.GetCurrencyISOCode(1))
@@ -92,8 +92,10 @@ Public Class SageTests
         Dim c As New Company
         Dim bad As New Cashbook.BankTransferRecord With {.PaymentBankReference = "1200", .ReceiptBankReference = "9999", .TransferValue = 5D}
         Dim good As New Cashbook.BankTransferRecord With {.PaymentBankReference = "1200", .ReceiptBankReference = "1210", .TransferValue = 5D}
-        Assert.False(New Data.CashBook.BankTransferService(Nothing).ProcessBankTransfers(Batch(bad, good)))
+        Dim negative As New Cashbook.BankTransferRecord With {.PaymentBankReference = "1200", .ReceiptBankReference = "1210", .TransferValue = -5D}
+        Assert.False(New Data.CashBook.BankTransferService(Nothing).ProcessBankTransfers(Batch(bad, good, negative)))
         Assert.Contains("Bank Account Reference '9999' Not found!", bad.Exceptions.Single().Message)
+        Assert.Contains("must be grater than zero", negative.Exceptions.Single().Message)
         Assert.Empty(good.Exceptions)
         Dim unbalanced = Batch(New NominalLedger.NominalJournalBatchRecord With {.NominalAccount = "4000", .CostCentre = "0", .GoodsValue = 10D})
         Assert.Contains("do not balance", Assert.Throws(Of Exception)(Function() New Data.NominalLedger.NominalJournalService().PostNominalJournalBatch(unbalanced)).Message)
@@ -147,9 +149,11 @@ Public Class SageTests
         Dim zero As New SalesLedger.TransactionRecord With {.CustomerAccountNumber = "A001", .TransactionType = TransactionTypeEnum.OpeningBalanceCredit}
         Dim withLines As New SalesLedger.TransactionRecord With {.CustomerAccountNumber = "A001", .TransactionType = TransactionTypeEnum.OpeningBalanceCredit, .GoodsValue = 5D}
         withLines.NominalAnalysis.Add(New NominalAnalysisRecord)
-        Assert.False(New Data.SalesLedger.TransactionService(Nothing).ImportTransactions(Batch(zero, withLines)))
+        Dim withTaxCode As New SalesLedger.TransactionRecord With {.CustomerAccountNumber = "A001", .TransactionType = TransactionTypeEnum.OpeningBalanceCredit, .GoodsValue = 5D, .TaxCode = "T1"}
+        Assert.False(New Data.SalesLedger.TransactionService(Nothing).ImportTransactions(Batch(zero, withLines, withTaxCode)))
         Assert.EndsWith("Amount cannot be zero", zero.Exceptions.Single().Message)
         Assert.EndsWith("cannot have Nominal Analysis Items", withLines.Exceptions.Single().Message)
+        Assert.Empty(withTaxCode.Exceptions)
     End Sub
 
     ' A sales order becomes an invoice with stock, free-text and comment lines.
@@ -163,7 +167,7 @@ Public Class SageTests
         Dim orders As New SalesOrderProcesing.OrderCollection From {order}
         Assert.True(New Data.SalesOrderProcessing.SOPOrderService(Nothing).ProcessInvoices(orders))
         Assert.Equal({"1", "34.97", "5.99"}, {order.ReturnedInvoiceNumber, order.TotalNetValue.ToString(Globalization.CultureInfo.InvariantCulture), order.TotalTaxValue.ToString(Globalization.CultureInfo.InvariantCulture)})
-        Assert.Equal("Alpha Stores|261", c.Rows("InvoiceRecord").Select(Function(r) r("NAME") & "|" & r("TYPE")).Single())
+        Assert.Equal("Alpha Stores|261|34.97|5.99", c.Rows("InvoiceRecord").Select(Function(r) r("NAME") & "|" & r("TYPE") & "|" & r("ITEMS_NET") & "|" & r("ITEMS_TAX")).Single())
         Assert.Equal({"WIDGET", "S2", "M"}, c.Rows("InvoiceItem").Select(Function(r) r("STOCK_CODE")))
     End Sub
 
