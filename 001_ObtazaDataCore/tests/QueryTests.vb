@@ -33,7 +33,7 @@ Public Class QueryTests
 
     <Fact>
     Public Sub OperatorsAndSearchClausesFollowTheirRules()
-        Assert.Equal("NOT LIKE", SqlComparisionOperator.GetKeyword(FilterOperator.IsNotLike))
+        Assert.Equal({"NOT LIKE", "NOT LIKE"}, {SqlComparisionOperator.GetKeyword(FilterOperator.IsNotLike), SqlComparisionOperator.GetKeyword(FilterOperator.DoesNotContain)})
         Assert.Throws(Of ApplicationException)(Function() SqlComparisionOperator.GetKeyword(FilterOperator.All))
         Dim p As New Probe()
         Assert.Equal("Name LIKE 'a''b%'", p.SearchClause(New DataField("Name", GetType(String)), "a'b"))
@@ -42,7 +42,7 @@ Public Class QueryTests
         Dim likeDate As New Filter(New DataField("D", GetType(DateTime)), "2026-01-01")
         likeDate.FilterOperator = FilterOperator.IsLike
         Assert.Throws(Of ApplicationException)(Function() p.Where(New Filters() From {likeDate}))
-        Assert.StartsWith("CONVERT(VARCHAR(10),", SqlStringBuilder.FormatDate(Date.Today).ToString())
+        Assert.Equal("CONVERT(VARCHAR(10),CAST('20260105' AS DATETIME),120)", SqlStringBuilder.FormatDate(#1/5/2026#))
     End Sub
 
     <Fact>

@@ -107,7 +107,8 @@ Public Class DiagnosticsTests
         Dim csv As New CsvFileWriter
         csv.WriteValue("a")
         csv.WriteValue("b", True)
+        csv.WriteValue("c, ""d""", True)
         csv.Close(Path.Combine(_dir, "run.csv"))
-        Assert.Equal("a,b" & vbCrLf, File.ReadAllText(Path.Combine(_dir, "run.csv")))
+        Assert.Equal("a,b" & vbCrLf & """c, """"d""""""" & vbCrLf, File.ReadAllText(Path.Combine(_dir, "run.csv")))
     End Sub
 End Class

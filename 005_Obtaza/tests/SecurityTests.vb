@@ -266,6 +266,8 @@ Public Class SecurityTests
             Dim r As SysRole = roles.Cast(Of SysRole)().Single(Function(x) x.RoleName = "Clerks")
             Assert.Equal("Clerks", r.Description)
             id = r.SysRoleID
+            r.Enabled = False ' an edit through the form leaves it disabled
+            r.Update()
         End Using
         Using f As New ManageRolesForm
             f.InitializeForm(id)
@@ -277,6 +279,7 @@ Public Class SecurityTests
         Dim loaded As New SysRoles
         loaded.Load(id)
         Assert.Equal("Front desk", loaded(0).Description)
+        Assert.False(loaded(0).Enabled)
         Answer(Yes, Ok)
         Call New ManageRolesForm().DeleteRole(id)
         loaded = New SysRoles()
