@@ -22,21 +22,21 @@ Public Class DiagnosticsTests
     ' An event logged is found again under its date and by a search on its fields; a captured screen is kept.
     <Fact>
     Public Sub EventIsFoundByDateAndBySearch()
-        EventManager.CreateErrorEvent("D1", "Posting", "bob", "It failed", "Stack")
+        EventManager.CreateErrorEvent("Ledger", "Posting", "bob", "It failed", "Stack")
         Dim dates As DataTable = New SysEventEntries().GetEventDates()
         Assert.Contains(dates.Rows.Cast(Of DataRow), Function(r) CDate(r("EventDates")) = Date.Today)
-        Dim e As SysEventEntry = Today().Single(Function(x) x.Source = "D1")
+        Dim e As SysEventEntry = Today().Single(Function(x) x.Source = "Ledger")
         Assert.Equal({"Error", "Posting", "bob", "It failed", "Stack", My.Computer.Name},
                      {e.EventType, e.ProcessName, e.UserName, e.Description, e.TechnicalInfo, e.ComputerName})
-        Dim found As DataTable = New SysEventEntries().SearchEvents("(Source='D1' AND UserName='bob') AND (EventType ='Error')")
+        Dim found As DataTable = New SysEventEntries().SearchEvents("(Source='Ledger' AND UserName='bob') AND (EventType ='Error')")
         Assert.Equal(e.SysEventID, CInt(found.Rows.Cast(Of DataRow).Single()("SysEventID")))
         Dim shot As SysEventEntry = EventManager.NewEvent
         With shot
-            .EventType = EventEntryType.Warning : .Source = "D1 screen" : .UserName = "bob" : .Description = "Shot"
+            .EventType = EventEntryType.Warning : .Source = "Ledger screen" : .UserName = "bob" : .Description = "Shot"
             .EventDate = Date.Now : .ScreenState = New Byte() {255, 216, 1}
         End With
         EventManager.CreateEvent(shot)
-        Assert.Equal(New Byte() {255, 216, 1}, Today().Single(Function(x) x.Source = "D1 screen").ScreenState)
+        Assert.Equal(New Byte() {255, 216, 1}, Today().Single(Function(x) x.Source = "Ledger screen").ScreenState)
     End Sub
 
     ' Search form: quotes are doubled, fields joined with AND, the ticked types with OR; the clause finds only those.
@@ -63,8 +63,8 @@ Public Class DiagnosticsTests
     ' The viewer lists the dates and shows the first date's events; the detail form steps through them.
     <Fact>
     Public Sub ViewerShowsTheDayAndDetailStepsThroughIt()
-        EventManager.CreateInfoEvent("D2", "p", "ann", "one", "", "", "", "")
-        EventManager.CreateInfoEvent("D2", "p", "ann", "two", "", "", "", "")
+        EventManager.CreateInfoEvent("Import", "p", "ann", "one", "", "", "", "")
+        EventManager.CreateInfoEvent("Import", "p", "ann", "two", "", "", "", "")
         Using f As New EventViewerForm
             f.Show()
             Dim tree As TreeView = DirectCast(f.Controls.Find("treeview", True)(0), TreeView)

@@ -69,7 +69,7 @@ Public Class DialogTests
         Using f As New MailServiceSetupForm
             f.InitializeForm(0)
             f.Show()
-            C(Of Control)(f, "TextEdit1").Text = "W1 office"
+            C(Of Control)(f, "TextEdit1").Text = "Branch office"
             C(Of Control)(f, "txtExchange").Text = "127.0.0.1"
             C(Of Control)(f, "txtPortNumber").Text = port.ToString()
             C(Of Control)(f, "txtFrom").Text = "from@example.test"
@@ -80,7 +80,7 @@ Public Class DialogTests
         End Using
         Dim all As New MailServices
         all.Load()
-        Dim svc As MailService = all.Single(Function(s) s.ServiceName = "W1 office")
+        Dim svc As MailService = all.Single(Function(s) s.ServiceName = "Branch office")
         Assert.Equal({"127.0.0.1", port.ToString(), "True"}, {svc.ServerName, svc.PortNumber.ToString(), svc.UseNetworkCredential.ToString()})
 
         Dim start As New ProcessStartInfo("/usr/bin/aiosmtpd", "-n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True}
@@ -96,7 +96,7 @@ Public Class DialogTests
             Next
             t.InitializeForm(svc)
             t.Show()
-            C(Of Control)(t, "txtSubject").Text = "W1 test mail"
+            C(Of Control)(t, "txtSubject").Text = "Service test mail"
             C(Of Control)(t, "txtMessage").Text = "Hello"
             Dim texts As List(Of String)
             Try
@@ -106,7 +106,7 @@ Public Class DialogTests
             End Try
             Assert.StartsWith("Message successfully created", texts.Single())
             Dim received As String = sink.StandardOutput.ReadToEnd()
-            Assert.Contains("Subject: W1 test mail", received)
+            Assert.Contains("Subject: Service test mail", received)
             Assert.Contains("To: to@example.test", received)
         End Using
     End Sub
@@ -114,7 +114,7 @@ Public Class DialogTests
     ' Field labels of the table picked are edited in the grid and saved row by row; the programs list shows its nine columns.
     <Fact>
     Public Sub FieldSettingsPerTableAndProgramsList()
-        For Each fs As String() In {({"W2Customer", "Name"}), ({"W2Customer", "Town"}), ({"W2Supplier", "Code"})}
+        For Each fs As String() In {({"Customer", "Name"}), ({"Customer", "Town"}), ({"Supplier", "Code"})}
             ' The insert sends the key its caller gives (none is a missing parameter); the table numbers its rows.
             Dim s As FieldSetting = New FieldSettings().AddNew()
             s.SysFieldSettingID = 0 : s.TableName = fs(0) : s.FieldName = fs(1) : s.UserLabel = fs(1) : s.PreferredWidth = 80
@@ -124,7 +124,7 @@ Public Class DialogTests
             f.InitializeForm()
             f.Show()
             Dim cbo As ComboBox = C(Of ComboBox)(f, "cboCatalogs")
-            cbo.SelectedIndex = cbo.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = "W2Customer")
+            cbo.SelectedIndex = cbo.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = "Customer")
             Dim grid As XGridControl = C(Of XGridControl)(f, "xgrid")
             Assert.Equal({"Name", "Town"}, grid.DataRows.Cast(Of Xceed.Grid.DataRow).Select(Function(r) CStr(r.Cells("FieldName").Value)))
             Dim row As Xceed.Grid.DataRow = grid.DataRows(1)
@@ -135,17 +135,17 @@ Public Class DialogTests
             Raise(editor, "OnKeyDown", New KeyEventArgs(Keys.Enter)) : Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         End Using
         Dim saved As New FieldSettings
-        saved.Load("W2Customer")
+        saved.Load("Customer")
         Assert.Equal({"Name", "City"}, saved.Select(Function(s) s.UserLabel))
 
         Dim p As SysProgram = New SysPrograms().AddNew()
-        p.SysProgramName = "W2 import" : p.ProgramDescription = "d" : p.ExecutablePath = "/bin/true" : p.LogDir = "/tmp"
+        p.SysProgramName = "Nightly import" : p.ProgramDescription = "d" : p.ExecutablePath = "/bin/true" : p.LogDir = "/tmp"
         p.ScheduleInfo = "daily" : p.LastRunStatus = "ok" : p.Creator = "admin" : p.LastRunTime = Now : p.NextRunTime = Now.AddDays(1)
         p.Update()
         Using f As New ManageSysProgramForm
             f.Show()
             Dim grid As XGridControl = C(Of XGridControl)(f, "xgrid")
-            Assert.Equal("W2 import", grid.DataRows.Cast(Of Xceed.Grid.DataRow).Single(Function(r) CInt(r.Cells("SysProgramID").Value) = p.SysProgramID).Cells("SysProgramName").Value)
+            Assert.Equal("Nightly import", grid.DataRows.Cast(Of Xceed.Grid.DataRow).Single(Function(r) CInt(r.Cells("SysProgramID").Value) = p.SysProgramID).Cells("SysProgramName").Value)
             Assert.Equal(9, grid.Columns.Cast(Of Xceed.Grid.Column).Count(Function(c) c.Visible))
         End Using
     End Sub
@@ -342,7 +342,7 @@ Public Class DialogTests
         Dim t As New DataTable
         t.Columns.Add("Name") : t.Columns.Add("Town") : t.Columns.Add("Amount", GetType(Decimal))
         t.Rows.Add("Ann", "Leeds", 10.5D) : t.Rows.Add("Bob", "York", 2D) : t.Rows.Add("Cy", "Hull", 7.25D)
-        Using f As New Form With {.Text = "W6"}, grid As New XGridControl With {.Dock = DockStyle.Fill}
+        Using f As New Form With {.Text = "Grid"}, grid As New XGridControl With {.Dock = DockStyle.Fill}
             f.Controls.Add(grid)
             grid.DataSource = t
             f.Show()

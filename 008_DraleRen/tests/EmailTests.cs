@@ -34,11 +34,11 @@ namespace DraleRen.Tests
                     try { new TcpClient("127.0.0.1", port).Close(); break; } catch (SocketException) { Thread.Sleep(100); }
                 }
                 EmailProcessor processor = new EmailProcessor();
-                Email good = new Email("sender@example.test", new List<string> { "good@example.test" }, "E1 good mail", "Body", "Signature");
-                Email bad = new Email("sender@example.test", new List<string> { "not an address" }, "E1 bad mail", "Body");
-                Email unticked = new Email("sender@example.test", new List<string> { "other@example.test" }, "E1 unticked", "Body");
+                Email good = new Email("sender@example.test", new List<string> { "good@example.test" }, "Good mail", "Body", "Signature");
+                Email bad = new Email("sender@example.test", new List<string> { "not an address" }, "Bad mail", "Body");
+                Email unticked = new Email("sender@example.test", new List<string> { "other@example.test" }, "Unticked mail", "Body");
                 unticked.SendEmail = false;
-                Email copyOnly = new Email("sender@example.test", new List<string>(), new List<string> { "copy@example.test" }, "E1 copy only", "Body");
+                Email copyOnly = new Email("sender@example.test", new List<string>(), new List<string> { "copy@example.test" }, "Copy only", "Body");
                 processor.Emails.Add(good);
                 processor.Emails.Add(bad);
                 processor.Emails.Add(unticked);
@@ -63,12 +63,12 @@ namespace DraleRen.Tests
                 Assert.Equal(new[] { EmailResponce.SENT, EmailResponce.FAILED, EmailResponce.SKIPPED }, new[] { good.Response, bad.Response, unticked.Response });
                 Assert.True(processor.ErrorsEncountered);
                 Assert.False(string.IsNullOrEmpty(bad.ErrorMesage));
-                Assert.Contains("Subject: E1 good mail", received);
+                Assert.Contains("Subject: Good mail", received);
                 Assert.Contains("Body\nSignature", received.Replace("\r", ""));
-                Assert.DoesNotContain("E1 bad mail", received);
-                Assert.DoesNotContain("E1 unticked", received);
-                Assert.Contains("Subject: E1 copy only", received);
-                Assert.Contains("E1 bad mail", File.ReadAllText(string.Format("{0}\\{1:yyyy.MM.dd}.log", Component.ApplicationFolderLogPath, DateTime.Now)));
+                Assert.DoesNotContain("Bad mail", received);
+                Assert.DoesNotContain("Unticked mail", received);
+                Assert.Contains("Subject: Copy only", received);
+                Assert.Contains("Bad mail", File.ReadAllText(string.Format("{0}\\{1:yyyy.MM.dd}.log", Component.ApplicationFolderLogPath, DateTime.Now)));
             }
         }
 
