@@ -131,18 +131,10 @@ Public MustInherit Class BaseDataObjectCollection(Of T)
     End Function
 
     Public Overridable Function Search(ByVal oQuery As Query) As Boolean
-        Dim oQueryFilters As ArrayList = oQuery.Filters()
         Dim sql As String = String.Format("SELECT * FROM {0} WHERE ", GetBaseTableName())
-        Dim searchCondition As String = String.Empty
-        Dim clauses As New ArrayList
-
-        Dim i As Integer
-        For i = 0 To oQueryFilters.Count - 1
-            Dim flts As Filters = CType(oQueryFilters(i), Filters)
-            searchCondition = ProcessFilters(flts)
-            clauses.Add(String.Format("({0})", searchCondition))
-        Next
-        searchCondition = String.Join(String.Format(" {0} ", [Enum].GetName(GetType(LogicalOperator), oQuery.Filters.LogicalOperator)), CType(clauses.ToArray(GetType(String)), String()))
+        ' The query's filter groups are joined by its own operator, as ProcessFilters joins any
+        ' nested group.
+        Dim searchCondition As String = ProcessFilters(oQuery.Filters)
 
         sql = String.Format("{0} {1}", sql, searchCondition)
         Dim cmd As SqlCommand = PrepareTextCommand(sql)

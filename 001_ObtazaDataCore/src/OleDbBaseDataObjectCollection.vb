@@ -189,7 +189,6 @@ Public MustInherit Class OleDbBaseDataObjectCollection(Of T)
 
     End Function
     Public Overridable Function Search(ByVal oQuery As Query) As Boolean
-        Dim aryFilters As ArrayList = oQuery.Filters
         Dim aryParameters As ArrayList
         Dim Cmd As OleDbCommand
 
@@ -197,11 +196,8 @@ Public MustInherit Class OleDbBaseDataObjectCollection(Of T)
         Dim strSearch As String = String.Empty
         aryParameters = New ArrayList
 
-        For i As Integer = 0 To aryFilters.Count - 1
-            Dim oFilters As Filters = CType(aryFilters(i), Filters)
-            If strSearch <> String.Empty Then strSearch = String.Format("{0} {1} ", strSearch, [Enum].GetName(GetType(LogicalOperator), oQuery.Filters.LogicalOperator))
-            strSearch = String.Format("{0}({1})", strSearch, Me.ProcessFilters(oFilters))
-        Next
+        ' The query's filter groups are joined by its own operator, as any nested group is.
+        strSearch = Me.ProcessFilters(oQuery.Filters)
 
         strSQL = String.Format("{0} {1}", strSQL, strSearch)
         Cmd = PrepareTextCommand(strSQL)

@@ -207,29 +207,19 @@ Public MustInherit Class SQLCeBaseDataObjectCollection(Of T)
 
         'for the purposes of search pass individual filter objects into the search
         'collection; each filter object is tied together in the where clause combined. 
-        Dim filtersColl As ArrayList = oQuery.Filters
-        Dim sql As String = String.Format("SELECT * FROM {0}", GetBaseTableName())
+        Dim sql As String = String.Format("SELECT * FROM {0} WHERE ", GetBaseTableName())
         Dim filterString As String = String.Empty
         Dim parameterValues As ArrayList = New ArrayList
 
         ' there should only be a single filter object added to the collection, when search function is called
 
-        For i As Integer = 0 To filtersColl.Count - 1
-            Dim f As Filters = filtersColl(i)
-            Dim groupString As String = ProcessFilters(f)
-            ' The group is wrapped in its own parentheses before being appended after WHERE.
-            If groupString <> String.Empty Then
-                If filterString <> String.Empty Then
-                    filterString = String.Format("{0} {1} ", filterString, [Enum].GetName(GetType(LogicalOperator), oQuery.Filters.LogicalOperator))
-                End If
-                filterString = String.Format("{0}({1})", filterString, groupString)
-            End If
-        Next
+        ' The query's filter groups are joined by its own operator, as any nested group is.
+        filterString = ProcessFilters(oQuery.Filters)
 
         'rebuild the sql
         ' A query without filters loads nothing, as a blank FilterClause does.
         If filterString = String.Empty Then filterString = "1=2"
-        sql = String.Format("{0} WHERE {1}", sql, filterString)
+        sql = String.Format("{0} {1}", sql, filterString)
 
         Dim cmd As SQLCeCommand = PrepareTextCommand(sql)
 

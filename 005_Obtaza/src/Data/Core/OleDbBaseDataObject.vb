@@ -498,17 +498,10 @@ Namespace Data.Core
 
         Public Overridable Function Search(ByVal oQuery As Query) As Boolean
 
-            Dim oFilterColl As ArrayList = oQuery.Filters
             Dim strSql As String = String.Format("SELECT * FROM {0} WHERE ", Me.GetBaseTableName)
             Dim strWhere As String = String.Empty
-            Dim colFilterString As New ArrayList
-            Dim i As Integer
-            For i = 0 To oFilterColl.Count - 1
-                Dim oFilters As Filters = CType(oFilterColl(i), Filters)
-                strWhere = Me.ProcessFilters(oFilters)
-                colFilterString.Add(String.Format("({0})", strWhere))
-            Next
-            strWhere = String.Join(String.Format(" {0} ", [Enum].GetName(GetType(LogicalOperator), oQuery.Filters.LogicalOperator)), CType(colFilterString.ToArray(GetType(String)), String()))
+            ' The query's filter groups are joined by its own operator, as any nested group is.
+            strWhere = Me.ProcessFilters(oQuery.Filters)
             strSql = String.Format("{0} {1}", strSql, strWhere)
 
             '********************************************************************
