@@ -224,7 +224,7 @@
             oDataField._fieldIsIdentity = Me._fieldIsIdentity
             oDataField._fieldIsDirty = Me._fieldIsDirty
             oDataField._fieldIsInPrimaryKey = Me._fieldIsInPrimaryKey
-            oDataField.BrokenRules = Me._brokenRules
+            oDataField._brokenRules.AddRange(Me._brokenRules)
             Return oDataField
         End Function
 

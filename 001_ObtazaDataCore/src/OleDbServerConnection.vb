@@ -149,7 +149,7 @@ Public Class OleDbServerConnection
         Dim ds As New DataSet
         Dim da As New OleDbDataAdapter
         Dim cmd As New OleDbCommand(sqlString, _
-                                   CType(ActiveConnection, OleDb.OleDbConnection))
+                                   CType(ActiveConnection, OleDb.OleDbConnection), CType(_activeTransaction, OleDb.OleDbTransaction))
         cmd.CommandType = System.Data.CommandType.Text
         da.SelectCommand = cmd
         da.Fill(ds, "Table1")
@@ -167,7 +167,7 @@ Public Class OleDbServerConnection
         Dim dt As New DataTable
         Dim da As New OleDbDataAdapter
         Dim cmd As New OleDbCommand(sqlString, _
-                                    CType(ActiveConnection, OleDb.OleDbConnection))
+                                    CType(ActiveConnection, OleDb.OleDbConnection), CType(_activeTransaction, OleDb.OleDbTransaction))
         cmd.CommandType = CommandType.Text
         da.SelectCommand = cmd
         da.Fill(dt)
@@ -183,7 +183,7 @@ Public Class OleDbServerConnection
     Public Function ExecuteAndReturnReader(ByVal sqlString As String) As OleDbDataReader
         Open()
         Dim cmd As New OleDbCommand(sqlString, _
-            CType(ActiveConnection, OleDb.OleDbConnection))
+            CType(ActiveConnection, OleDb.OleDbConnection), CType(_activeTransaction, OleDb.OleDbTransaction))
         Return cmd.ExecuteReader()
     End Function
 
@@ -240,7 +240,7 @@ Public Class OleDbServerConnection
     Public Function ExecuteNonQuery(ByVal sqlString As String) As Integer
         Open()
         Dim cmd As New OleDbCommand(sqlString, _
-            CType(ActiveConnection, OleDb.OleDbConnection))
+            CType(ActiveConnection, OleDb.OleDbConnection), CType(_activeTransaction, OleDb.OleDbTransaction))
         cmd.CommandType = CommandType.Text
         Return cmd.ExecuteNonQuery()
     End Function
@@ -252,7 +252,7 @@ Public Class OleDbServerConnection
     ''' <remarks></remarks>
     Public Function ExecuteScalar(ByVal sqlString As Object) As Object
         Open()
-        Dim cmd As OleDbCommand = New OleDbCommand(CStr(sqlString), CType(ActiveConnection, OleDb.OleDbConnection))
+        Dim cmd As OleDbCommand = New OleDbCommand(CStr(sqlString), CType(ActiveConnection, OleDb.OleDbConnection), CType(_activeTransaction, OleDb.OleDbTransaction))
         cmd.CommandType = System.Data.CommandType.Text
         Dim retVal As Object = cmd.ExecuteScalar()
         If retVal Is Nothing Then Return Nothing

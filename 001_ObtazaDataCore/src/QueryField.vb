@@ -145,12 +145,19 @@ Public Class QueryField
 
 
     ''' <summary>
-    ''' MemberwiseClone is shallow. The copy shares ValueItems, FirstValue and SecondValue with this
-    ''' field, so editing one of these through either field changes both. Booleans and strings are
-    ''' independent.
+    ''' The copy gets its own values, value items and broken rules, so editing them through either
+    ''' field leaves the other as it was.
     ''' </summary>
     Public Overrides Function Copy() As CollectionItemBase
         Dim newQueryField As QueryField = Me.MemberwiseClone
+        newQueryField._firstValue = New FieldValue With {.ValueRaw = _firstValue.ValueRaw, .FormattedValue = _firstValue.FormattedValue, .ValueAsText = _firstValue.ValueAsText}
+        newQueryField._secondValue = New FieldValue With {.ValueRaw = _secondValue.ValueRaw, .FormattedValue = _secondValue.FormattedValue, .ValueAsText = _secondValue.ValueAsText}
+        newQueryField._valueItems = New DataValueItemsCollection
+        For Each item As DataValueItem In _valueItems
+            newQueryField._valueItems.Add(New DataValueItem(item.ItemText, item.ItemKey, item.IsSelected))
+        Next
+        newQueryField._brokenRules = New BrokenRuleCollection
+        newQueryField._brokenRules.AddRange(_brokenRules)
         Return newQueryField
     End Function
 

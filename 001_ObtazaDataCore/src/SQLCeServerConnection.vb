@@ -148,7 +148,7 @@ Public Class SQLCeServerConnection
 
         Dim ds As DataSet = New DataSet
         Dim da As SqlCeDataAdapter = New SqlCeDataAdapter
-        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection)
+        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
 
         'Build sql Command
         cmd.CommandType = CommandType.Text
@@ -168,7 +168,7 @@ Public Class SQLCeServerConnection
         Me.Open()
         Dim table As DataTable = New DataTable
         Dim da As SqlCeDataAdapter = New SqlCeDataAdapter
-        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection)
+        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
 
         'Build sql Command
         cmd.CommandType = CommandType.Text
@@ -183,7 +183,7 @@ Public Class SQLCeServerConnection
     ''' </summary>
     Public Function ExecuteAndReturnReader(ByVal sqlString As String) As SqlCeDataReader
         Me.Open()
-        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection)
+        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
 
         Return cmd.ExecuteReader
     End Function
@@ -266,7 +266,7 @@ Public Class SQLCeServerConnection
     Public Function ExecuteNonQuery(ByVal sqlString As String) As Integer
         Me.Open()
 
-        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection)
+        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
 
         'Build sql Command
         cmd.CommandType = CommandType.Text
@@ -280,7 +280,7 @@ Public Class SQLCeServerConnection
         Me.Open()
 
         ' sqlString is an Object here and is converted to text when it is passed to the command.
-        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection)
+        Dim cmd As SqlCeCommand = New SqlCeCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
 
         'Build sql Command
         cmd.CommandType = CommandType.Text

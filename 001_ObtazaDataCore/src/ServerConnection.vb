@@ -139,7 +139,7 @@ Public Class ServerConnection
         Open()
         Dim oDataSet As New DataSet
         Dim oAdapter As New SqlDataAdapter
-        Dim oComm As New SqlCommand(sqlString, Me.ActiveConnection)
+        Dim oComm As New SqlCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
         oComm.CommandType = CommandType.Text
         oAdapter.SelectCommand = oComm
         ' The rows land in a table named "Table1" inside the new DataSet.
@@ -153,7 +153,7 @@ Public Class ServerConnection
         Open()
         Dim dataTableResult As New DataTable
         Dim oAdapter As New SqlDataAdapter
-        Dim comm As New SqlCommand(sqlString, Me.ActiveConnection)
+        Dim comm As New SqlCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
         comm.CommandType = CommandType.Text
         oAdapter.SelectCommand = comm
         oAdapter.Fill(dataTableResult)
@@ -163,7 +163,7 @@ Public Class ServerConnection
 
     Public Function ExecuteAndReturnReader(ByVal sqlString As String) As SqlDataReader
         Open()
-        Dim oComm As New SqlCommand(sqlString, Me.ActiveConnection)
+        Dim oComm As New SqlCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
         ' The reader stays open on the shared connection. The caller must close it before another
         ' command uses the connection, unless the connection string enables multiple active result
         ' sets.
@@ -224,7 +224,7 @@ Public Class ServerConnection
 
     Public Function ExecuteNonQuery(ByVal sqlString As String) As Integer
         Open()
-        Dim comm As New SqlCommand(sqlString, Me.ActiveConnection)
+        Dim comm As New SqlCommand(sqlString, Me.ActiveConnection, Me.ActiveTransaction)
         comm.CommandType = CommandType.Text
         Return comm.ExecuteNonQuery
     End Function

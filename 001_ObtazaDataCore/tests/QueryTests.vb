@@ -45,6 +45,23 @@ Public Class QueryTests
         Assert.Equal("CONVERT(VARCHAR(10),CAST('20260105' AS DATETIME),120)", SqlStringBuilder.FormatDate(#1/5/2026#))
     End Sub
 
+    ' A copied field keeps its own values, value items and broken rules.
+    <Fact>
+    Public Sub ACopiedFieldChangesWithoutTheOriginal()
+        Dim qf As New QueryField("Name", "Name", GetType(String))
+        qf.ValueItems.Add(New DataValueItem("A", "a"))
+        Dim c As QueryField = CType(qf.Copy(), QueryField)
+        c.FirstValue.ValueAsText = "x" : c.SecondValue.ValueAsText = "y" : c.ValueItems(0).IsSelected = True
+        c.BrokenRules.Add(New BrokenRule(1, New Exception("Too long"), c))
+        Assert.Equal({Nothing, Nothing}, {qf.FirstValue.ValueAsText, qf.SecondValue.ValueAsText})
+        Assert.Equal({False, True}, {qf.ValueItems(0).IsSelected, c.ValueItems(0).IsSelected})
+        Assert.Empty(qf.BrokenRules)
+        Dim f As New DataField("Code", GetType(String))
+        Dim fc As DataField = CType(f.Copy(), DataField)
+        fc.BrokenRules.Add(New BrokenRule(1, New Exception("Too long"), fc))
+        Assert.Empty(f.BrokenRules)
+    End Sub
+
     <Fact>
     Public Sub TableExportsEveryColumnFixedWidth()
         Dim t As New DataTableX()

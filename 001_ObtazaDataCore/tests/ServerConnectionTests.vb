@@ -38,6 +38,9 @@ Public Class ServerConnectionTests
         _server.BeginTransaction() ' joins the open one
         Proc("sysrole_DeleteByDbKey", "SysRoleID", 1)
         Assert.Equal(0, Proc("sysrole_SelectByDbKey", "SysRoleID", 1).Rows.Count)
+        ' The text helpers run inside the transaction too
+        Assert.Equal(0, _server.ExecuteAndReturnTable("Select * From [SysRole] Where SysRoleID = 1").Rows.Count)
+        Assert.Equal(0, _server.ExecuteAndReturnDataSet("Select * From [SysRole] Where SysRoleID = 1").Tables(0).Rows.Count)
         _server.Rollback()
         Assert.False(_server.IsTransactionActive)
         Assert.Equal("Administrators", Proc("sysrole_SelectByDbKey", "SysRoleID", 1).Rows(0)("RoleName"))

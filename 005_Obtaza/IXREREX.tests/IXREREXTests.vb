@@ -165,6 +165,14 @@ Public Class IXREREXTests
         Assert.Equal("update" & vbTab & "Customers" & nl & "set" & vbTab & "CustomerID = , Name = " & nl, t.ScriptUpdate())
         Assert.Equal(t.ScriptUpdate() & "where" & vbTab & "ID = " & nl, t.Fields(0).ScriptUpdate())
         Assert.Equal(t.SelectTop1000(), New DBObjectTreeNode(t.Fields(1)).SelectTop1000())
+        Using f As New MainForm ' Show all Records on a field node opens its table's select, without a top
+            f.InitializeForm() : f.Show()
+            Dim tree = CType(PrivateField(f, "dbObjectTreeView1"), TreeView)
+            tree.Nodes.Add(New DBObjectTreeNode(t))
+            tree.SelectedNode = tree.Nodes(0).Nodes(1)
+            CType(PrivateField(f, "mnuShowAllRecords"), ToolStripMenuItem).PerformClick()
+            Assert.Equal(t.ScriptSelect(), Memo(CType(PrivateField(f, "queryTabControl1"), QueryTabControl).SelectedTabPage))
+        End Using
     End Sub
 
     ' Only rows of TABLE_TYPE "table" make a Table.

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports Obtaza.Data.Core
 Imports Obtaza.Diagnostics
 Imports Xunit
@@ -82,6 +83,42 @@ Public Class DiagnosticsTests
             DirectCast(d.Controls.Find("btnPrevious", True)(0), IButtonControl).PerformClick()
             Assert.Equal(events(0).Description, text.Text)
         End Using
+    End Sub
+
+    ' "Report this event" mails an event reported before once more, and a search result with its screen attached.
+    <Fact>
+    Public Sub ReportsAreMailedAgainAndFromASearch()
+        EventManager.CreateErrorEvent("Till", "p", "sue", "No screen")
+        Dim shot As SysEventEntry = EventManager.NewEvent
+        With shot
+            .EventType = EventEntryType.Error : .Source = "Till screen" : .UserName = "sue" : .Description = "Shot"
+            .EventDate = Date.Now : .ScreenState = New Byte() {255, 216, 1}
+        End With
+        EventManager.CreateEvent(shot)
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim texts As New List(Of String), received As String
+        Using sink As Process = DialogTests.StartSink(2526), f As New EventViewerForm ' the port of the tests' App.config
+            Try
+                f.Show()
+                Dim report As Action = Sub() texts.AddRange(DialogTests.Driving(Sub() f.GetType().GetMethod("lnkEmail_LinkClicked", flags).Invoke(f, {Nothing, Nothing})))
+                Dim rows As BindingSource = CType(f.GetType().GetProperty("BindingSource1", flags).GetValue(f), BindingSource)
+                rows.Position = rows.List.Cast(Of SysEventEntry).ToList().FindIndex(Function(x) x.Description = "No screen")
+                report() : report()
+                DialogTests.Driving(Sub() CType(f.GetType().GetProperty("toolSearch", flags).GetValue(f), ToolStripItem).PerformClick(),
+                                    ("EventViewerSearchForm", Sub(s)
+                                                                  CType(s.Controls.Find("chkSource", True)(0), CheckBox).Checked = True
+                                                                  s.Controls.Find("txtSourceValue", True)(0).Text = "Till screen"
+                                                                  CType(s.Controls.Find("btnOk", True)(0), Button).PerformClick()
+                                                              End Sub))
+                report()
+            Finally
+                sink.Kill()
+            End Try
+            received = sink.StandardOutput.ReadToEnd()
+        End Using
+        Assert.Equal(Enumerable.Repeat("Event was reported to support", 3), texts)
+        Assert.Equal(4, received.Split({"Subject: Obtaza event report"}, StringSplitOptions.None).Length)
+        Assert.Equal(2, received.Split({"Content-Type: multipart/mixed"}, StringSplitOptions.None).Length) ' only the screen is attached
     End Sub
 
     ' A log written as XML, as text and as CSV, read back.

@@ -23,7 +23,7 @@ Public Class DialogTests
 
     ' Runs body while a timer acts on the windows it opens: a window whose type is the next step's gets that step,
     ' posted, so that a window it opens is the next step's; message boxes (forms under Mono) are answered Yes and their texts kept.
-    Private Shared Function Driving(ByVal body As Action, ByVal ParamArray steps() As (Name As String, Act As Action(Of Form))) As List(Of String)
+    Friend Shared Function Driving(ByVal body As Action, ByVal ParamArray steps() As (Name As String, Act As Action(Of Form))) As List(Of String)
         Dim texts As New List(Of String), n As Integer = 0, failure As Exception = Nothing
         Using t As New Timer With {.Interval = 100}
             AddHandler t.Tick, Sub()
@@ -62,6 +62,21 @@ Public Class DialogTests
         l.Stop()
     End Function
 
+    ' An aiosmtpd sink on 127.0.0.1:port, once it takes connections; its output is the mail it got.
+    Friend Shared Function StartSink(ByVal port As Integer) As Process
+        Dim start As New ProcessStartInfo("/usr/bin/aiosmtpd", "-n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        start.EnvironmentVariables("PYTHONUNBUFFERED") = "1"
+        StartSink = Process.Start(start)
+        For i As Integer = 1 To 100
+            Try
+                Call New TcpClient("127.0.0.1", port).Close()
+                Exit For
+            Catch ex As SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+    End Function
+
     ' A mail service entered in the setup form is saved; its test dialog sends a mail to an SMTP sink.
     <Fact>
     Public Sub MailServiceIsSavedAndSendsATestMail()
@@ -83,17 +98,7 @@ Public Class DialogTests
         Dim svc As MailService = all.Single(Function(s) s.ServiceName = "Branch office")
         Assert.Equal({"127.0.0.1", port.ToString(), "True"}, {svc.ServerName, svc.PortNumber.ToString(), svc.UseNetworkCredential.ToString()})
 
-        Dim start As New ProcessStartInfo("/usr/bin/aiosmtpd", "-n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        start.EnvironmentVariables("PYTHONUNBUFFERED") = "1"
-        Using sink As Process = Process.Start(start), t As New MailServerTestForm
-            For i As Integer = 1 To 100
-                Try
-                    Call New TcpClient("127.0.0.1", port).Close()
-                    Exit For
-                Catch ex As SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
-            Next
+        Using sink As Process = StartSink(port), t As New MailServerTestForm
             t.InitializeForm(svc)
             t.Show()
             C(Of Control)(t, "txtSubject").Text = "Service test mail"
@@ -387,6 +392,18 @@ Public Class DialogTests
             f.Show()
             Assert.Equal({String.Format("Folder {0} does not exist.", f.ImportPath)}, Driving(Sub() C(Of IButtonControl)(f, "btnOK").PerformClick()))
             Assert.True(f.Visible)
+        End Using
+    End Sub
+
+    ' In the OK/Cancel layout OK stays 5 px left of Cancel when the panel is resized.
+    <Fact>
+    Public Sub OkStaysBesideCancelWhenThePanelIsResized()
+        Using f As New Form, p As New ButtonPanel With {.LayoutType = ButtonPanelLayoutType.OkCancel}
+            f.Controls.Add(p)
+            f.Show()
+            f.Width = 500
+            f.Width = 700
+            Assert.Equal(C(Of Control)(p, "btnCancel").Left - 5, C(Of Control)(p, "btnOk").Right)
         End Using
     End Sub
 

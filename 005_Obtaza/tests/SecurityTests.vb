@@ -406,6 +406,7 @@ Public Class SecurityTests
         Dim l As SysLogin = NewUser()
         Assert.Throws(Of AvInvalidLoginNameException)(Function() _sm.LoginUser("nobody", "x"))
         Assert.Throws(Of AvInvalidPasswordException)(Function() _sm.LoginUser(l.LoginName, "wrong"))
+        Assert.Throws(Of AvInvalidPasswordException)(Function() _sm.LoginUser(l.LoginName, LoginOf(l.SysUserID).Password))
         l.Notes = "Left the company"
         l.DisableAccount()
         Dim ex As AvLoginDisabledException = Assert.Throws(Of AvLoginDisabledException)(Function() _sm.LoginUser(l.LoginName, "pw1"))

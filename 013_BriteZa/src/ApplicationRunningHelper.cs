@@ -23,8 +23,9 @@ namespace BriteZa
             {
                 for (int i = 0; i < processes.Length; i++)
                 {
+                    // Each logged-on user has a session of their own, so only this user's copy counts.
                     if (processes[i].Id != currentProcess.Id &&
-                        processes[i].StartInfo.UserName == currentProcess.StartInfo.UserName)
+                        processes[i].SessionId == currentProcess.SessionId)
                     {
                         IntPtr handle = processes[i].MainWindowHandle;
                         if (IsIconic(handle))
@@ -32,10 +33,9 @@ namespace BriteZa
                             ShowWindowAsync(handle, SW_RESTORE);
                         }
                         SetForegroundWindow(handle);
-                        break;
+                        return true;
                     }
                 }
-                return true;
             }
             return false;
         }

@@ -52,6 +52,7 @@ namespace System.Data.SqlServerCe
         SqlCeTransaction _transaction;
         public SqlCeCommand() { }
         public SqlCeCommand(string commandText, SqlCeConnection connection) { CommandText = commandText; Connection = connection; }
+        public SqlCeCommand(string commandText, SqlCeConnection connection, SqlCeTransaction transaction) : this(commandText, connection) { Transaction = transaction; }
         public new SqlCeConnection Connection { get => _connection; set { _connection = value; _cmd.Connection = value?.Inner; } }
         public new SqlCeTransaction Transaction { get => _transaction; set { _transaction = value; _cmd.Transaction = value?.Inner; } }
         protected override DbConnection DbConnection { get => Connection; set => Connection = (SqlCeConnection)value; }

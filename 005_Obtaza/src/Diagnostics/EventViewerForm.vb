@@ -257,7 +257,7 @@ Public Class EventViewerForm
                 Dim bytes As Byte() = log.ScreenState
                 Dim viewer As New Process()
                 viewer.StartInfo.FileName = "iexplore.exe"
-                viewer.StartInfo.Arguments = ConvertImageToFile()
+                viewer.StartInfo.Arguments = ConvertImageToFile(log)
                 viewer.Start()
             End If
         Catch ex As Exception
@@ -270,13 +270,12 @@ Public Class EventViewerForm
     End Sub
 
     ''' <summary>
-    ''' Writes the current entry's ScreenState bytes to a file named from the clock, in the current
+    ''' Writes the entry's ScreenState bytes to a file named from the clock, in the current
     ''' working directory, and returns the stream's name. For example, a file time of
     ''' 130000000000000000 gives 130000000000000000.jpeg.
     ''' </summary>
-    Private Function ConvertImageToFile() As String
+    Private Function ConvertImageToFile(ByVal log As SysEventEntry) As String
 
-        Dim log As SysEventEntry = CType(Me.BindingSource1.CurrencyManager.Current, SysEventEntry)
         Dim bytes As Byte() = log.ScreenState
         Dim dt As DateTime = DateTime.Now
         Dim path As String = Convert.ToString(dt.ToFileTime())
@@ -329,8 +328,8 @@ Public Class EventViewerForm
             End Try
 
             Dim mail As New Net.Mail.MailMessage(fromAddress, toAdress)
-            If log.ScreenState IsNot Nothing Then
-                Dim attachment As New Net.Mail.Attachment(ConvertImageToFile)
+            If log.ScreenState IsNot Nothing AndAlso Not IsDBNull(log.ScreenState) Then
+                Dim attachment As New Net.Mail.Attachment(ConvertImageToFile(log))
                 mail.Attachments.Add(attachment)
             End If
 

@@ -261,8 +261,10 @@ Public Class MainForm
 
     Private Sub mnuShowAllRecords_Click(sender As Object, e As EventArgs)
 
-
-        ScriptQuery(dbObjectTreeView1.SelectedNode.SelectTop1000, True, True)
+        ' Every record of the table; a field node shows those of its table.
+        Dim node As Global.IXREREX.Controls.DBObjectTreeNode = dbObjectTreeView1.SelectedNode
+        If node.Type = Global.IXREREX.Controls.DBOjectTreeNodeTypeEnum.Field Then node = CType(node.Parent, Global.IXREREX.Controls.DBObjectTreeNode)
+        ScriptQuery(node.ScriptSelect, True, True)
 
     End Sub
 

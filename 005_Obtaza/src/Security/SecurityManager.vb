@@ -142,8 +142,9 @@ Namespace Security
 
                         If login.Password = encryptedPwd Then
                             Return login.SysUserID
-                        ElseIf login.Password = password Then
-                            'a previously non secured password has been passed
+                        ElseIf login.Password = password AndAlso dps.Encrypt(dps.Decrypt(password)) <> password Then
+                            'a previously non secured password has been passed (not the stored
+                            'encoded form of another password)
                             'save the encrypted version to the database
                             login.Password = encryptedPwd
                             login.Update()

@@ -335,7 +335,6 @@ namespace BriteZa.Forms
                 history.TaxAmount = invoice.TotalTaxValue;
                 history.ReceiptAmount = 0;
                 history.Update();
-
                 //delte the actual invoice
                 FCSupplierInvoices invoices = new FCSupplierInvoices();
                 invoices.Purge(invoice.SupplierInvoiceID);
@@ -493,11 +492,14 @@ namespace BriteZa.Forms
                     history.TransactionReference = string.Format("[{0}] {1}", shop.ShopCode, shop.ShopName);
                 }
                 history.SecondReference = "None";
-                // The amounts logged come from the grid's current row, not from the shop and date
-                // passed in. During the old-data loop, that row is whatever the user has selected.
-                history.NetAmount = Convert.ToDouble(rcTransactionSummaryGrid1.CurrentDataRow.Cells["SalesNetValue"].Value);
-                history.TaxAmount = Convert.ToDouble(rcTransactionSummaryGrid1.CurrentDataRow.Cells["SalesTaxValue"].Value);
-                history.ReceiptAmount = Convert.ToDouble(rcTransactionSummaryGrid1.CurrentDataRow.Cells["ReceiptValue"].Value);
+                // The amounts logged are the posted sales of the shop (every shop when none) and
+                // date passed in, so the old-data loop logs each shop and day it purges.
+                foreach (System.Data.DataRow row in TransactionManager.GetPostedTransactionSummary(shop == null ? 0 : shop.ShopID, transactionDate, transactionDate).Rows)
+                {
+                    history.NetAmount += Convert.ToDouble(row["SalesNetValue"]);
+                    history.TaxAmount += Convert.ToDouble(row["SalesTaxValue"]);
+                    history.ReceiptAmount += Convert.ToDouble(row["ReceiptValue"]);
+                }
                 history.Update();
 
 

@@ -147,7 +147,7 @@ Namespace Data.Core
             '********************************************************************
             Dim objDataSet As New DataSet
             Dim objDataAdapter As New ADO.OleDbDataAdapter
-            Dim objCmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection))
+            Dim objCmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection), CType(Me._activeTransaction, ADO.OleDbTransaction))
             objCmd.CommandType = CommandType.Text
             objDataAdapter.SelectCommand = objCmd
 
@@ -171,7 +171,7 @@ Namespace Data.Core
             '********************************************************************
             Dim objDataTable As New DataTable
             Dim objDataAdapter As New ADO.OleDbDataAdapter
-            Dim objCmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection))
+            Dim objCmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection), CType(Me._activeTransaction, ADO.OleDbTransaction))
             objCmd.CommandType = CommandType.Text
             objDataAdapter.SelectCommand = objCmd
 
@@ -191,7 +191,7 @@ Namespace Data.Core
 
             Me.Open()
 
-            Dim cmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection))
+            Dim cmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection), CType(Me._activeTransaction, ADO.OleDbTransaction))
             Return cmd.ExecuteReader()
 
         End Function
@@ -290,7 +290,7 @@ Namespace Data.Core
 
             Me.Open()
 
-            Dim objCmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection))
+            Dim objCmd As New ADO.OleDbCommand(sqlString, CType(Me.ActiveConnection, ADO.OleDbConnection), CType(Me._activeTransaction, ADO.OleDbTransaction))
             objCmd.CommandType = CommandType.Text
             Return objCmd.ExecuteNonQuery
 
@@ -301,7 +301,7 @@ Namespace Data.Core
 
             Me.Open()
 
-            Dim objCmd As New ADO.OleDbCommand(CStr(sqlString), CType(Me.ActiveConnection, ADO.OleDbConnection))
+            Dim objCmd As New ADO.OleDbCommand(CStr(sqlString), CType(Me.ActiveConnection, ADO.OleDbConnection), CType(Me._activeTransaction, ADO.OleDbTransaction))
             objCmd.CommandType = CommandType.Text
             Dim result As Object = objCmd.ExecuteScalar
 

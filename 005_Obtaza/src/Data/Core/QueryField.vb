@@ -165,8 +165,21 @@ Namespace Data.Core
             End Set
         End Property
 
+        ''' <summary>
+        ''' The copy gets its own values, value items and broken rules, so editing them through
+        ''' either field leaves the other as it was.
+        ''' </summary>
         Public Overrides Function Copy() As CodeBase.CollectionItemBase
-            Return CType(Me.MemberwiseClone, QueryField)
+            Dim newQueryField As QueryField = CType(Me.MemberwiseClone, QueryField)
+            newQueryField._firstValue = New FieldValue With {.ValueRaw = Me._firstValue.ValueRaw, .FormattedValue = Me._firstValue.FormattedValue, .ValueAsText = Me._firstValue.ValueAsText}
+            newQueryField._secondValue = New FieldValue With {.ValueRaw = Me._secondValue.ValueRaw, .FormattedValue = Me._secondValue.FormattedValue, .ValueAsText = Me._secondValue.ValueAsText}
+            newQueryField._valueItems = New DataValueItemsCollection
+            For Each item As DataValueItem In Me._valueItems
+                newQueryField._valueItems.Add(New DataValueItem(item.ItemText, item.ItemKey, item.IsSelected))
+            Next
+            newQueryField._brokenRules = New BrokenRuleCollection
+            newQueryField._brokenRules.AddRange(Me._brokenRules)
+            Return newQueryField
         End Function
 
 

@@ -161,7 +161,7 @@ Namespace Data.Core
 
             Dim dataSet As New DataSet()
             Dim sqlDataAdapter As New SqlClient.SqlDataAdapter()
-            Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection)
+            Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection, ActiveTransaction)
 
             sqlCommand.CommandType = CommandType.Text
             sqlDataAdapter.SelectCommand = sqlCommand
@@ -178,7 +178,7 @@ Namespace Data.Core
             Dim dataTable As New DataTable()
 
             Dim sqlDataAdapter As New SqlClient.SqlDataAdapter()
-            Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection)
+            Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection, ActiveTransaction)
 
             sqlCommand.CommandType = CommandType.Text
             sqlDataAdapter.SelectCommand = sqlCommand
@@ -194,7 +194,7 @@ Namespace Data.Core
         ''' </summary>
         Public Function ExecuteAndReturnReader(ByVal sqlString As String) As SqlClient.SqlDataReader
             Open()
-            Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection)
+            Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection, ActiveTransaction)
             Return sqlCommand.ExecuteReader()
         End Function
 
@@ -242,7 +242,7 @@ Namespace Data.Core
 
         Public Function ExecuteNonQuery(ByVal sqlString As String) As Integer
             Open()
-            Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection)
+            Dim sqlCommand As New SqlClient.SqlCommand(sqlString, ActiveConnection, ActiveTransaction)
 
             sqlCommand.CommandType = CommandType.Text
             Return sqlCommand.ExecuteNonQuery()

@@ -81,10 +81,10 @@ Namespace Windows.Forms
         ' ** Event Handler to Arrange the Layout When the Size Changes
         Private Sub ButtonPanel_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
             If _layoutType = ButtonPanelLayoutType.OkCancel Then
-                ' OK is placed 5 px left of Close's slot using Close's position before it moves;
-                ' at width 608, Close sits at 608 - 75 - 5 = 528 and OK at 448.
-                OKButton.Location = New System.Drawing.Point(CloseButton.Location.X - OKButton.Width - 5, 6)
+                ' OK is placed 5 px left of Close's slot at the new width; at width 608, Close sits
+                ' at 608 - 75 - 5 = 528 and OK at 448.
                 CloseButton.Location = New System.Drawing.Point(Me.Width - CloseButton.Width - 5, 6)
+                OKButton.Location = New System.Drawing.Point(CloseButton.Location.X - OKButton.Width - 5, 6)
             ElseIf _layoutType = ButtonPanelLayoutType.CloseOnly Then
                 CloseButton.Location = New System.Drawing.Point(Me.Width - CloseButton.Width - 5, 6)
             ElseIf _layoutType = ButtonPanelLayoutType.SaveCancelClose Then

@@ -83,7 +83,7 @@ Public Class ProgressGrid
             btnViewData.Enabled = False
             btnSaveReport.Enabled = False
             _processStarted = True
-            _processStartTime = DateTime.Now.TimeOfDay
+            _processStartTime = DateTime.Now
             Me.Show()
             Me.BringToFront()
             Me.Activate()
@@ -101,9 +101,9 @@ Public Class ProgressGrid
 
     Private Sub UpdateElapsedTime()
         Dim currentTime As DateTime = DateTime.Now
-        ' The start time is a time of day, so the span is built from two TimeOfDay values. For
-        ' example, 10:00:00 to 11:02:05 gives 01:02:05.
-        Dim elapsed As TimeSpan = currentTime.TimeOfDay - _processStartTime
+        ' The span runs from the start's date and time, so a process that passes midnight keeps
+        ' counting. For example, 23:59:00 to 00:01:05 gives 00:02:05.
+        Dim elapsed As TimeSpan = currentTime - _processStartTime
         ' Wrapping the span in a DateTime lets the "HH:mm:ss" format apply.
         Dim elapsedAsTime As New DateTime(elapsed.Ticks)
         lblElapsedTime.Text = elapsedAsTime.ToString("HH:mm:ss")
@@ -327,7 +327,7 @@ Public Class ProgressGrid
     Private _confirmMessage As String = My.Resources.ProgressGridCancelMessage
     Private _processStarted As Boolean = False
     Private _allowCancel As Boolean
-    Private _processStartTime As TimeSpan = Nothing
+    Private _processStartTime As DateTime = Nothing
 
     Private Const STATUS_SUCCESS As String = "Success"
     Private Const STATUS_ERROR As String = "Error"

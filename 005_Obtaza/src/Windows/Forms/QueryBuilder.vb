@@ -381,8 +381,6 @@ Public Class QueryBuilder
             If selectedOperator.FieldName = "BETWEEN" Then Return
             If cboValue1.Text.Trim() = String.Empty Then Return
             Dim qfToAdd As QueryField = selectedQueryfield.Copy
-            ' Copy shares its values with the field offered in the combo: each criterion gets its own.
-            qfToAdd.FirstValue = New FieldValue : qfToAdd.SecondValue = New FieldValue
             qfToAdd.SelectedOperator = selectedOperator.FieldName
             qfToAdd.FirstValue.ValueAsText = cboValue1.Text
             qfToAdd.FirstValue.FormattedValue = TranslateFieldValue(selectedQueryfield, cboValue1)
@@ -403,8 +401,6 @@ Public Class QueryBuilder
             Dim selectedOperator As QueryField = CType(cboOperator.SelectedItem, QueryField)
             If cboValue2.Text.Trim() = String.Empty Then Return
             Dim qfToAdd As QueryField = selectedQueryfield.Copy
-            ' Copy shares its values with the field offered in the combo: each criterion gets its own.
-            qfToAdd.FirstValue = New FieldValue : qfToAdd.SecondValue = New FieldValue
             qfToAdd.SelectedOperator = selectedOperator.FieldName
             qfToAdd.FirstValue.ValueAsText = cboValue1.Text
             qfToAdd.FirstValue.FormattedValue = TranslateFieldValue(selectedQueryfield, cboValue1)
