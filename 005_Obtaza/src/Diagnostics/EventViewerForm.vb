@@ -249,7 +249,15 @@ Public Class EventViewerForm
     Private Sub lnkViewScreen_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkViewScreen.LinkClicked
         Dim proc As Process = Nothing
         Try
-            Dim log As SysEventEntry = CType(Me.BindingSource1.CurrencyManager.Current, SysEventEntry)
+            ' In search mode Current is a DataRowView: the entry is reloaded by SysEventID, as for a report.
+            Dim log As SysEventEntry
+            If Me._searchModeActive Then
+                Dim dal As New SysEventEntries
+                dal.Load(CType(BindingSource1.CurrencyManager.Current, DataRowView)("SysEventID"))
+                log = dal.Item(0)
+            Else
+                log = CType(Me.BindingSource1.CurrencyManager.Current, SysEventEntry)
+            End If
 
             If log.ScreenState Is Nothing Or IsDBNull(log.ScreenState) Then
                 MsgBox("Sorry, no screen was captured for this event", vbInformation, My.Application.Info.ProductName)
