@@ -46,29 +46,29 @@ Imports System.Data.OleDb
                 Dim counter As Integer = 0
                 If ExportSettings.WriteHeader Then
                     For Each myCol As DataColumn In tbl.Columns
-                        If counter + 1 = tbl.Columns.Count AndAlso ExportSettings.TerminateLineWithComma Then
+                        If counter + 1 = tbl.Columns.Count Then
                             myWriter.Write(myCol.ColumnName)
-                            myWriter.WriteLine(",")
+                            If ExportSettings.TerminateLineWithComma Then myWriter.Write(",")
                         Else
                             myWriter.Write(myCol.ColumnName)
                             myWriter.Write(",")
                             counter += 1
                         End If
                     Next
+                    myWriter.WriteLine()
                 End If
-                myWriter.WriteLine()
                 For Each myRow As DataRow In tbl.Rows
                     counter = 0
                     For Each myCol As DataColumn In tbl.Columns
                         If counter + 1 = tbl.Columns.Count Then
                             If ExportSettings.TerminateLineWithComma Then
-                                myWriter.Write(myRow(myCol.ColumnName))
+                                myWriter.Write(CsvField(myRow(myCol.ColumnName)))
                                 myWriter.WriteLine(",")
                             Else
-                                myWriter.WriteLine(myRow(myCol.ColumnName))
+                                myWriter.WriteLine(CsvField(myRow(myCol.ColumnName)))
                             End If
                         Else
-                            myWriter.Write(myRow(myCol.ColumnName))
+                            myWriter.Write(CsvField(myRow(myCol.ColumnName)))
                             myWriter.Write(",")
                             counter += 1
                         End If
@@ -81,6 +81,13 @@ Imports System.Data.OleDb
                 myWriter.Close()
             End Try
         End Sub
+
+        ' A value holding a comma, quote or line break is quoted, with its quotes doubled.
+        Private Shared Function CsvField(ByVal value As Object) As String
+            Dim text As String = Convert.ToString(value)
+            If text.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return text
+            Return """" & text.Replace("""", """""") & """"
+        End Function
 
         Public Sub ExportToFixedFormat(ByVal fileName As String)
             Dim tbl As DataTable = Me

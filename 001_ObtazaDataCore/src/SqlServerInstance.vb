@@ -160,15 +160,9 @@ Public Class SQLServerInstance
             _version = value
         End Set
     End Property
-    ''' <summary>
-    ''' Declared as a property, not an override. A call to ToString through an Object reference runs
-    ''' Object.ToString, not this.
-    ''' </summary>
-    Public ReadOnly Property ToString() As String
-        Get
-            Return Name
-        End Get
-    End Property
+    Public Overrides Function ToString() As String
+        Return Name
+    End Function
 
     ''' <summary>
     ''' Each read connects a new SMO Server by Name and enumerates every database. Results are not

@@ -74,4 +74,23 @@ Public Class QueryTests
         t.ExportToFixedFormat(fileName)
         Assert.Equal({"CDNAME", "01Ann ", "02Bob "}, File.ReadAllLines(fileName))
     End Sub
+
+    ' The header is one line with a name per column; a value holding a comma or quote is quoted.
+    <Fact>
+    Public Sub TableExportsCsvWithOneHeaderLineAndQuotedValues()
+        Dim t As New DataTableX()
+        t.Columns.Add("CD")
+        t.Columns.Add("NAME")
+        t.Rows.Add("01", "Smith, Ann")
+        t.Rows.Add("02", "5"" disk")
+        Dim fileName = Path.GetTempFileName()
+        t.ExportToCsv(fileName)
+        Assert.Equal({"01,""Smith, Ann""", "02,""5"""" disk"""}, File.ReadAllLines(fileName))
+        t.ExportSettings.WriteHeader = True
+        t.ExportToCsv(fileName)
+        Assert.Equal({"CD,NAME", "01,""Smith, Ann"""}, File.ReadAllLines(fileName).Take(2))
+        t.ExportSettings.TerminateLineWithComma = True
+        t.ExportToCsv(fileName)
+        Assert.Equal({"CD,NAME,", "01,""Smith, Ann"","}, File.ReadAllLines(fileName).Take(2))
+    End Sub
 End Class

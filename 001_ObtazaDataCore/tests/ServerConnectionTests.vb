@@ -69,4 +69,15 @@ Public Class ServerConnectionTests
         Dim e As ApplicationException = Assert.Throws(Of ApplicationException)(Sub() server.Open())
         Assert.StartsWith("Following error occured while opening connection to specified server, ", e.Message)
     End Sub
+
+    ' The servers' table as SMO lists it (name, server, instance, clustered, version, local) gives instances shown by name.
+    <Fact>
+    Public Sub ListedInstancesShowTheirName()
+        Dim t As New DataTable()
+        For Each c As String In {"Name", "Server", "Instance", "IsClustered", "Version", "IsLocal"}
+            t.Columns.Add(c)
+        Next
+        t.Rows.Add("HOST\SQL1", "HOST", "SQL1", "False", "15.0", "True")
+        Assert.Equal("HOST\SQL1", String.Join(",", New SQLServerInstances(Of SQLServerInstance)(t)))
+    End Sub
 End Class

@@ -116,7 +116,7 @@ Public Class DialogTests
         End Using
     End Sub
 
-    ' Field labels of the table picked are edited in the grid and saved row by row; the programs list shows its nine columns.
+    ' Field labels of the table picked are edited in the grid and saved row by row; a program saves without a message; the programs list shows its nine columns.
     <Fact>
     Public Sub FieldSettingsPerTableAndProgramsList()
         For Each fs As String() In {({"Customer", "Name"}), ({"Customer", "Town"}), ({"Supplier", "Code"})}
@@ -145,7 +145,7 @@ Public Class DialogTests
 
         Dim p As SysProgram = New SysPrograms().AddNew()
         p.SysProgramName = "Nightly import" : p.ProgramDescription = "d" : p.ExecutablePath = "/bin/true" : p.LogDir = "/tmp"
-        p.ScheduleInfo = "daily" : p.LastRunStatus = "ok" : p.Creator = "admin" : p.LastRunTime = Now : p.NextRunTime = Now.AddDays(1)
+        p.ScheduleInfo = "daily" : p.LastRunStatus = "ok" : p.Creator = "admin" : p.LastRunTime = Now : p.NextRunTime = Now.AddDays(1) : p.Message = Nothing
         p.Update()
         Using f As New ManageSysProgramForm
             f.Show()
@@ -276,7 +276,8 @@ Public Class DialogTests
     Private Shared Function NewQueryBuilder() As QueryBuilder
         Dim q As New QueryBuilder
         q.QueryFields = New QueryFieldsCollection From {New QueryField("Name", "Customer", GetType(String)), New QueryField("Amount", "Amount", GetType(Decimal)),
-                                                        New QueryField("Posted", "Posted", GetType(Date)), New QueryField("Paid", "Paid", GetType(Boolean))}
+                                                        New QueryField("Posted", "Posted", GetType(Date)), New QueryField("Paid", "Paid", GetType(Boolean)),
+                                                        New QueryField("LoginName", "Login", GetType(String), True, "SELECT LoginName AS ItemText, LoginName AS ItemKey FROM SysLogin")}
         q.InitializeForm()
         q.Show()
         Return q
@@ -311,7 +312,7 @@ Public Class DialogTests
         End Using
     End Sub
 
-    ' Values are written by type (text quoted with quotes doubled, dates as yyyy-MM-dd, booleans 1/0, numbers bare) and each criterion keeps its own.
+    ' Values are written by type (text and value-item keys quoted, quotes doubled, dates as yyyy-MM-dd, booleans 1/0, numbers bare), each criterion keeps its own, a bad date is told and left out.
     <Fact>
     Public Sub QueryValuesAreWrittenByTypeAndKeptPerCriterion()
         Using q As QueryBuilder = NewQueryBuilder()
@@ -326,7 +327,12 @@ Public Class DialogTests
             Criterion(q, 1, ">", "5")
             C(Of IButtonControl)(q, "btnAND").PerformClick()
             Criterion(q, 1, "<", "10")
-            Assert.Equal("WHERE (Name = 'O''Brien') OR (Posted > '2024-03-01') AND (Paid = 0) AND (Amount BETWEEN 1 AND 3) AND (Amount > 5) AND (Amount < 10)", q.WhereClause)
+            C(Of IButtonControl)(q, "btnAND").PerformClick()
+            Criterion(q, 4, "=", "admin")
+            Assert.Equal("WHERE (Name = 'O''Brien') OR (Posted > '2024-03-01') AND (Paid = 0) AND (Amount BETWEEN 1 AND 3) AND (Amount > 5) AND (Amount < 10) AND (LoginName = 'admin')", q.WhereClause)
+            C(Of IButtonControl)(q, "btnAND").PerformClick()
+            Assert.Equal({"String was not recognized as a valid DateTime."}, Driving(Sub() Criterion(q, 2, "BETWEEN", "2024-01-01", "2024-31-31")))
+            Assert.EndsWith("(LoginName = 'admin')", q.WhereClause)
         End Using
     End Sub
 

@@ -214,6 +214,9 @@ Public Class SecurityTests
             Assert.False(cannotChange.Checked)
             cannotChange.Checked = True
             Click(f, "btnSave")
+            Answer(Sub(n) Click(n, "ButtonCancel"), Ok)
+            Click(f, "btnEnableDisable")
+            Assert.False(LoginOf(l.SysUserID).Disabled)
             Answer(Sub(n)
                        C(Of TextBox)(n, "txtNotes").Text = "On leave"
                        Click(n, "ButtonOk")

@@ -27,8 +27,7 @@ Imports System.Drawing.Imaging
 
     End Function
     ''' <summary>
-    ''' Returns the bytes of a JPEG capture read back from a temporary file; those files stay in the
-    ''' temp folder.
+    ''' Returns the bytes of a JPEG capture read back from a temporary file, which is then deleted.
     ''' </summary>
     Public Shared Function GetCurrentScreenAsByte() As Byte()
         Dim byteFigure() As Byte
@@ -41,12 +40,13 @@ Imports System.Drawing.Imaging
             grap.CopyFromScreen(0, 0, 0, 0, bit.Size)
             Dim tempFile As String = Path.GetTempFileName
             bit.Save(tempFile, ImageFormat.Jpeg)
-            Dim fileLocation As New System.IO.FileInfo(GetCurrentScreenAsFile)
+            Dim fileLocation As New System.IO.FileInfo(tempFile)
             Dim stream As System.IO.FileStream = fileLocation.OpenRead()
             Dim length As Long = stream.Length
             byteFigure = New Byte(CInt(length) - 1) {}
             stream.Read(byteFigure, 0, CInt(length))
             stream.Close()
+            File.Delete(tempFile)
             Return byteFigure
         Finally
             grap.Dispose()

@@ -39,14 +39,13 @@ Public Class MyDrawing
             graphicObject.CopyFromScreen(0, 0, 0, 0, bitMapImage.Size)
             Dim fName As String = Path.GetTempFileName()
             bitMapImage.Save(fName, Drawing.Imaging.ImageFormat.Jpeg)
-            ' This makes a second capture into another temp file, and the bytes are read from that
-            ' one.
-            Dim thisFileInfo As New FileInfo(GetCurrentScreenAsFile)
+            Dim thisFileInfo As New FileInfo(fName)
             Dim fileStream As FileStream = thisFileInfo.OpenRead()
             Dim fileLength As Long = fileStream.Length
             Dim fileBytes(CInt(fileLength) - 1) As Byte
             fileStream.Read(fileBytes, 0, CInt(fileLength))
             fileStream.Close()
+            File.Delete(fName)
 
             Return fileBytes
 

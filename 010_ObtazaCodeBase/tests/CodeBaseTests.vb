@@ -78,4 +78,13 @@ Public Class CodeBaseTests
         Assert.Equal({"CODES", "AB123", "ABC1234"}, File.ReadAllLines(fileName))
         Assert.Throws(Of Exception)(Function() New IO.FixedFileWriter(fileName, 0))
     End Sub
+
+    ' A capture of the screen comes back as JPEG bytes and leaves no JPEG file in the temp folder.
+    <Fact>
+    Public Sub ScreenCaptureLeavesNoTempFile()
+        Dim jpeg As Byte() = {&HFF, &HD8}
+        Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.tmp"))
+        Assert.Equal(jpeg, MyDrawing.GetCurrentScreenAsByte().Take(2).ToArray())
+        Assert.Empty(Directory.GetFiles(Path.GetTempPath(), "*.tmp").Where(Function(f) Not before.Contains(f) AndAlso File.ReadAllBytes(f).Take(2).SequenceEqual(jpeg)))
+    End Sub
 End Class

@@ -57,6 +57,7 @@ Namespace CodeBase
                 Dim bytes As Byte() = New Byte(length - 1) {}
                 stream.Read(bytes, 0, length)
                 stream.Close()
+                IO.File.Delete(fileName)
                 Return bytes
             Finally
                 objGraphics.Dispose()

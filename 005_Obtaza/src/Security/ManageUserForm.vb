@@ -404,7 +404,7 @@ Public Class ManageUserForm : Inherits BaseForm
         Try
 
             Dim Form As New NotesForm
-            Form.ShowDialog()
+            If Form.ShowDialog() <> DialogResult.OK Then Return
 
             ' The notes typed in the dialog are stored on the login before the account is
             ' disabled.

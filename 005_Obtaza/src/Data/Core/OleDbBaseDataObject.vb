@@ -658,7 +658,7 @@ Namespace Data.Core
                         ' Create a base object instance to gain access to the 
                         ' DataObject Fields collection
                         '********************************************************************
-                        Dim baseDataObject As Object = CType(mobjCollectionItem, IOleDbPersistentObject)
+                        Dim baseDataObject As IOleDbPersistentObject = CType(mobjCollectionItem, IOleDbPersistentObject)
 
                         '********************************************************************
                         ' First pass the connection to the newly created object so that 

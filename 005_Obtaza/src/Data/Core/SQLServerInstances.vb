@@ -224,11 +224,9 @@ Public Class SQLServerInstance
         End Set
     End Property
 
-    Public ReadOnly Property ToString() As String
-        Get
-            Return Name
-        End Get
-    End Property
+    Public Overrides Function ToString() As String
+        Return Name
+    End Function
 
     ''' <summary>
     ''' Returns the database collection

@@ -471,7 +471,7 @@ Namespace Windows.Forms
 					If field.DataType Is GetType(String) Then
 						' Whitespace counts as missing. A name of "   " trims to empty and is
 						' reported.
-						If field.CurrentValue.ToString().Trim() = [String].Empty Then
+						If Convert.ToString(field.CurrentValue).Trim() = [String].Empty Then
 							hasError = True
 							fieldexceptions.Add(New AvMissingDataException(field))
 						End If
@@ -488,7 +488,7 @@ Namespace Windows.Forms
 				' The length check applies to every string field, nullable or not, and is not
 				' trimmed. A 28-character name with 3 trailing spaces is 31 long and overflows
 				' MaxLength 30.
-				If (field.DataType Is GetType(String)) AndAlso (field.CurrentValue.ToString().Length > field.MaxLength) Then
+				If (field.DataType Is GetType(String)) AndAlso (Convert.ToString(field.CurrentValue).Length > field.MaxLength) Then
 					hasError = True
 					fieldexceptions.Add(New AvDataOverflowException(field))
 				End If
@@ -611,7 +611,7 @@ Namespace Windows.Forms
 			cmd.Parameters(FIELD_ISCONFIGURED).Value = _isConfigured.CurrentValue
 
 			cmd.Parameters.Add(FIELD_MESSAGE, SqlDbType.VarChar, 255)
-			cmd.Parameters(FIELD_MESSAGE).Value = _message.CurrentValue
+			cmd.Parameters(FIELD_MESSAGE).Value = If(_message.CurrentValue, DBNull.Value)
 
 			cmd.Parameters.Add(FIELD_RECORDTIMESTAMP, SqlDbType.DateTime)
 			cmd.Parameters(FIELD_RECORDTIMESTAMP).Value = DateTime.Now
@@ -665,7 +665,7 @@ Namespace Windows.Forms
 			cmd.Parameters(FIELD_ISCONFIGURED).Value = _isConfigured.CurrentValue
 
 			cmd.Parameters.Add(FIELD_MESSAGE, SqlDbType.VarChar, 255)
-			cmd.Parameters(FIELD_MESSAGE).Value = _message.CurrentValue
+			cmd.Parameters(FIELD_MESSAGE).Value = If(_message.CurrentValue, DBNull.Value)
 
 		End Sub
 

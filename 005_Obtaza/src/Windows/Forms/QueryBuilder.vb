@@ -311,7 +311,7 @@ Public Class QueryBuilder
             If field.SelectedOperator = "LIKE" Then
                 Return String.Format("'{0}'", selectedDataValueItem.ItemKey)
             Else
-                Return selectedDataValueItem.ItemKey
+                Return String.Format("'{0}'", selectedDataValueItem.ItemKey)
             End If
         Else
             Return selectedDataValueItem.ItemKey
@@ -411,7 +411,7 @@ Public Class QueryBuilder
             RefreshCriteria()
             ResetSelection()
         Catch ex As Exception
-            Throw ex
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, My.Application.Info.ProductName)
         Finally
 
         End Try
